@@ -1,0 +1,181 @@
+Imports Microsoft.VisualBasic.FileIO.FileSystem
+Imports System.Windows.Forms
+
+Module	M_Actualitzador
+
+    Dim Ruta_Origen, Ruta_Desti, Ruta_PostExe, Equip, SQL As String, VersioUltima As Double, HiHaNovaVersio As Boolean
+    Dim Text_Status As String
+    Friend Arxiu_INI As String = "updater.ini"
+    Friend RutaLocal, Ruta_BBDD As String
+    Dim Instruccio_Installer As String = ""
+
+    ''' <summary>
+    ''' Single instance, shown for the whole run.
+    ''' </summary>
+    Dim F_Status_I As New F_Status
+
+	Public Sub Main()
+
+		Try
+			F_Status_I.show
+			Text_Status = "Comprovant si hi ha nova versió..."
+			Linia(Text_Status)
+			Llegir_Fitxer_INI
+			Equip = My.computer.name
+			Conectar()
+			' If a database failed to open, no check or copy runs and HiHaNovaVersio stays False.
+			If OFFLINE = False Then
+
+				Dim DBC As OleDb.OleDbCommand
+				Dim DBR As OleDb.OleDbDataReader
+				DBC = BD.CreateCommand
+				SQL = "SELECT VERSIO FROM GALRIVIO_VERSIO"
+				DBC.CommandText = SQL
+				DBR = DBC.ExecuteReader
+				' An empty version table leaves VersioUltima at 0.
+				If DBR.Read Then
+					VersioUltima = DBR.Item("VERSIO")
+				End If
+				DBR.Close
+                DBR = Nothing
+				DBC.Dispose
+				DBC = BD.CreateCommand
+				SQL = "SELECT * FROM GALRIVIO_USERS WHERE EQUIP = ?"
+				DBC.CommandText = SQL
+				DBC.Parameters.AddWithValue("@EQUIP", Equip)
+				DBR = DBC.ExecuteReader
+				If DBR.Read = True Then
+					If CDbl(DBR.Item("VERSIO")) < VersioUltima Then
+						Text_Status = "Actualitzant arxius..."
+						Linia(Text_Status)
+						ActualitzarVersio()
+						HiHaNovaVersio = True
+					End If
+					Dim DBC_Insert As OleDb.OleDbCommand
+					DBC_Insert = BD.CreateCommand
+					' Replace turns a comma decimal into a dot for SQL, e.g. 2,5 into 2.5.
+					SQL = "UPDATE GALRIVIO_USERS SET VERSIO = " & Replace(VersioUltima, ",", ".") & " WHERE EQUIP = ?"
+					DBC_Insert.CommandText = SQL
+					DBC_Insert.Parameters.AddWithValue("@EQUIP", Equip)
+					DBC_Insert.ExecuteNonQuery
+					DBC_Insert.Dispose
+                    DBC_Insert = Nothing
+
+                Else
+					' An unlisted computer always gets the files and a new row.
+					Text_Status = "Actualitzant arxius..."
+					Linia(Text_Status)
+					ActualitzarVersio()
+					HiHaNovaVersio = True
+
+                    Dim DBC_Insert As OleDb.OleDbCommand
+                    DBC_Insert = BD.CreateCommand
+					' Positional values, so the table needs exactly these three columns in order.
+					SQL = "INSERT INTO GALRIVIO_USERS VALUES(?," & Replace(VersioUltima, ",", ".") & ",'')"
+					DBC_Insert.CommandText = SQL
+					DBC_Insert.Parameters.AddWithValue("@EQUIP", Equip)
+					DBC_Insert.ExecuteNonQuery
+					DBC_Insert.Dispose
+                    DBC_Insert = Nothing
+                End If
+				DBR.Close
+                DBR = Nothing
+				DBC.Dispose
+                DBC = Nothing
+			End If
+			Desconectar()
+            If Instruccio_Installer <> "" And HiHaNovaVersio = True Then
+                Text_Status = "Instal·lant nova versió..."
+                Linia(Text_Status)
+                ' "msiexec.exe" is 11 characters. E.g. "C:\W\msiexec.exe /i a.msi": insp 17,
+                ' FileName "C:\W\msiexec.exe", Args "/i a.msi".
+                Dim insp As Integer = InStr(Instruccio_Installer, "msiexec.exe") + 11
+                Dim FileName As String = Mid(Instruccio_Installer, 1, insp - 1)
+                Dim Args As String = Mid(Instruccio_Installer, insp + 1)
+                'AppInstall
+                Dim procAppInstall As System.Diagnostics.Process
+                Dim myprocAPPInstall As New ProcessStartInfo
+                myprocAPPInstall.FileName = FileName
+                myprocAPPInstall.Arguments = Args
+                myprocAPPInstall.UseShellExecute = True
+                procAppInstall = Process.Start(myprocAPPInstall)
+                ' The program starts only after the installer ends.
+                procAppInstall.WaitForExit()
+            End If
+
+            If Ruta_PostExe <> "" Then
+                Text_Status = "Iniciant el programa..."
+                Linia(Text_Status)
+                Dim MyProcAPP As New ProcessStartInfo
+                MyProcAPP.FileName = Ruta_PostExe
+                MyProcAPP.UseShellExecute = True
+                Process.Start(MyProcAPP)
+            End If
+            ' The following End stops the process at once.
+            F_status_i.Close
+            End
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Updater", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+
+	End Sub
+
+    ''' <summary>
+    ''' Needs at least five lines in fixed order; fewer throws, and Main shows the error.
+    ''' </summary>
+    Friend Sub Llegir_Fitxer_INI()
+
+        Dim Camp(5) As String, idx As Short
+        ' Must run before Conectar, which builds the local database path from RutaLocal.
+        RutaLocal = Application.StartupPath & "\"
+
+        FileOpen(1, RutaLocal & Arxiu_INI, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+
+        For idx = 1 To 5
+            Camp(idx) = LineInput(1)
+        Next
+
+        FileClose(1)
+
+        Ruta_Origen = Camp(1)
+        Ruta_Desti = Camp(2)
+        Ruta_BBDD = Camp(3)
+        Instruccio_Installer = Camp(4)
+        Ruta_PostExe = Camp(5)
+
+    End Sub
+
+    Friend Sub ActualitzarVersio_Abans()
+
+        Dim fitxer As String = Dir(Ruta_Origen, FileAttribute.Directory)
+        While fitxer = "." Or fitxer = ".."
+            fitxer = Dir()
+        End While
+        While Len(fitxer) > 0
+
+            FileCopy(Ruta_Origen & fitxer, Ruta_Desti & fitxer)
+            fitxer = Dir()
+
+        End While
+        MessageBox.Show("Actualització del Programari a la versió " & VersioUltima, "Actualització Automàtica a la última Versió", MessageBoxButtons.OK)
+
+    End Sub
+
+    Friend Sub ActualitzarVersio()
+        Text_Status = "Actualitzant arxius a la versió " & VersioUltima
+        Linia(Text_Status)
+        DirectoryCopy(Ruta_Origen, Ruta_Desti, True)
+
+    End Sub
+
+    ''' <summary>
+    ''' Refresh and DoEvents repaint the label while Main holds the UI thread.
+    ''' </summary>
+    Sub Linia(ByVal texte As String)
+
+        F_Status_i.L_STATUS.Text = texte
+        F_Status_i.Refresh
+        Application.DoEvents
+    End Sub
+
+End Module
