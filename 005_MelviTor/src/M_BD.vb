@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Module M_BD
     Public DictConfig As New Dictionary(Of String, String)

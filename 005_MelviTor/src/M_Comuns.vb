@@ -563,4 +563,11 @@ Public Module M_Comuns
         CAMP.Cursor = New Cursor(b.GetHicon)
         b.Dispose()
     End Sub
+    ' Valors de M_Permisos.V_Language
+    Public Enum Eidiomes
+        CATALA = 0
+        CASTELLA = 1
+        ANGLES = 2
+    End Enum
+
 End Module

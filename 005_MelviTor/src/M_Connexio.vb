@@ -8,7 +8,8 @@ Public Module M_Connexio
     Public RutaINI As String = RutaLocal & INI
     Public BBDD As String
     Public GalriVioFontSize As Single
-    Public MyFont As System.Drawing.Font
+    ' Lletra per defecte fins que es llegeix el fitxer INI (també si no es pot llegir)
+    Public MyFont As New System.Drawing.Font("Microsoft Sans Serif", 8.25F)
 
     ''' <summary>
     ''' The ini file is read first because it supplies the database path and font size. Any failure

@@ -110,15 +110,18 @@ Public Module M_Forms
                 Or TypeOf ctl Is CheckBox _
                 Or TypeOf ctl Is MaskedTextBox Or TypeOf ctl Is DateTimePickerBC _
                 Or TypeOf ctl Is NullableDateTimePicker Then
-                ' Handlers are added on every call, so calling this twice on the same form
-                ' attaches them twice.
+                ' Carregar_Form runs again on a language change: each handler is removed before
+                ' it is added, so it is attached once.
+                RemoveHandler ctl.GotFocus, AddressOf Control_GotFocus
                 AddHandler ctl.GotFocus, AddressOf Control_GotFocus
+                RemoveHandler ctl.LostFocus, AddressOf Control_LostFocus
                 AddHandler ctl.LostFocus, AddressOf Control_LostFocus
             End If
             ' Teclat Intro per a comboBox i treure comportament que el salta
             If TypeOf ctl Is ComboBox Then
                 ' Teclat has no ComboBox branch, so Enter on a combo is handled here on KeyDown
                 ' instead.
+                RemoveHandler DirectCast(ctl, ComboBox).KeyDown, AddressOf TeclatCombo
                 AddHandler DirectCast(ctl, ComboBox).KeyDown, AddressOf TeclatCombo
             End If
             '' Reducció de la mida dels controls Label 
@@ -139,11 +142,14 @@ Public Module M_Forms
                             Or TypeOf ctlT Is CheckBox _
                             Or TypeOf ctlT Is MaskedTextBox Or TypeOf ctlT Is DateTimePickerBC _
                             Or TypeOf ctlT Is NullableDateTimePicker Then
+                            RemoveHandler ctlT.GotFocus, AddressOf Control_GotFocus
                             AddHandler ctlT.GotFocus, AddressOf Control_GotFocus
+                            RemoveHandler ctlT.LostFocus, AddressOf Control_LostFocus
                             AddHandler ctlT.LostFocus, AddressOf Control_LostFocus
                         End If
                         ' Teclat Intro per a comboBox i treure comportament que el salta
                         If TypeOf ctlT Is ComboBox Then
+                            RemoveHandler DirectCast(ctlT, ComboBox).KeyDown, AddressOf TeclatCombo
                             AddHandler DirectCast(ctlT, ComboBox).KeyDown, AddressOf TeclatCombo
                         End If
                         If TypeOf ctlT Is Label Then
@@ -159,6 +165,7 @@ Public Module M_Forms
         Next
 
         ' Programar el control de Tecles per a tots els formularis
+        RemoveHandler i_form.KeyPress, AddressOf Teclat
         AddHandler i_form.KeyPress, AddressOf Teclat
         ' Runs before the instance suffix is added below, so the translated caption gets the "
         ' (2)" suffix and does not overwrite it.

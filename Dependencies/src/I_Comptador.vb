@@ -1,0 +1,7 @@
+''' <summary>
+''' The F_Comptador form as the lookup forms see it: they write the chosen value into its bound row (BS).
+''' </summary>
+Public Interface I_Comptador
+    Property BS As System.Windows.Forms.BindingSource
+    Function Classe_F_Comptador(ByVal Formulari As System.Windows.Forms.Form) As Boolean
+End Interface
