@@ -311,7 +311,7 @@ Public Class F_Cri_Dinamic
 
             Select Case CriteriaInfo.TIPUS_FQL
 
-                Case "TEXT"
+                Case "TEXT", "CALCUL"
 
                     For I_TEXT = 1 To CriteriaInfo.VALORS_FQL
                         NomControl = "TXT_" & CriteriaInfo.NOM_FQL & "_" & CStr(I_TEXT)
@@ -346,6 +346,7 @@ Public Class F_Cri_Dinamic
                     I_COMBO = 1
                     NomControl = "CMB_" & CriteriaInfo.NOM_FQL & "_" & CStr(I_COMBO)
                     CType(Controls(NomControl), ComboBox).Text = CriteriaInfo.VALOR_DEFAULT1_FQL
+                    If CType(Controls(NomControl), ComboBox).Text = "" Then CType(Controls(NomControl), ComboBox).SelectedIndex = -1
 
 
                 Case "CHECK"
@@ -476,23 +477,25 @@ Public Class F_Cri_Dinamic
             End If
             HiHaWhere = True
             For IX = 0 To SUFIXES_X.Count - 1
-                If InStr(CRITERI, SUFIXES_X(IX)) <= 0 Then
+                If Len(SUFIXES_X(IX).Trim) > 0 AndAlso InStr(CRITERI, SUFIXES_X(IX).Trim) <= 0 Then
                     If HiHaWhereX Then
                         CRITERI_X = " AND " & CRITERI
                     Else
                         CRITERI_X = " WHERE " & CRITERI
                         HiHaWhereX = True
                     End If
+                    Exit For
                 End If
             Next
             For IV = 0 To SUFIXES_V.Count - 1
-                If InStr(CRITERI, SUFIXES_V(IV)) > 0 Then
+                If Len(SUFIXES_V(IV).Trim) > 0 AndAlso InStr(CRITERI, SUFIXES_V(IV).Trim) > 0 Then
                     If HiHaWhereV Then
                         CRITERI_V = " AND " & CRITERI
                     Else
                         CRITERI_V = " WHERE " & CRITERI
                         HiHaWhereV = True
                     End If
+                    Exit For
                 End If
             Next
             M_Consultes.Criteris_X = CRITERI_X
@@ -726,24 +729,34 @@ Public Class F_Cri_Dinamic
             If Len(CriteriaInfo.CONDICIO_FQL) > 0 Then
                 If InStr(Criteris_SQL, CriteriaInfo.CONDICIO_FQL) > 0 Then
                     Criteris_SQL &= CRITERI & vbCrLf
+                ElseIf CRITERI Like " WHERE *" Then
+                    HiHaWhere = False
                 End If
                 If InStr(M_Consultes.Criteris_V, CriteriaInfo.CONDICIO_FQL) > 0 Then
                     M_Consultes.Criteris_V &= CRITERI_V
+                ElseIf CRITERI_V Like " WHERE *" Then
+                    HiHaWhereV = False
                 End If
 
                 If InStr(M_Consultes.Criteris_X, CriteriaInfo.CONDICIO_FQL) > 0 Then
                     M_Consultes.Criteris_X &= CRITERI_X
+                ElseIf CRITERI_X Like " WHERE *" Then
+                    HiHaWhereX = False
                 End If
 
                 If CriteriaInfo.TAMBE_HAVING_FQL Then
                     If InStr(HAVING, CriteriaInfo.CONDICIO_FQL) > 0 Then
                         M_Consultes.Having_Total &= HAVING
+                    ElseIf HAVING Like " HAVING *" Then
+                        HiHaHaving = False
                     End If
                 End If
 
                 If Len(CriteriaInfo.HAVING_FQL) > 0 Then
                     If InStr(INSTR_HAVING, CriteriaInfo.CONDICIO_FQL) > 0 Then
                         M_Consultes.Instr_Having_Total &= INSTR_HAVING
+                    ElseIf INSTR_HAVING Like " HAVING *" Then
+                        HiHaHaving_Instr = False
                     End If
                 End If
 
@@ -795,6 +808,7 @@ Public Class F_Cri_Dinamic
                         CRITERI_X = " WHERE " & CRITERI
                         HiHaWhereX = True
                     End If
+                    Exit For
                 End If
             End If
         Next
@@ -808,6 +822,7 @@ Public Class F_Cri_Dinamic
                         CRITERI_V = " WHERE " & CRITERI
                         HiHaWhereV = True
                     End If
+                    Exit For
                 End If
             End If
         Next
@@ -822,6 +837,7 @@ Public Class F_Cri_Dinamic
                             HAVING = " HAVING " & CRITERI
                             HiHaHaving = True
                         End If
+                        Exit For
                     End If
                 End If
             Next
@@ -837,6 +853,7 @@ Public Class F_Cri_Dinamic
                             INSTR_HAVING = " HAVING " & INSTR_HAVING
                             HiHaHaving_Instr = True
                         End If
+                        Exit For
                     End If
                 End If
             Next
@@ -903,8 +920,8 @@ Public Class F_Cri_Dinamic
                 CriteriaInfo.CONDICIO_FQL = M_Comuns.NN(MyReader("CONDICIO_FQL"), "")
                 CriteriaInfo.TIPUS_CALCUL_FQL = M_Comuns.NN(MyReader("TIPUS_CALCUL_FQL"), "")
                 CriteriaInfo.CALCUL_FQL = M_Comuns.NN(MyReader("CALCUL_FQL"), "")
-                CriteriaInfo.GEN_SQL_CAMP_FQL = M_Comuns.NN(MyReader("GEN_SQL_CAMP_FQL"), "")
-                CriteriaInfo.TAMBE_HAVING_FQL = M_Comuns.NN(MyReader("TAMBE_HAVING_FQL"), "")
+                CriteriaInfo.GEN_SQL_CAMP_FQL = M_Comuns.NN(MyReader("GEN_SQL_CAMP_FQL"), False)
+                CriteriaInfo.TAMBE_HAVING_FQL = M_Comuns.NN(MyReader("TAMBE_HAVING_FQL"), False)
                 CriteriaInfo.HAVING_FQL = M_Comuns.NN(MyReader("HAVING_FQL"), "")
 
                 Dict_CriteriaInfo.Add(CriteriaInfo.NOM_FQL, CriteriaInfo)
@@ -942,7 +959,7 @@ Public Class F_Cri_Dinamic
 
                 Select Case CriteriaInfo.TIPUS_FQL
 
-                    Case "TEXT"
+                    Case "TEXT", "CALCUL"
 
                         For I_TEXT = 1 To CriteriaInfo.VALORS_FQL
 
@@ -1137,6 +1154,9 @@ Public Class F_Cri_Dinamic
 
                         Controls.Add(MyCombo)
                         MyCombo.Text = CriteriaInfo.VALOR_DEFAULT1_FQL
+                        ' An empty default chooses no item (Mono keeps the first one chosen under the empty
+                        ' text, and choosing it then leaves the text empty).
+                        If MyCombo.Text = "" Then MyCombo.SelectedIndex = -1
 
                         N = N + 1
 
@@ -1228,6 +1248,9 @@ Public Class F_Cri_Dinamic
                             Case "TEXT"
                                 CriteriResultat = Replace(CriteriResultat, "[CALCUL]", CriterioCalculTEXT)
 
+                            Case Else
+                                Exit Do
+
                         End Select
 
                     Loop
@@ -1307,7 +1330,7 @@ Public Class F_Cri_Dinamic
 
             While IN2 > 0
                 IN1 = InStr(CriteriResultat, "}")
-                INICI = Left(CriteriResultat, IN2 - 1)
+                INICI = Strings.Left(CriteriResultat, IN2 - 1)
                 MIG = Mid(CriteriResultat, IN2, IN1 - IN2 + 1)
                 FINAL = Mid(CriteriResultat, IN1 + 1)
                 MIG = Replace(MIG, "{", "")

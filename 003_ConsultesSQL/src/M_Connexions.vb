@@ -1,5 +1,5 @@
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Data.Odbc
 Imports MelviTor.M_Comuns
 Imports MelviTor.M_Connexio
@@ -192,12 +192,17 @@ Module M_Connexions
 
         'SI ES LA CONNEXIO INTERNA
         If UCase(CODI) Like "INTERN*" Then
+            Tancar_OLEDB()
+            Tancar_ODBC()
             Obrir_OLEDB(BD.ConnectionString, "")
             Assignar_Connexio(CODI)
 
             'SI ES LA CONNEXIO INTERNA (ODBC)
         ElseIf UCase(CODI) Like "ODBC-INTERN*" Then
+            Tancar_OLEDB()
+            Tancar_ODBC()
             Obrir_ODBC("Driver={Microsoft Access Driver (*.mdb, *.accdb)};Uid=Admin;Pwd=PASSWORD_PLACEHOLDER;Dbq=", BBDD)
+            Assignar_Connexio(CODI)
 
             'TANCO LES CONNEXIONS QUE PUGUIN HAVER OBERT PERQUE LA ACTUAL JA ES UNA IMPORTACIO DESDE OLEDB
         Else
@@ -241,6 +246,8 @@ Module M_Connexions
             CM.ExecuteNonQuery()
             ' Committed first so the following SELECT, which has no transaction, may run.
             TR.Commit()
+            TR.Dispose()
+            TR = Nothing
 
             CM = BD.CreateCommand
             CM.CommandText = "SELECT * FROM CONNEXIONS WHERE CODI_BD = '" & Replace(Codi, "'", "''") & "'"
