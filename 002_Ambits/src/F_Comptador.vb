@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports WeifenLuo.WinFormsUI.Docking
 Imports MelviTor
 Imports Catalegs
@@ -196,19 +196,19 @@ Public Class F_Comptador
         '-------------------------------------------
         'Configuracio Lectures
         '-------------------------------------------
-        CHK_LECT_P1_A_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P1_A_COMP", True))
-        CHK_LECT_P2_A_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P2_A_COMP", True))
-        CHK_LECT_P3_A_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P3_A_COMP", True))
-        CHK_LECT_P4_A_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P4_A_COMP", True))
-        CHK_LECT_P5_A_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P5_A_COMP", True))
-        CHK_LECT_P6_A_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P6_A_COMP", True))
+        CHK_LECT_P1_A_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P1_A_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P2_A_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P2_A_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P3_A_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P3_A_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P4_A_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P4_A_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P5_A_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P5_A_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P6_A_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P6_A_COMP", True, DataSourceUpdateMode.OnValidation, False))
 
-        CHK_LECT_P1_R_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P1_R_COMP", True))
-        CHK_LECT_P2_R_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P2_R_COMP", True))
-        CHK_LECT_P3_R_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P3_R_COMP", True))
-        CHK_LECT_P4_R_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P4_R_COMP", True))
-        CHK_LECT_P5_R_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P5_R_COMP", True))
-        CHK_LECT_P6_R_COMP.DataBindings.Add(New Binding("CheckState", BS_C, "LECT_P6_R_COMP", True))
+        CHK_LECT_P1_R_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P1_R_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P2_R_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P2_R_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P3_R_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P3_R_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P4_R_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P4_R_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P5_R_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P5_R_COMP", True, DataSourceUpdateMode.OnValidation, False))
+        CHK_LECT_P6_R_COMP.DataBindings.Add(New Binding("Checked", BS_C, "LECT_P6_R_COMP", True, DataSourceUpdateMode.OnValidation, False))
 
 
     End Sub
@@ -230,10 +230,11 @@ Public Class F_Comptador
 
         ' Any permission other than R, X or W leaves the controls as they are.
         Select Case Permis
-            ' "R" and "X" both lock the form. Only the form's direct children are walked here, so
-            ' controls on the tab pages are not reached by this loop.
+            ' "R" and "X" both lock the form: its direct children, the controls on both tab pages and
+            ' the reading check boxes.
             Case "R", "X"
-                For Each Ctrl As Control In Me.Controls
+                For Each Ctrl As Control In Me.Controls.Cast(Of Control).Concat(TP_Dades.Controls.Cast(Of Control)) _
+                        .Concat(TP_CONFIG_LECT.Controls.Cast(Of Control)).Concat(P_CONFIG.Controls.Cast(Of Control))
                     Select Case Ctrl.Name.ToUpper
                         Case "B_REFRESCAR"
 
@@ -436,9 +437,9 @@ Public Class F_Comptador
         If MyParent.Classe_F_Principal(Me.MdiParent) Then MyPanel = MyParent.DPanel
         F_InstM.AZ_5333883349634344 = AZ_5333883349634344
         F_InstM.MyCaller = Me
-        F_InstM.Show(MyPanel)
-        ' The installation lookup is opened with editing switched off, after it is shown.
+        ' The installation lookup is opened with editing switched off.
         F_InstM.NoPucEditar = True
+        F_InstM.Show(MyPanel)
         F_InstM.MdiParent = Me.MdiParent
         B_INSTALACIO.Enabled = True
         M_Comuns.Hourglass(Me, False)

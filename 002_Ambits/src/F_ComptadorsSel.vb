@@ -1,5 +1,5 @@
 Imports MelviTor
-Imports System.Data.OleDb
+Imports OleDb
 Imports GridViewExtensions
 Imports Catalegs
 Imports System.Drawing.Drawing2D
@@ -204,7 +204,7 @@ Public Class F_ComptadorsSel
         End With
 
     End Sub
-    Public Function Classe_F_ComptadorsSel(ByVal Formulari As System.Windows.Forms.Form) As Boolean
+    Public Function Classe_F_ComptadorsSel(ByVal Formulari As System.Windows.Forms.Form) As Boolean Implements Dependencies.I_ComptadorsSel.Classe_F_ComptadorsSel
 
         ' Lets callers tell whether an open form is this selection window.
         If TypeOf Formulari Is F_ComptadorsSel Then

@@ -1,6 +1,6 @@
 Imports MelviTor
 Imports System.Windows.Forms.ContextMenuStrip
-Imports System.Data.OleDb
+Imports OleDb
 Imports Dependencies
 Imports System.Windows
 Imports WeifenLuo
@@ -123,6 +123,8 @@ Public Class F_Inst
         CBD.CommandText = CPolissesInst()
         DA_PXI.SelectCommand = CBD
         DA_PXI.Fill(DT_PXI)
+        ' The column order the grid set-up below expects (Mono does not rebind a renamed DataPropertyName).
+        DT_PXI.Columns("CODI_INST_PI").SetOrdinal(0)
         BS_PXI.DataSource = DT_PXI
         G_PXI.DataSource = BS_PXI
 
@@ -181,6 +183,8 @@ Public Class F_Inst
         CBD.CommandText = CComptadorsInst()
         DA_CXI.SelectCommand = CBD
         DA_CXI.Fill(DT_CXI)
+        ' The column order the grid set-up below expects (Mono does not rebind a renamed DataPropertyName).
+        DT_CXI.Columns("CODI_INST_COMP").SetOrdinal(0)
         BS_CXI.DataSource = DT_CXI
         G_CXI.DataSource = BS_CXI
 
@@ -373,10 +377,13 @@ Public Class F_Inst
         Me.NTXT_HORES_DIA_HIVERN_INST.DataBindings.Add(New Binding("Text", BS_I, "HORES_DIA_HIVERN_INST", True))
         'Objecte NumericTextBox horesEstiu
         Me.NTXT_HORES_DIA_ESTIU_INST.DataBindings.Add(New Binding("Text", BS_I, "HORES_DIA_ESTIU_INST", True))
+        ' An empty box is no value (Mono's Binding cannot parse "" as a number and keeps the focus in the box).
+        AddHandler NTXT_HORES_DIA_HIVERN_INST.DataBindings(0).Parse, Sub(s, ev) If ev.Value.Equals("") Then ev.Value = DBNull.Value
+        AddHandler NTXT_HORES_DIA_ESTIU_INST.DataBindings(0).Parse, Sub(s, ev) If ev.Value.Equals("") Then ev.Value = DBNull.Value
 
         'Objecte checkBox
 
-        Me.CHK_GESTIOPOLISSA_INST.DataBindings.Add(New Binding("CheckState", BS_I, "GESTIOPOLISSA_INST", True))
+        Me.CHK_GESTIOPOLISSA_INST.DataBindings.Add(New Binding("Checked", BS_I, "GESTIOPOLISSA_INST", True, DataSourceUpdateMode.OnValidation, False))
 
         'Objecte Textbox observacions
         Me.TXT_OBSR_INST.DataBindings.Add(New Binding("Text", BS_I, "OBSR_INST", True))
@@ -400,10 +407,9 @@ Public Class F_Inst
         If AZ_5333883349634344 <> 19620328 Then P_INST = "X"
         Select Case P_INST
             Case "R", "X"
-                ' Only the form's direct children are visited: the code and name boxes, the
-                ' labels, the tab control and the two top buttons. Controls inside the tab pages
-                ' are not reached by this loop.
-                For Each ctl In Me.Controls
+                ' The form's direct children (the code and name boxes, the labels, the tab control
+                ' and the two top buttons) and the data controls of the first tab are visited.
+                For Each ctl In Me.Controls.Cast(Of Control).Concat(TP_DADES.Controls.Cast(Of Control))
                     Select Case ctl.Name.ToUpper
                         Case "B_REFRESCAR"
                             Continue For ' Continue For Used To Skip A Loop Iteration
@@ -596,6 +602,7 @@ Public Class F_Inst
         End If
 
         If G_CXI.RowCount >= 0 Then
+            PosicioG = 0
             If G_CXI.CurrentRow IsNot Nothing Then
                 PosicioG = G_CXI.CurrentRow.Index
             End If
@@ -717,11 +724,11 @@ Public Class F_Inst
         F_PM.AZ_5333883349634344 = AZ_5333883349634344
         F_PM.MyCaller = Me
         F_PM.NoPucEditar = True
+        F_PM.VINC = "B_NOVA_POLISSA"
         F_PM.Show(DockP)
         F_PM.MdiParent = MdiParent
 
         'Reactivem els empenyadors
-        F_PM.VINC = "B_NOVA_POLISSA"
         B_NOVA_POLISSA.Enabled = True
 
         Windows.Forms.Cursor.Current = Cursors.Default
@@ -832,7 +839,7 @@ Public Class F_Inst
     End Sub
 
 #Region "Implementació interficie I_Comu"
-    Public Property BS As System.Windows.Forms.BindingSource Implements M_Interfaces.IForms.BS
+    Public Property BS As System.Windows.Forms.BindingSource Implements Dependencies.I_Inst.BS
         Get
             ' _BS refers to BS_I from Load onward.
             Return _BS

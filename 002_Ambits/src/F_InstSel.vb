@@ -1,5 +1,5 @@
 Imports MelviTor
-Imports System.Data.OleDb
+Imports OleDb
 Imports Dependencies
 
 Public Class F_InstSel

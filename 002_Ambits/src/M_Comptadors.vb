@@ -1,4 +1,4 @@
-Imports System.Data.OleDb, System.Data
+Imports OleDb, System.Data
 Imports MelviTor
 
 Public Module M_Comptadors
@@ -189,7 +189,7 @@ Public Module M_Comptadors
         CMD.Parameters.AddWithValue("@CODI", If(codi, ""))
         DR = CMD.ExecuteReader()
         If DR.Read Then
-            Nom_Comptador = DR.Item("NOM_COMP")
+            Nom_Comptador = DR.Item("NOM_COMP").ToString
         Else
             Nom_Comptador = "-"
         End If
@@ -209,7 +209,7 @@ Public Module M_Comptadors
         CMD.Parameters.AddWithValue("@CODI", If(codi, ""))
         DR = CMD.ExecuteReader()
         If DR.Read Then
-            Ubicacio_Comptador = DR.Item("UBICACIO_COMP")
+            Ubicacio_Comptador = DR.Item("UBICACIO_COMP").ToString
         Else
             Ubicacio_Comptador = "-"
         End If

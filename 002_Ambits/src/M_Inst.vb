@@ -1,4 +1,4 @@
-Imports System.Data.OleDb, System.Data
+Imports OleDb, System.Data
 Imports MelviTor
 
 Public Module M_Inst

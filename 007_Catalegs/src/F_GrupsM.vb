@@ -1,5 +1,5 @@
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Windows.Forms
 Imports MelviTor
 Public Class F_GrupsM
@@ -154,19 +154,19 @@ Public Class F_GrupsM
     End Sub
 
     ''' <summary>
-    ''' The combo text is matched by prefix. "Off" clears the filters and shows the filter boxes on
-    ''' top. "And" and "Or" hide the boxes and set the operator. "Reset" falls to the last branch
+    ''' The combo text is matched by prefix. "Off" clears the filters and hides the filter boxes.
+    ''' "And" and "Or" show the boxes on top and set the operator. "Reset" falls to the last branch
     ''' and only clears the filters.
     ''' </summary>
     Friend Sub Filtratge(ByVal cas As String)
         If cas Like "Off*" Then
             _extender.ClearFilters()
-            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
+            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
         ElseIf cas Like "And*" Then
-            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.None
+            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
             _extender.Operator = GridViewExtensions.LogicalOperators.And
         ElseIf cas Like "Or*" Then
-            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.None
+            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
             _extender.Operator = GridViewExtensions.LogicalOperators.Or
         Else
             _extender.ClearFilters()
@@ -334,7 +334,6 @@ Public Class F_GrupsM
                 DT_Dif = DT.GetChanges(DataRowState.Added Or DataRowState.Modified)
                 If Not DT_Dif Is Nothing Then
                     DA.Update(arrRows)
-                    DT.AcceptChanges()
                     Registre.ClearErrors()
                 End If
             Else

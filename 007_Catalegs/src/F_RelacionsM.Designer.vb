@@ -54,9 +54,9 @@ Partial Class F_RelacionsM
         '_extender
         '
         Me._extender.AutoAdjustGridPosition = True
-        Me._extender.AutoRefreshMode = GridViewExtensions.RefreshMode.Immediately
+        Me._extender.AutoRefreshMode = GridViewExtensions.RefreshMode.OnInput
         Me._extender.DataGridView = Me.G1
-        Me._extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Bottom
+        Me._extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
         DefaultGridFilterFactory1.CreateDistinctGridFilters = False
         DefaultGridFilterFactory1.DefaultGridFilterType = GetType(GridViewExtensions.GridFilters.TextGridFilter)
         DefaultGridFilterFactory1.DefaultShowDateInBetweenOperator = False

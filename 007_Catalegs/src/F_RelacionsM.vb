@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports MelviTor
 Imports GridViewExtensions
 Imports Dependencies
@@ -171,19 +171,19 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
             ' Desactivar el Filtre
             '
             _extender.ClearFilters()
-            _extender.FilterBoxPosition = FilterPosition.Bottom
+            _extender.FilterBoxPosition = FilterPosition.Off
         ElseIf cas Like "And*" Then
             '
             ' Activar el Filtre
             '
-            _extender.FilterBoxPosition = FilterPosition.VisibleColumnHeader
-            _extender.Operator = LogicalOperators.AndLogicalOperator
+            _extender.FilterBoxPosition = FilterPosition.Top
+            _extender.Operator = LogicalOperators.And
         ElseIf cas Like "Or*" Then
             '
             ' Activar el Filtre
             '
-            _extender.FilterBoxPosition = FilterPosition.VisibleColumnHeader
-            _extender.Operator = LogicalOperators.OrLogicalOperator
+            _extender.FilterBoxPosition = FilterPosition.Top
+            _extender.Operator = LogicalOperators.Or
         Else
             _extender.ClearFilters()
         End If
@@ -349,10 +349,8 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
                 ' Desar
                 '
                 If DT_Dif IsNot Nothing Then
-                    ' Only Registre is passed to the adapter, but AcceptChanges below marks every
-                    ' row of DT as unchanged.
+                    ' Only Registre is passed to the adapter.
                     DA.Update(RegActual)
-                    DT.AcceptChanges()
                     Registre.ClearErrors()
                 End If
             End If

@@ -15,7 +15,7 @@ Imports GridViewExtensions.GridFilterFactories
 
 Imports System.Object
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Data.SqlClient
 Imports System.Windows.Forms
 Imports System.Drawing
@@ -195,13 +195,13 @@ Public Class F_TipusM : Implements IForms, IForms_TT
         '
         If cas Like "Off*" Then
             _extender.ClearFilters()
-            _extender.FilterBoxPosition = FilterPosition.Top
+            _extender.FilterBoxPosition = FilterPosition.Off
         ElseIf cas Like "And*" Then
-            _extender.FilterBoxPosition = FilterPosition.Bottom
+            _extender.FilterBoxPosition = FilterPosition.Top
             _extender.Operator = LogicalOperators.And
 
         ElseIf cas Like "Or*" Then
-            _extender.FilterBoxPosition = FilterPosition.Bottom
+            _extender.FilterBoxPosition = FilterPosition.Top
             _extender.Operator = LogicalOperators.Or
         Else
             _extender.ClearFilters()
@@ -403,9 +403,6 @@ Public Class F_TipusM : Implements IForms, IForms_TT
                 DT_Dif = DT.GetChanges(DataRowState.Added Or DataRowState.Modified)
                 If DT_Dif IsNot Nothing Then
                     DA.Update(MyRowArray)
-                    ' AcceptChanges applies to every row in the table, so pending edits on other
-                    ' rows stop being pending without being written.
-                    DT.AcceptChanges()
                     Registre.ClearErrors()
                 End If
             End If

@@ -1,5 +1,5 @@
 Option Explicit On
-Imports System.Data.OleDb
+Imports OleDb
 Imports MelviTor
 
 Public Class F_Tipus_InstM
@@ -129,12 +129,12 @@ Public Class F_Tipus_InstM
         ' filters without moving the filter boxes.
         If cas Like "Off*" Then
             _extender.ClearFilters()
-            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
-        ElseIf cas Like "And*" Then
             _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
+        ElseIf cas Like "And*" Then
+            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
             _extender.Operator = GridViewExtensions.LogicalOperators.And
         ElseIf cas Like "Or*" Then
-            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
+            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
             _extender.Operator = GridViewExtensions.LogicalOperators.Or
         Else
             _extender.ClearFilters()
@@ -280,12 +280,10 @@ Public Class F_Tipus_InstM
             If Registre IsNot Nothing Then
                 Dim Reg() As DataRow = {Registre}
                 ' This only decides whether to write: if nothing in DT is added or modified,
-                ' DT_Dif is Nothing and no update runs. Only Registre is sent to the adapter, but
-                ' AcceptChanges then marks every row of DT unchanged.
+                ' DT_Dif is Nothing and no update runs. Only Registre is sent to the adapter.
                 DT_Dif = DT.GetChanges(DataRowState.Added Or DataRowState.Modified)
                 If DT_Dif IsNot Nothing Then
                     DA.Update(Reg)
-                    DT.AcceptChanges()
                     Call Registre.ClearErrors()
                 End If
             End If

@@ -54,9 +54,9 @@ Partial Class F_TitularsM
         '_extender
         '
         Me._extender.AutoAdjustGridPosition = True
-        Me._extender.AutoRefreshMode = GridViewExtensions.RefreshMode.RowsAdded
+        Me._extender.AutoRefreshMode = GridViewExtensions.RefreshMode.OnInput
         Me._extender.DataGridView = Me.G1
-        Me._extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Bottom
+        Me._extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
         DefaultGridFilterFactory6.CreateDistinctGridFilters = False
         DefaultGridFilterFactory6.DefaultGridFilterType = GetType(GridViewExtensions.GridFilters.TextGridFilter)
         DefaultGridFilterFactory6.DefaultShowDateInBetweenOperator = False

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports MelviTor
 
 Public Class F_TitularsM
@@ -137,10 +137,10 @@ Public Class F_TitularsM
     End Sub
     Friend Sub Filtratge(ByVal cas As String)
         ' This matches on prefix. "Reset" and any other text only clear the filters and keep the
-        ' box where it is; "Off" also moves the box back to the bottom.
+        ' box where it is; "Off" also hides the box.
         If cas Like "Off*" Then
             _extender.ClearFilters()
-            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Bottom
+            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
         ElseIf cas Like "And*" Then
             _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
             _extender.Operator = GridViewExtensions.LogicalOperators.And
@@ -255,7 +255,7 @@ Public Class F_TitularsM
 
 #End Region
 #Region "Subrutines"
-    Public Sub AplicarPermisos()
+    Public Sub AplicarPermisos() Implements M_Interfaces.IForms.AplicarPermisos
         Dim Perm As String = DictPermisos.Item("P_TITULARS")
         'Esborrar
         If AZ_5333883349634344 <> 19620328 Then
@@ -303,7 +303,6 @@ Public Class F_TitularsM
                 If DT_Dif IsNot Nothing Then
                     ' Only the one row passed in is sent to the database.
                     DA.Update(r)
-                    DT.AcceptChanges()
                     Registre.ClearErrors()
                 End If
             End If

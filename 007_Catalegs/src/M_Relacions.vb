@@ -7,11 +7,10 @@ Module M_Relacions
         Try
             'Borrem la relació de la BdD:
             Comanda_SQL = BD.CreateCommand
-            ' Removes every relation row of that holder, not a single one.
-            SQL = "DELETE * FROM RELACIO_COMPTAEL WHERE CODI_TIT = ?"
+            SQL = "DELETE * FROM RELACIO_COMPTAEL WHERE CODI_REL = ?"
             Comanda_SQL.CommandText = SQL
             ' Bound by position; Nothing becomes an empty string.
-            Comanda_SQL.Parameters.AddWithValue("@CODI_TIT", If(CODI1, ""))
+            Comanda_SQL.Parameters.AddWithValue("@CODI_REL", If(CODI1, ""))
             Comanda_SQL.ExecuteNonQuery()
             Return True
         Catch ex As Exception

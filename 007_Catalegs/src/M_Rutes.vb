@@ -11,7 +11,7 @@ Module M_Rutes
         Try
             'S'ha d'esborrar la ruta
             '1) munta la SQL 
-            Dim CMD As System.Data.OleDb.OleDbCommand
+            Dim CMD As OleDb.OleDbCommand
             CMD = BD.CreateCommand
 
             Dim SQL As String
@@ -138,11 +138,11 @@ Module M_Rutes
                                   Replace(REAd_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
                                   Replace(REAd_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
                                   Replace(REAd_R1.Item("C_CUPS_PO").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_PO").ToString, "'", "''") & "'," & _
-                                  M_Comuns.DataSQL(read_r20.Item("DATA_LECTURA_LL")) & "," & CDbl(read_r20.Item("LECT_ACTIVA_P1_LL")) & "," & CDbl(read_r20.Item("LECT_ACTIVA_P2_LL")) & "," & _
-                                    CDbl(read_r20.Item("LECT_ACTIVA_P3_LL")) & "," & CDbl(read_r20.Item("LECT_ACTIVA_P4_LL")) & "," & CDbl(read_r20.Item("LECT_ACTIVA_P5_LL")) & "," & _
-                                    CDbl(read_r20.Item("LECT_ACTIVA_P6_LL")) & "," & CDbl(read_r20.Item("LECT_REACTIVA_P1_LL")) & "," & CDbl(read_r20.Item("LECT_REACTIVA_P2_LL")) & "," & _
-                                    CDbl(read_r20.Item("LECT_REACTIVA_P3_LL")) & "," & CDbl(read_r20.Item("LECT_REACTIVA_P4_LL")) & "," & _
-                                    CDbl(read_r20.Item("LECT_REACTIVA_P5_LL")) & "," & CDbl(read_r20.Item("LECT_REACTIVA_P6_LL")) & ",'" & _
+                                  M_Comuns.DataSQL(read_r20.Item("DATA_LECTURA_LL")) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P1_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P2_LL"))) & "," & _
+                                    Str(CDbl(read_r20.Item("LECT_ACTIVA_P3_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P4_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P5_LL"))) & "," & _
+                                    Str(CDbl(read_r20.Item("LECT_ACTIVA_P6_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P1_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P2_LL"))) & "," & _
+                                    Str(CDbl(read_r20.Item("LECT_REACTIVA_P3_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P4_LL"))) & "," & _
+                                    Str(CDbl(read_r20.Item("LECT_REACTIVA_P5_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P6_LL"))) & ",'" & _
                                     Replace(read_r20.Item("OBSR_LL").ToString, "'", "''") & "','L')"
                 cmd_i2 = DL.CreateCommand
                 cmd_i2.CommandText = sqli2
@@ -232,11 +232,11 @@ Module M_Rutes
                                   Replace(REAd_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
                                   Replace(REAd_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
                                   Replace(REAd_R1.Item("C_COMPTAEL_COMP").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_COMP").ToString, "'", "''") & "'," & _
-                                  M_Comuns.DataSQL(read_r20.Item("DATA_LECTURA_LEL")) & "," & CDbl(read_r20.Item("LECT_ACTIVA_P1_LEL")) & "," & CDbl(read_r20.Item("LECT_ACTIVA_P2_LEL")) & "," & _
-                                    CDbl(read_r20.Item("LECT_ACTIVA_P3_LEL")) & "," & CDbl(read_r20.Item("LECT_ACTIVA_P4_LEL")) & "," & CDbl(read_r20.Item("LECT_ACTIVA_P5_LEL")) & "," & _
-                                    CDbl(read_r20.Item("LECT_ACTIVA_P6_LEL")) & "," & CDbl(read_r20.Item("LECT_REACTIVA_P1_LEL")) & "," & CDbl(read_r20.Item("LECT_REACTIVA_P2_LEL")) & "," & _
-                                    CDbl(read_r20.Item("LECT_REACTIVA_P3_LEL")) & "," & CDbl(read_r20.Item("LECT_REACTIVA_P4_LEL")) & "," & _
-                                    CDbl(read_r20.Item("LECT_REACTIVA_P5_LEL")) & "," & CDbl(read_r20.Item("LECT_REACTIVA_P6_LEL")) & ",'" & _
+                                  M_Comuns.DataSQL(read_r20.Item("DATA_LECTURA_LEL")) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P1_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P2_LEL"))) & "," & _
+                                    Str(CDbl(read_r20.Item("LECT_ACTIVA_P3_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P4_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P5_LEL"))) & "," & _
+                                    Str(CDbl(read_r20.Item("LECT_ACTIVA_P6_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P1_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P2_LEL"))) & "," & _
+                                    Str(CDbl(read_r20.Item("LECT_REACTIVA_P3_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P4_LEL"))) & "," & _
+                                    Str(CDbl(read_r20.Item("LECT_REACTIVA_P5_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P6_LEL"))) & ",'" & _
                                     Replace(read_r20.Item("OBSR_LEL").ToString, "'", "''") & "','L')"
                 cmd_i2 = DL.CreateCommand
                 cmd_i2.CommandText = sqli2
@@ -345,7 +345,8 @@ Module M_Rutes
             nomdocautomatic = Format(Today(), "yyyyMMdd") & "_" & RUTA & ".xlsx"
             ' Saved before any data is written, so a later failure leaves an empty workbook on
             ' disk.
-            exBk.SaveAs("c:\welnoria_galrivio\temp\" & nomdocautomatic)
+            ' The program's temp folder on this machine (made when missing).
+            exBk.SaveAs(M_Comuns.AssignarDirTemp() & nomdocautomatic)
 
             CMD = DL.CreateCommand
             Dim sql_s_tp As String
