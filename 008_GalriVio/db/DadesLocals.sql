@@ -103,6 +103,19 @@ INSERT INTO TEXTS (F_OBJECT, F_CONTROL, F_TEXT, F_LANGUAGE) VALUES
 ('F_LECTURASUBCONSUM', 'MSG.3', 'Pendiente', 1),
 ('F_LECTURASUBCONSUM', 'MSG.3', 'Pending', 2);
 
+-- Messages of the invoice line form (Consums.F_Consum): MSG.1 the lost-update message, MSG.2-3 the
+-- descriptions of the states S and P (M_Factures.GenerarLlistaValidat).
+INSERT INTO TEXTS (F_OBJECT, F_CONTROL, F_TEXT, F_LANGUAGE) VALUES
+('F_CONSUM', 'MSG.1', 'Un altre usuari ha canviat aquesta línia: no s''ha desat (camps en vermell). Carregueu-la per veure-la.', 0),
+('F_CONSUM', 'MSG.1', 'Otro usuario ha cambiado esta línea: no se ha guardado (campos en rojo). Cárguela para verla.', 1),
+('F_CONSUM', 'MSG.1', 'Another user has changed this line: not saved (fields in red). Load it to see it.', 2),
+('F_CONSUM', 'MSG.2', 'Validada', 0),
+('F_CONSUM', 'MSG.2', 'Validada', 1),
+('F_CONSUM', 'MSG.2', 'Validated', 2),
+('F_CONSUM', 'MSG.3', 'Pendent', 0),
+('F_CONSUM', 'MSG.3', 'Pendiente', 1),
+('F_CONSUM', 'MSG.3', 'Pending', 2);
+
 -- Texts of the main window's menu (F_PRINCIPAL) and its docked menu (F_DOCK_MESTRES), of the login (F_SUBINICI)
 -- and of the help window (F_HELP), in the three languages.
 INSERT INTO TEXTS (F_OBJECT, F_CONTROL, F_TEXT, F_LANGUAGE) VALUES
