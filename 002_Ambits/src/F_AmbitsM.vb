@@ -199,14 +199,15 @@ Public Class F_AmbitsM
     End Sub
 
     Private Sub BS_CurrentChanged(sender As Object, e As EventArgs) Handles BS.CurrentChanged
+        Dim Deixada As DataRow = CurrentRow
         Try
-            ' Saves the row being left before CurrentRow moves on.
-            Console.WriteLine("CC " & BS.Position & " " & (CurrentRow IsNot Nothing))
-            Call Guardar(CurrentRow)
             CurrentRow = CType(BS.Current, DataRowView).Row
         Catch ex As Exception
             CurrentRow = Nothing
         End Try
+        ' The row being left is saved once the grid has finished moving to the new one: saving it
+        ' while the grid is still moving makes Mono's DataGridView lose the cell it is entering.
+        If Deixada IsNot Nothing AndAlso IsHandleCreated Then BeginInvoke(New Action(Of DataRow)(AddressOf Guardar), Deixada)
     End Sub
 
     Private Sub B_Refrescar_Click(sender As Object, e As EventArgs) Handles B_Refrescar.Click
@@ -269,7 +270,6 @@ Public Class F_AmbitsM
             ' save or discard it.
             Registre.RowError = M_Forms.MSG(4)
         Catch ex As Exception
-            Console.WriteLine("GUARDAR: " & ex.ToString)
         End Try
     End Sub
 

@@ -109,6 +109,7 @@ Public Class F_ComptadorsSel
         Cursor.Current = Cursors.WaitCursor
 
         M_Forms.Carregar_Form(Me, TT)
+        ControlToolTip = TT
 
         'CREAM ELS ENCADENAMENTS
         Form_Bindings()

@@ -103,6 +103,9 @@ Public Class F_Inst
     ''' </summary>
     Private Sub F_Inst_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Me.Cursor = Cursors.WaitCursor
+        ' Reading Handle makes the grids' windows now, before their columns are set up: Mono makes a
+        ' grid's columns anew when its window is made, i.e. when its tab page is first shown.
+        Dim Finestres() As IntPtr = {G_PXI.Handle, G_CXI.Handle}
         G_PXI_Init()
         CarregarComboFiltreGrid(CMB_Filtre)
         G_CXI_Init()

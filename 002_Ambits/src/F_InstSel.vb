@@ -71,6 +71,7 @@ Public Class F_InstSel
         ' The wait cursor covers the two database loads in Form_Bindings.
         Cursor.Current = Cursors.WaitCursor
         Carregar_Form(Me, TT)
+        ControlToolTip = TT
         Form_Bindings()
         Cursor.Current = Cursors.Default
     End Sub

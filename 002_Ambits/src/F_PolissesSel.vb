@@ -77,6 +77,7 @@ Public Class F_PolissesSel
     Private Sub F_PolissesSel_Load(sender As Object, e As EventArgs) Handles Me.Load
         Cursor.Current = Cursors.WaitCursor
         Call M_Forms.Carregar_Form(Me, TT)
+        ControlToolTip = TT
         Form_Bindings()
         Cursor.Current = Cursors.Default
     End Sub
