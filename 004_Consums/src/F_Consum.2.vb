@@ -11,13 +11,12 @@ Partial Public Class F_Consum
     End Sub
     Private Sub F_Consum_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            ' Assumes DT holds the line's row; an empty table throws here, and only concurrency
-            ' errors are caught below.
-            Guardar(DT.Rows(0))
+            ' A line deleted before the form loaded leaves DT empty: nothing to save.
+            If DT.Rows.Count > 0 Then Guardar(DT.Rows(0))
             Finalitzar()
             ' The caller is refreshed only after the save succeeds, or after an earlier close was
             ' cancelled by a conflict.
-            If CalRefrescar Then
+            If CalRefrescar And MyCaller IsNot Nothing Then
                 ' MyCaller must implement IForms whenever CalRefrescar is set, or this cast fails.
                 CType(MyCaller, MelviTor.M_Interfaces.IForms).Refrescar()
             End If
@@ -33,6 +32,11 @@ Partial Public Class F_Consum
         Me.Cursor = Cursors.WaitCursor
         MelviTor.M_Forms.Carregar_Form(Me, TT)
         Form_Bindings()
+        ' An empty number box is no value (Mono's Binding cannot parse "" as a number and keeps the
+        ' focus in the box).
+        For Each Caixa As MelviTor.NumericTextBox In T_CONSUM.TabPages.Cast(Of TabPage).SelectMany(Function(TP) TP.Controls.OfType(Of MelviTor.NumericTextBox)())
+            AddHandler Caixa.DataBindings(0).Parse, Sub(s, ev) If ev.Value.Equals("") Then ev.Value = DBNull.Value
+        Next
         ControlToolTip = TT
         Me.Cursor = Cursors.Default
     End Sub

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports MelviTor
 Imports Consums.M_Factures
 Imports Ambits
@@ -249,10 +249,10 @@ Partial Public Class F_Consum
         DT_CONSUM_FINS_FL.CustomFormat = "dd/MM/yyyy"
 
         'checkbox
-        CHK_INHABIL_FL.DataBindings.Add(New Binding("CheckState", BS, "INHABIL_FL", True))
-        ' Bound to CheckState, like the box above, so the column value is converted to Unchecked,
-        ' Checked or Indeterminate rather than to a plain Boolean.
-        CHK_EN_ALERTA_FL.DataBindings.Add(New Binding("CheckState", BS, "EN_ALERTA_FL", True))
+        ' Bound to Checked: Mono's Binding converts no Boolean to CheckState, and both Yes/No
+        ' columns are never Null.
+        CHK_INHABIL_FL.DataBindings.Add(New Binding("Checked", BS, "INHABIL_FL", True))
+        CHK_EN_ALERTA_FL.DataBindings.Add(New Binding("Checked", BS, "EN_ALERTA_FL", True))
 
 
         'Estat

@@ -24,9 +24,8 @@ Partial Public Class F_Consum
 
     Select Case vPermisos
       Case "R", "X"   'NOMÉS DE LECTURA o NO VEURE EL BOTÓ D'ACTUALITZAR
-        ' Me.Controls holds only direct children of the form. Controls nested in containers, such
-        ' as the tab pages of T_CONSUM, are not visited by this loop.
-        For Each CtrlPermisos In Me.Controls
+        ' The direct children of the form and those of the tab pages of T_CONSUM.
+        For Each CtrlPermisos In Me.Controls.Cast(Of Control).Concat(T_CONSUM.TabPages.Cast(Of TabPage).SelectMany(Function(TP) TP.Controls.Cast(Of Control)))
           Select Case CtrlPermisos.Name.ToUpper
             ' The empty cases leave the refresh and exit buttons usable in every permission state.
             Case "B_REFRESCAR"
@@ -47,13 +46,13 @@ Partial Public Class F_Consum
           End Select
         Next
       Case "W"
-        For Each CtrlPermisos In Me.Controls
+        For Each CtrlPermisos In Me.Controls.Cast(Of Control).Concat(T_CONSUM.TabPages.Cast(Of TabPage).SelectMany(Function(TP) TP.Controls.Cast(Of Control)))
           Select Case CtrlPermisos.Name.ToUpper
             Case "B_REFRESCAR"
             Case "B_SORTIR"
             Case Else
-              ' Write access enables every top-level control except the two buttons, which keep
-              ' their current state.
+              ' Write access enables every control except the two buttons, which keep their
+              ' current state.
               CtrlPermisos.Enabled = True
           End Select
         Next
@@ -69,8 +68,8 @@ Partial Public Class F_Consum
   End Sub
 
   Sub Finalitzar() Implements IForms.Finalitzar
-    ' The calling form is enabled again only if it is still open.
-    If M_Forms.FormulariObert(MyCaller.Name) Then
+    ' The calling form, if any, is enabled again only if it is still open.
+    If MyCaller IsNot Nothing AndAlso M_Forms.FormulariObert(MyCaller.Name) Then
       MyCaller.Enabled = True
     End If
     ' Set to Nothing so a repeated call skips disposing them again.
@@ -97,9 +96,9 @@ Partial Public Class F_Consum
         ' Update worked on the copy returned by GetChanges, so DT still marks the row as modified.
         ' Without AcceptChanges the next save would send the same changes again.
         DT.AcceptChanges()
-        ' MyCaller must implement IForms. Otherwise DirectCast throws, and the error is shown by
-        ' the general Catch below.
-        DirectCast(MyCaller, IForms).Refrescar()
+        ' MyCaller, if any, must implement IForms. Otherwise DirectCast throws, and the error is
+        ' shown by the general Catch below.
+        If MyCaller IsNot Nothing Then DirectCast(MyCaller, IForms).Refrescar()
       End If
 
     Catch ex As DBConcurrencyException
@@ -299,6 +298,26 @@ Partial Public Class F_Consum
                 TXTN_LECT_DESDE_REACTIVA_P6_FL.BackColor = Color.Red
               Case "LECT_HASTA_REACTIVA_P6_FL"
                 TXTN_LECT_HASTA_REACTIVA_P6_FL.BackColor = Color.Red
+              Case "POT_CONTRACTADA4_FL"
+                TXTN_POT_CONTRACTADA4_FL.BackColor = Color.Red
+              Case "POT_CONTRACTADA5_FL"
+                TXTN_POT_CONTRACTADA5_FL.BackColor = Color.Red
+              Case "POT_CONTRACTADA6_FL"
+                TXTN_POT_CONTRACTADA6_FL.BackColor = Color.Red
+              Case "POT_FACTURADA4_FL"
+                TXTN_POT_FACTURADA4_FL.BackColor = Color.Red
+              Case "POT_FACTURADA5_FL"
+                TXTN_POT_FACTURADA5_FL.BackColor = Color.Red
+              Case "POT_FACTURADA6_FL"
+                TXTN_POT_FACTURADA6_FL.BackColor = Color.Red
+              Case "REACTIVA_FACTURAR4_FL"
+                TXTN_REACTIVA_FACTURAR4_FL.BackColor = Color.Red
+              Case "REACTIVA_FACTURAR5_FL"
+                TXTN_REACTIVA_FACTURAR5_FL.BackColor = Color.Red
+              Case "REACTIVA_FACTURAR6_FL"
+                TXTN_REACTIVA_FACTURAR6_FL.BackColor = Color.Red
+              Case "COST_EXCES_POTENCIA_FL"
+                TXTN_COST_EXCES_POTENCIA_FL.BackColor = Color.Red
 
             End Select
           End If
