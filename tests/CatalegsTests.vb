@@ -179,6 +179,27 @@ Public Class CatalegsTests
         F.Close()
     End Sub
 
+    ' Fila nova escrita a la fila en blanc de la graella, cel·la a cel·la com l'usuari: es desa en passar a una altra fila.
+    <Fact>
+    Public Sub GrupsM_AfegeixPerLaFilaEnBlanc()
+        Dades("INSERT INTO GRUPS_PO VALUES ('A', 'Alfa')")
+        Dim F As F_GrupsM = Obrir(New F_GrupsM)
+        Dim G As DataGridView = Ctl(Of DataGridView)(F, "G1")
+        G.CurrentCell = G.Rows(G.Rows.Count - 1).Cells(0)
+        For Each Escrit As String In {"C", "Gamma"}
+            G.BeginEdit(True)
+            G.EditingControl.Text = Escrit
+            G.EndEdit()
+            If Escrit = "C" Then G.CurrentCell = G.Rows(G.CurrentCell.RowIndex).Cells(1)
+        Next
+        G.CurrentCell = G.Rows(0).Cells(0)
+        Application.DoEvents()
+        Assert.Equal("C|Gamma", Llegir("SELECT CODI_GR & '|' & DESCRIPCIO_GR FROM GRUPS_PO WHERE CODI_GR <> 'A'"))
+        Assert.Equal({"A", "C"}, Files(F))
+        Assert.Equal(3, G.Rows.Count)
+        Assert.True(G.Rows(2).IsNewRow)
+    End Sub
+
     ' Esborrar demana confirmació: amb No no s'esborra res.
     <Fact>
     Public Sub GrupsM_EsborrarSenseConfirmarNoEsborra()
