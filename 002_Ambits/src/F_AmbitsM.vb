@@ -11,7 +11,6 @@ Public Class F_AmbitsM
     Implements M_Interfaces.IForms_TT
     Private DA As New OleDbDataAdapter
     Private DT As New DataTable
-    Private DT_Dif As New DataTable
     Private WithEvents BS As New BindingSource
     Private FF As New GridViewExtensions.GridFilterFactories.DefaultGridFilterFactory
     Public MyCaller As Form = Nothing
@@ -199,15 +198,13 @@ Public Class F_AmbitsM
     End Sub
 
     Private Sub BS_CurrentChanged(sender As Object, e As EventArgs) Handles BS.CurrentChanged
-        Dim Deixada As DataRow = CurrentRow
         Try
+            ' Saves the row being left before CurrentRow moves on.
+            Call Guardar(CurrentRow)
             CurrentRow = CType(BS.Current, DataRowView).Row
         Catch ex As Exception
             CurrentRow = Nothing
         End Try
-        ' The row being left is saved once the grid has finished moving to the new one: saving it
-        ' while the grid is still moving makes Mono's DataGridView lose the cell it is entering.
-        If Deixada IsNot Nothing AndAlso IsHandleCreated Then BeginInvoke(New Action(Of DataRow)(AddressOf Guardar), Deixada)
     End Sub
 
     Private Sub B_Refrescar_Click(sender As Object, e As EventArgs) Handles B_Refrescar.Click
@@ -250,20 +247,15 @@ Public Class F_AmbitsM
         If BS IsNot Nothing Then BS.Dispose() : BS = Nothing
         If DT IsNot Nothing Then DT.Dispose() : DT = Nothing
         If DA IsNot Nothing Then DA.Dispose() : DA = Nothing
-        If DT_Dif IsNot Nothing Then DT_Dif.Dispose() : DT_Dif = Nothing
         Me.Dispose()
     End Sub
 
     Public Sub Guardar(ByVal Registre As DataRow) Implements M_Interfaces.IForms.Guardar
         Try
-            If Registre IsNot Nothing Then
-                Dim Reg() As DataRow = {Registre}
-                DT_Dif = DT.GetChanges(DataRowState.Added Or DataRowState.Modified)
-                If DT_Dif IsNot Nothing Then
-                    DA.Update(Reg)
-                    DT.AcceptChanges()
-                    Call Registre.ClearErrors()
-                End If
+            ' Only this row is written, and only when it was added or changed.
+            If Registre IsNot Nothing AndAlso (Registre.RowState = DataRowState.Added Or Registre.RowState = DataRowState.Modified) Then
+                DA.Update(New DataRow() {Registre})
+                Call Registre.ClearErrors()
             End If
         Catch ex1 As DBConcurrencyException
             ' The row keeps its pending values and an error mark; the row header then offers to

@@ -109,9 +109,18 @@ Public Class F_Polissa
             .RowHeadersBorderStyle = DataGridViewHeaderBorderStyle.Raised
             .SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
             .MultiSelect = False
-            .Columns(0).HeaderText = "Instal·lació"
-            .Columns(1).HeaderText = "Nom"
-            .Columns(2).Visible = False
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Captions and the hidden key column, set each time the grid binds: Mono binds a grid again,
+    ''' with new columns, when its tab page is first shown.
+    ''' </summary>
+    Private Sub G_IXP_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles G_IXP.DataBindingComplete
+        With G_IXP
+            .Columns("CODI_INST_PI").HeaderText = "Instal·lació"
+            .Columns("NOM_INST").HeaderText = "Nom"
+            .Columns("C_CUPS_PI").Visible = False
             .AutoResizeColumns(DataGridViewAutoSizeColumnsMode.DisplayedCells)
         End With
     End Sub
