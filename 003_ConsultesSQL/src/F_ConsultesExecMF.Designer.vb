@@ -26,6 +26,9 @@ Partial Class F_ConsultesExecMF
         Me.L_CONSULTA = New System.Windows.Forms.Label()
         Me.CMB_CONSULTA = New MelviTor.M_Class.MyCombo()
         Me.B_Executar = New System.Windows.Forms.Button()
+        Me.L_AGRUPACIO = New System.Windows.Forms.Label()
+        Me.CMB_AGRUPACIO = New MelviTor.M_Class.MyCombo()
+        Me.B_ExecutarAgrup = New System.Windows.Forms.Button()
         Me.B_SQL = New System.Windows.Forms.Button()
         Me.B_Sortir = New System.Windows.Forms.Button()
         CType(Me.G1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -82,6 +85,39 @@ Partial Class F_ConsultesExecMF
         Me.B_Executar.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.B_Executar.UseVisualStyleBackColor = True
         '
+        'L_AGRUPACIO
+        '
+        Me.L_AGRUPACIO.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_AGRUPACIO.Location = New System.Drawing.Point(12, 61)
+        Me.L_AGRUPACIO.Name = "L_AGRUPACIO"
+        Me.L_AGRUPACIO.Size = New System.Drawing.Size(80, 18)
+        Me.L_AGRUPACIO.TabIndex = 6
+        Me.L_AGRUPACIO.Text = "Agrupació:"
+        Me.L_AGRUPACIO.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'CMB_AGRUPACIO
+        '
+        Me.CMB_AGRUPACIO.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CMB_AGRUPACIO.FormattingEnabled = True
+        Me.CMB_AGRUPACIO.Location = New System.Drawing.Point(98, 58)
+        Me.CMB_AGRUPACIO.Name = "CMB_AGRUPACIO"
+        Me.CMB_AGRUPACIO.Size = New System.Drawing.Size(460, 21)
+        Me.CMB_AGRUPACIO.TabIndex = 7
+        '
+        'B_ExecutarAgrup
+        '
+        Me.B_ExecutarAgrup.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.B_ExecutarAgrup.AutoEllipsis = True
+        Me.B_ExecutarAgrup.Image = CType(resources.GetObject("B_ExecutarAgrup.Image"), System.Drawing.Image)
+        Me.B_ExecutarAgrup.ImageAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.B_ExecutarAgrup.Location = New System.Drawing.Point(572, 12)
+        Me.B_ExecutarAgrup.Name = "B_ExecutarAgrup"
+        Me.B_ExecutarAgrup.Size = New System.Drawing.Size(60, 60)
+        Me.B_ExecutarAgrup.TabIndex = 8
+        Me.B_ExecutarAgrup.Text = "Agrupació"
+        Me.B_ExecutarAgrup.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.B_ExecutarAgrup.UseVisualStyleBackColor = True
+        '
         'B_SQL
         '
         Me.B_SQL.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -120,6 +156,9 @@ Partial Class F_ConsultesExecMF
         Me.Controls.Add(Me.B_Sortir)
         Me.Controls.Add(Me.B_SQL)
         Me.Controls.Add(Me.B_Executar)
+        Me.Controls.Add(Me.B_ExecutarAgrup)
+        Me.Controls.Add(Me.CMB_AGRUPACIO)
+        Me.Controls.Add(Me.L_AGRUPACIO)
         Me.Controls.Add(Me.CMB_CONSULTA)
         Me.Controls.Add(Me.L_CONSULTA)
         Me.Controls.Add(Me.G1)
@@ -135,6 +174,9 @@ Partial Class F_ConsultesExecMF
     Friend WithEvents L_CONSULTA As System.Windows.Forms.Label
     Friend WithEvents CMB_CONSULTA As MelviTor.M_Class.MyCombo
     Friend WithEvents B_Executar As System.Windows.Forms.Button
+    Friend WithEvents L_AGRUPACIO As System.Windows.Forms.Label
+    Friend WithEvents CMB_AGRUPACIO As MelviTor.M_Class.MyCombo
+    Friend WithEvents B_ExecutarAgrup As System.Windows.Forms.Button
     Friend WithEvents B_SQL As System.Windows.Forms.Button
     Friend WithEvents B_Sortir As System.Windows.Forms.Button
 End Class

@@ -8,6 +8,7 @@ Imports OleDb
 ''' <summary>
 ''' Runs a stored query (CONSULTES_SQL): opens its connection, asks its criteria in F_Cri_Dinamic
 ''' when it has a criteria form, puts them in place of the markers of its text and shows the rows.
+''' A grouping (AGRUPACAP) runs the same way: its criteria asked once, then each of its queries.
 ''' </summary>
 Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
 
@@ -25,6 +26,9 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
 
     Private DA_SQL As New OleDbDataAdapter
     Private DT_SQL As New DataTable
+    Private DT_AGRUP As New DataTable
+    ' The queries of the grouping being run, in order; Nothing when one query runs.
+    Private Consultes_Agrup As DataTable
     Private DT As DataTable
     Private Rutina As String
 
@@ -67,6 +71,12 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
         CMB_CONSULTA.DisplayMember = "DESC_SQL"
         CMB_CONSULTA.ValueMember = "CODI_SQL"
         CMB_CONSULTA.DataSource = DT_SQL
+
+        DA_SQL.SelectCommand.CommandText = "SELECT * FROM AGRUPACAP ORDER BY DESC_ACAP"
+        DA_SQL.Fill(DT_AGRUP)
+        CMB_AGRUPACIO.DisplayMember = "DESC_ACAP"
+        CMB_AGRUPACIO.ValueMember = "CODI_ACAP"
+        CMB_AGRUPACIO.DataSource = DT_AGRUP
     End Sub
 
 #End Region
@@ -83,17 +93,11 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
     ''' </summary>
     Private Sub B_Executar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Executar.Click
         Dim Registre As DataRow
-        Dim Forma As F_Cri_Dinamic
 
         Try
             If CMB_CONSULTA.SelectedIndex < 0 Then Exit Sub
             Registre = CType(CMB_CONSULTA.SelectedItem, DataRowView).Row
-
-            SQL_CRITERIS = ""
-            SQL_CRITERIS_X = ""
-            SQL_CRITERIS_V = ""
-            SQL_HAVING = ""
-            SQL_INSTR_HAVING = ""
+            Consultes_Agrup = Nothing
 
             SQL_Consulta = NN(Registre("TEXT_SQL"), "")
             Sufixes_X = NN(Registre("SUFIXES_X_SQL"), "")
@@ -102,24 +106,80 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
             Sufixes_Instr_Having = NN(Registre("SUFIXES_INSTR_HAVING_SQL"), "")
 
             ExecutarConnexio(NN(Registre("CONNEXIO_SQL"), ""))
-
-            If Len(NN(Registre("CRITERIS_SQL"), "")) > 0 Then
-                Forma = New F_Cri_Dinamic
-                Forma.MyCaller = Me
-                Forma.ExecutionForm = Me
-                Forma.Form_Criteris = Registre("CRITERIS_SQL")
-                Forma.Nom_Consulta_Agrup = NN(Registre("DESC_SQL"), "")
-                Forma.AZ_5333883349634344 = AZ_5333883349634344
-                Me.Enabled = False
-                Mostrar(Forma)
-            Else
-                Refrescar()
-            End If
+            Demanar_Criteris(NN(Registre("CRITERIS_SQL"), ""), NN(Registre("DESC_SQL"), ""))
         Catch ex As Exception
             ' A connection that failed to open is opened anew on the next run.
             Connexio_Actual = ""
             MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs the chosen grouping: its queries in line order, with the suffix lists of them all and
+    ''' the criteria of the grouping's form. The first query decides whether the criteria begin
+    ''' with WHERE or AND, and its connection gives the lists of COMBO lines.
+    ''' </summary>
+    Private Sub B_ExecutarAgrup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ExecutarAgrup.Click
+        Dim Registre As DataRow
+        Dim DA As OleDbDataAdapter
+
+        Try
+            If CMB_AGRUPACIO.SelectedIndex < 0 Then Exit Sub
+            Registre = CType(CMB_AGRUPACIO.SelectedItem, DataRowView).Row
+
+            Consultes_Agrup = New DataTable
+            DA = New OleDbDataAdapter
+            DA.SelectCommand = BD.CreateCommand
+            DA.SelectCommand.CommandText = "SELECT CONSULTES_SQL.* FROM AGRUPALIN INNER JOIN CONSULTES_SQL ON AGRUPALIN.CODI_SQL_ALIN = CONSULTES_SQL.CODI_SQL WHERE AGRUPALIN.CODI_ALIN = ? ORDER BY AGRUPALIN.LIN_ALIN"
+            DA.SelectCommand.Parameters.AddWithValue("@CODI_ALIN", Registre("CODI_ACAP"))
+            DA.Fill(Consultes_Agrup)
+            DA.Dispose()
+            If Consultes_Agrup.Rows.Count = 0 Then Exit Sub
+
+            SQL_Consulta = NN(Consultes_Agrup.Rows(0)("TEXT_SQL"), "")
+            Sufixes_X = Sufixes(Consultes_Agrup, "SUFIXES_X_SQL")
+            Sufixes_V = Sufixes(Consultes_Agrup, "SUFIXES_V_SQL")
+            Sufixes_Having = Sufixes(Consultes_Agrup, "SUFIXES_HAVING_SQL")
+            Sufixes_Instr_Having = Sufixes(Consultes_Agrup, "SUFIXES_INSTR_HAVING_SQL")
+
+            ExecutarConnexio(NN(Consultes_Agrup.Rows(0)("CONNEXIO_SQL"), ""))
+            Demanar_Criteris(NN(Registre("CRITERIS_ACAP"), ""), NN(Registre("DESC_ACAP"), ""))
+        Catch ex As Exception
+            Connexio_Actual = ""
+            MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ' The non-empty lists of Camp of the queries, joined with commas.
+    Private Shared Function Sufixes(ByVal Consultes As DataTable, ByVal Camp As String) As String
+        Return String.Join(",", Consultes.Rows.Cast(Of DataRow).Select(Function(R) CStr(NN(R(Camp), ""))).Where(Function(S) Len(Trim(S)) > 0))
+    End Function
+
+    ''' <summary>
+    ''' With a criteria form, hands over to F_Cri_Dinamic, which calls Refrescar on OK; otherwise
+    ''' runs at once.
+    ''' </summary>
+    Private Sub Demanar_Criteris(ByVal Criteris As String, ByVal Nom As String)
+        Dim Forma As F_Cri_Dinamic
+
+        SQL_CRITERIS = ""
+        SQL_CRITERIS_X = ""
+        SQL_CRITERIS_V = ""
+        SQL_HAVING = ""
+        SQL_INSTR_HAVING = ""
+
+        If Len(Criteris) > 0 Then
+            Forma = New F_Cri_Dinamic
+            Forma.MyCaller = Me
+            Forma.ExecutionForm = Me
+            Forma.Form_Criteris = Criteris
+            Forma.Nom_Consulta_Agrup = Nom
+            Forma.AZ_5333883349634344 = AZ_5333883349634344
+            Me.Enabled = False
+            Mostrar(Forma)
+        Else
+            Refrescar()
+        End If
     End Sub
 
     Private Sub B_SQL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_SQL.Click
@@ -131,10 +191,10 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
     End Sub
 
     Private Sub Mostrar(ByVal Forma As WeifenLuo.WinFormsUI.Docking.DockContent)
-        ' Show(DockPanel) makes it a child of the panel's form itself; setting MdiParent again throws
+        ' Floating over the main window: a document disposed as it closes, its caller disabled, fails
         ' under Mono.
         If Me.DockPanel IsNot Nothing Then
-            Forma.Show(Me.DockPanel)
+            Forma.Show(Me.DockPanel, New Rectangle(Me.PointToScreen(Point.Empty), Forma.Size))
         Else
             Forma.Show()
         End If
@@ -153,9 +213,11 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
         Select Case Permis
             Case "X"
                 B_Executar.Enabled = False
+                B_ExecutarAgrup.Enabled = False
                 B_SQL.Enabled = False
             Case "R", "W"
                 B_Executar.Enabled = True
+                B_ExecutarAgrup.Enabled = True
                 B_SQL.Enabled = True
         End Select
     End Sub
@@ -170,6 +232,10 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
         If DT_SQL IsNot Nothing Then
             DT_SQL.Dispose()
             DT_SQL = Nothing
+        End If
+        If DT_AGRUP IsNot Nothing Then
+            DT_AGRUP.Dispose()
+            DT_AGRUP = Nothing
         End If
         If DA_SQL IsNot Nothing Then
             DA_SQL.Dispose()
@@ -187,31 +253,27 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
     ''' CON_O for an ODBC connection.
     ''' </summary>
     Public Sub Refrescar() Implements IForms.Refrescar
-        Dim DA As OleDbDataAdapter
-        Dim DA_O As Odbc.OdbcDataAdapter
+        Dim Textos As String = ""
 
         Try
             Cursor = Cursors.WaitCursor
-            SQL_Consulta = Replace(SQL_Consulta, "[CRITERIS]", SQL_CRITERIS)
-            SQL_Consulta = Replace(SQL_Consulta, "[CRITERIS_X]", SQL_CRITERIS_X)
-            SQL_Consulta = Replace(SQL_Consulta, "[CRITERIS_V]", SQL_CRITERIS_V)
-            SQL_Consulta = Replace(SQL_Consulta, "[HAVING]", SQL_HAVING)
-            SQL_Consulta = Replace(SQL_Consulta, "[INSTR_HAVING]", SQL_INSTR_HAVING)
-
             G1.DataSource = Nothing
             If DT IsNot Nothing Then DT.Dispose()
             DT = New DataTable
 
-            If CON IsNot Nothing Then
-                DA = New OleDbDataAdapter
-                DA.SelectCommand = CON.CreateCommand
-                DA.SelectCommand.CommandText = SQL_Consulta
-                DA.Fill(DT)
-                DA.Dispose()
+            If Consultes_Agrup Is Nothing Then
+                SQL_Consulta = Marcadors(SQL_Consulta)
+                ' A criteria form tried from F_CriterisMF comes with no text: nothing to run.
+                If Len(Trim(SQL_Consulta)) > 0 Then Omplir(SQL_Consulta)
             Else
-                DA_O = New Odbc.OdbcDataAdapter(SQL_Consulta, CON_O)
-                DA_O.Fill(DT)
-                DA_O.Dispose()
+                ' Each query of the grouping on its own connection, its rows added to the grid.
+                For Each Registre As DataRow In Consultes_Agrup.Rows
+                    ExecutarConnexio(NN(Registre("CONNEXIO_SQL"), ""))
+                    SQL_Consulta = Marcadors(NN(Registre("TEXT_SQL"), ""))
+                    Omplir(SQL_Consulta)
+                    Textos = Textos & SQL_Consulta & vbCrLf & vbCrLf
+                Next
+                SQL_Consulta = Textos
             End If
 
             G1.DataSource = DT
@@ -221,6 +283,33 @@ Public Class F_ConsultesExecMF : Implements IForms, IForms_TT
         Finally
             Cursor = Cursors.Default
         End Try
+    End Sub
+
+    Private Function Marcadors(ByVal SQL As String) As String
+        SQL = Replace(SQL, "[CRITERIS]", SQL_CRITERIS)
+        SQL = Replace(SQL, "[CRITERIS_X]", SQL_CRITERIS_X)
+        SQL = Replace(SQL, "[CRITERIS_V]", SQL_CRITERIS_V)
+        SQL = Replace(SQL, "[HAVING]", SQL_HAVING)
+        SQL = Replace(SQL, "[INSTR_HAVING]", SQL_INSTR_HAVING)
+        Return SQL
+    End Function
+
+    ' Runs SQL on CON, or on CON_O for an ODBC connection, adding its rows to DT.
+    Private Sub Omplir(ByVal SQL As String)
+        Dim DA As OleDbDataAdapter
+        Dim DA_O As Odbc.OdbcDataAdapter
+
+        If CON IsNot Nothing Then
+            DA = New OleDbDataAdapter
+            DA.SelectCommand = CON.CreateCommand
+            DA.SelectCommand.CommandText = SQL
+            DA.Fill(DT)
+            DA.Dispose()
+        Else
+            DA_O = New Odbc.OdbcDataAdapter(SQL, CON_O)
+            DA_O.Fill(DT)
+            DA_O.Dispose()
+        End If
     End Sub
 
 #End Region

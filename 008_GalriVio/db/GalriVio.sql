@@ -470,9 +470,20 @@ CREATE TABLE FORM_CRITERIS_LIN (
     PRIMARY KEY (CODI_FQL, LIN_FQL)
 );
 
+-- A grouping runs its queries (AGRUPALIN, in LIN_ALIN order) with the criteria of the form
+-- CRITERIS_ACAP asked once.
 CREATE TABLE AGRUPACAP (
     CODI_ACAP TEXT(50) NOT NULL,
+    DESC_ACAP TEXT(100),
+    CRITERIS_ACAP TEXT(50),
     PRIMARY KEY (CODI_ACAP)
+);
+
+CREATE TABLE AGRUPALIN (
+    CODI_ALIN TEXT(50) NOT NULL,
+    LIN_ALIN LONG NOT NULL,
+    CODI_SQL_ALIN TEXT(50),
+    PRIMARY KEY (CODI_ALIN, LIN_ALIN)
 );
 
 -- Tables of MelviTor routines nothing calls

@@ -268,7 +268,6 @@ Partial Class F_Dock_Mestres
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(295, 731)
         Me.Controls.Add(Me.M_Dock_Mestres)
         Me.DockAreas = WeifenLuo.WinFormsUI.Docking.DockAreas.DockLeft

@@ -119,7 +119,7 @@ Public Class F_Dock_Mestres
     End Sub
 
     Private Sub M_CRITERIS_D_Click(sender As System.Object, e As System.EventArgs) Handles M_CRITERIS_D.Click
-        F_Principal.M_ConsultesM_Click(sender, e)
+        F_Principal.M_Criteris_Click(sender, e)
     End Sub
 
     Private Sub M_CE_LECTURES_D_Click(sender As System.Object, e As System.EventArgs) Handles M_CE_LECTURES_D.Click
@@ -139,7 +139,7 @@ Public Class F_Dock_Mestres
     End Sub
 
     Private Sub M_Consums_CC_D_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_Consums_CC_D.Click
-        F_Principal.M_Lectures_CC_Click(sender, e)
+        F_Principal.M_Consums_CC_Click(sender, e)
     End Sub
 
 End Class

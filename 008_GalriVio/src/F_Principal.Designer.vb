@@ -209,7 +209,8 @@ Partial Class F_Principal
         DockPaneStripToolWindowGradient1.InactiveTabGradient = TabGradient7
         DockPaneStripSkin1.ToolWindowGradient = DockPaneStripToolWindowGradient1
         DockPanelSkin1.DockPaneStripSkin = DockPaneStripSkin1
-        Me.DP.Skin = DockPanelSkin1
+        Me.DP.Theme = New DockTheme.PlainTheme
+        Me.DP.DocumentStyle = WeifenLuo.WinFormsUI.Docking.DocumentStyle.DockingMdi
         Me.DP.TabIndex = 9
         Me.DP.Visible = False
         '
@@ -496,8 +497,8 @@ Partial Class F_Principal
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center
         Me.ClientSize = New System.Drawing.Size(975, 563)
-        Me.Controls.Add(Me.M_Principal)
         Me.Controls.Add(Me.DP)
+        Me.Controls.Add(Me.M_Principal)
         Me.Controls.Add(Me.SS)
         Me.DoubleBuffered = True
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D

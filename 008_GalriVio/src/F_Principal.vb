@@ -124,7 +124,7 @@ Partial Public Class F_Principal
     ''' <summary>
     ''' True for F_Principal and for any type that derives from it.
     ''' </summary>
-    Public Function Classe_F_Principal(ByVal Formulari As System.Windows.Forms.Form) As Boolean Implements MelviTor.M_Interfaces.IForms.Classe_F_Principal
+    Public Function Classe_F_Principal(ByVal Formulari As System.Windows.Forms.Form) As Boolean Implements Dependencies.I_Principal.Classe_F_Principal
         If TypeOf Formulari Is GalriVio.F_Principal Then
             Return True
         Else
@@ -328,7 +328,7 @@ Partial Public Class F_Principal
 
     Private _DP_I As WeifenLuo.WinFormsUI.Docking.DockPanel
 
-    Public Property DPanel() As WeifenLuo.WinFormsUI.Docking.DockPanel Implements MelviTor.M_Interfaces.IForms_TT.DPanel
+    Public Property DPanel() As WeifenLuo.WinFormsUI.Docking.DockPanel Implements Dependencies.I_Principal.DPanel
         Get
             Return _DP_I
         End Get

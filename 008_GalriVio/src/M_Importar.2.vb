@@ -21,20 +21,20 @@ Partial Public Module M_Importar
         Dim XLWorkbook As Excel.Workbook = Nothing
         XLSheet = Nothing
         Dim Rng As Excel.Range = Nothing
-        Dim Cmd As System.Data.OleDb.OleDbCommand = Nothing
+        Dim Cmd As OleDb.OleDbCommand = Nothing
         Dim SQL, CUPS, CONTRACTE, TARIFA, ESTAT, DIRECCIO As String
         Cmd = Nothing
 
         Dim columnas As String = ""
+        Dim Error_Detectat As Boolean = False
 
         Try
 
             Log("IMPORTANT LLIBRE : " & ARXIU, Arxiu_Log)
             CType(FRM.MdiParent, Dependencies.I_Principal).Text_SS("IMPORTANT LLIBRE : " & ARXIU)
-            ' The COM object is created from a class id and cast to Excel.Application. The cast
-            ' throws if the created object is not one.
-            Dim typ As Type = Type.GetTypeFromCLSID(New System.Guid("00024500-0000-0000-C000-000000000046"))
-            XLApp = CType(Activator.CreateInstance(typ), Microsoft.Office.Interop.Excel.Application)
+            ' Excel is created from its ProgId and cast to Excel.Application. The cast throws if the
+            ' created object is not one.
+            XLApp = CType(CreateObject("Excel.Application"), Microsoft.Office.Interop.Excel.Application)
             ' Alerts are switched off so that Excel never waits on a modal prompt during the
             ' import.
             XLApp.AlertBeforeOverwriting = False
@@ -82,7 +82,7 @@ Partial Public Module M_Importar
                     Else
                         Fitxer_Idioma = ""
                     End If
-                    Dim A As New System.Data.OleDb.OleDbDataAdapter
+                    Dim A As New OleDb.OleDbDataAdapter
                     Dim Zonas As New System.Data.DataTable
                     ' Each sheet gets its own ReadCommitted transaction, which is committed only
                     ' after the sheet's last row has been stored.
@@ -865,12 +865,15 @@ Partial Public Module M_Importar
             XLWorkbook = Nothing
             XLApp = Nothing
             MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_ERROR") & "\" & ARXIU)
+            Error_Detectat = True
         Finally
             If Not XLWorkbook Is Nothing Then
                 XLWorkbook.Close()
             End If
-            XLApp.Workbooks.Close()
-            XLApp.Quit()
+            If Not XLApp Is Nothing Then
+                XLApp.Workbooks.Close()
+                XLApp.Quit()
+            End If
             If Not Rng Is Nothing Then Marshal.ReleaseComObject(Rng)
             If Not XLSheet Is Nothing Then Marshal.ReleaseComObject(XLSheet)
             If Not XLWorkbook Is Nothing Then Marshal.ReleaseComObject(XLWorkbook)
@@ -894,7 +897,8 @@ Partial Public Module M_Importar
 
             Log("ARXIU IMPORTAT: " & ARXIU, Arxiu_Log)
             CType(FRM.MdiParent, Dependencies.I_Principal).Text_SS("ARXIU IMPORTAT: " & ARXIU)
-            MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_HIST") & "\" & ARXIU)
+            ' A failed file is already in the error folder.
+            If Not Error_Detectat Then MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_HIST") & "\" & ARXIU)
 
         End Try
 

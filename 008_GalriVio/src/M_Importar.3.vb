@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Runtime.InteropServices
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports Microsoft.VisualBasic.FileIO.FileSystem
@@ -26,7 +26,8 @@ Partial Public Module M_Importar
         Dim Col_Opcionals As String = ""
         Dim K As Integer, I As Integer
         Dim SQL As String
-        Dim Connexio As System.Data.OleDb.OleDbCommand = Nothing
+        Dim Connexio As OleDb.OleDbCommand = Nothing
+        Dim Error_Detectat As Boolean = False
         Try
             Log("IMPORTANT LLIBRE : " & ARXIU, Arxiu_Log) : DirectCast(FRM.MdiParent, I_Principal).Text_SS("IMPORTANT LLIBRE : " & ARXIU)
 
@@ -65,7 +66,7 @@ Partial Public Module M_Importar
                     Log("IMPORTANT FULL : " & FULL, Arxiu_Log) : DirectCast(FRM.MdiParent, I_Principal).Text_SS("IMPORTANT FULL : " & FULL)
 
                     Dim CMD_Cols As String = ""
-                    Dim Adaptador As New System.Data.OleDb.OleDbDataAdapter
+                    Dim Adaptador As New OleDb.OleDbDataAdapter
                     Dim Taula As New DataTable
 
                     ' Each sheet gets its own transaction. A failure rolls back only the sheet in
@@ -697,6 +698,7 @@ Partial Public Module M_Importar
 
             ' A failed workbook is moved to the error folder named in DictConfig.
             MelviTor.M_Fitxers.MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_ERROR") & "\" & ARXIU)
+            Error_Detectat = True
         Finally
             If Not Workbook Is Nothing Then
                 Workbook.Close(Nothing, Nothing, Nothing)
@@ -728,7 +730,8 @@ Partial Public Module M_Importar
             Log("ARXIU IMPORTAT: " & ARXIU, Arxiu_Log)
             DirectCast(FRM.MdiParent, I_Principal).Text_SS("ARXIU IMPORTAT: " & ARXIU)
 
-            MelviTor.M_Fitxers.MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_HIST") & "\" & ARXIU)
+            ' A failed file is already in the error folder.
+            If Not Error_Detectat Then MelviTor.M_Fitxers.MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_HIST") & "\" & ARXIU)
         End Try
 
     End Sub

@@ -26,8 +26,7 @@ Partial Public Module M_Importar
         Quin = ""
 
         Try
-            Dim TipoApp As Type = Type.GetTypeFromCLSID(New System.Guid("00024500-0000-0000-C000-000000000046"))
-            App_Excel = CType(Activator.CreateInstance(TipoApp), Excel.Application)
+            App_Excel = CType(CreateObject("Excel.Application"), Excel.Application)
             App_Excel.AlertBeforeOverwriting = False
             ' With alerts off, no dialog can block this unseen instance.
             App_Excel.DisplayAlerts = False
@@ -65,9 +64,9 @@ Partial Public Module M_Importar
                 App_Excel.Workbooks.Close()
                 App_Excel.Quit()
             End If
-            If Full IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(Full)
-            If Llibre IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(Llibre)
-            If App_Excel IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(App_Excel)
+            If Full IsNot Nothing Then Marshal.ReleaseComObject(Full)
+            If Llibre IsNot Nothing Then Marshal.ReleaseComObject(Llibre)
+            If App_Excel IsNot Nothing Then Marshal.ReleaseComObject(App_Excel)
 
             ' Nulled here so the Finally block does not close or release the same objects a second
             ' time.
@@ -83,9 +82,9 @@ Partial Public Module M_Importar
                 App_Excel.Workbooks.Close()
                 App_Excel.Quit()
             End If
-            If Full IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(Full)
-            If Llibre IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(Llibre)
-            If App_Excel IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(App_Excel)
+            If Full IsNot Nothing Then Marshal.ReleaseComObject(Full)
+            If Llibre IsNot Nothing Then Marshal.ReleaseComObject(Llibre)
+            If App_Excel IsNot Nothing Then Marshal.ReleaseComObject(App_Excel)
 
             Full = Nothing
             Llibre = Nothing

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Runtime.InteropServices
 Imports Microsoft.Office
 Imports Microsoft.Office.Interop
@@ -86,10 +86,9 @@ Partial Public Module M_Importar
         Try
             Log("IMPORTANT LLIBRE : " & ARXIU, Arxiu_Log)
             CType(FRM.MdiParent, I_Principal).Text_SS("IMPORTANT LLIBRE : " & ARXIU)
-            ' The object created from this class id is used as an Excel.Application, so the id
+            ' The object created from this ProgId is used as an Excel.Application, so the ProgId
             ' must keep naming a class that supports that interface.
-            Dim clsid As New Guid("00024500-0000-0000-C000-000000000046")
-            xlApp = Activator.CreateInstance(Type.GetTypeFromCLSID(clsid))
+            xlApp = CreateObject("Excel.Application")
             ' Alerts are turned off so saving prompts do not block the unattended Close and Quit
             ' calls.
             xlApp.AlertBeforeOverwriting = False
@@ -602,7 +601,8 @@ Partial Public Module M_Importar
             ' column reached instead.
             Log("Error " & ARXIU & "/" & FULL & " Fila " & i_fila & " Columna " & i_Col_ID_COMPTADOR & ":" & ex.Message, Arxiu_Log)
             CType(FRM.MdiParent, I_Principal).Text_SS("Error " & ARXIU & "/" & FULL & " Fila " & i_fila & " Columna " & i_Col_ID_COMPTADOR & ":" & ex.Message)
-            ' Only the CUPS file id is passed here.
+            ' The file's two headers share one id (Registre_LECTURACOMPTAELCAP), so this deletes
+            ' both groups.
             Esborrar_Grup_Lectures(NUM_ARXIU_CC)
             If xlWorkbook IsNot Nothing Then
                 xlWorkbook.Close(Nothing, Nothing, Nothing)

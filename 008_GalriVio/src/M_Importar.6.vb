@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Microsoft.Office.Interop
 Imports System.Runtime.InteropServices.Marshal
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Globalization.CultureInfo
 Imports MelviTor.M_Connexio
 Imports MelviTor.M_Comuns
@@ -67,7 +67,10 @@ Partial Public Module M_Importar
         ' A new row records only the start time, even when ENTRADA is False, so a first call made
         ' on exit leaves FI_LEC empty.
         If NO_EXISTEIX Then
-            ID_LEC = Nou_Codi_Num_Ultim("LECTURACOMPTAELCAP", "ID_LEC")
+            ' A file's two headers share one id (the reading screens and Esborrar_Grup_Lectures
+            ' take a file by it): this one is numbered past both tables, and
+            ' Registre_LECTURACUPSCAP, called next, then takes the same number.
+            ID_LEC = Math.Max(CInt(Nou_Codi_Num_Ultim("LECTURACOMPTAELCAP", "ID_LEC")), CInt(Nou_Codi_Num_Ultim("LECTURACUPSCAP", "ID_LCC")))
             comm_insert = BD.CreateCommand
             ' OLE DB binds ? placeholders by position, not by name, so the Parameters.Add order
             ' must match the column list.
@@ -130,7 +133,7 @@ Partial Public Module M_Importar
         comm_select = Nothing
 
         If NO_EXISTEIX Then
-            ID_LCC = Nou_Codi_Num_Ultim("LECTURACUPSCAP", "ID_LCC")
+            ID_LCC = Math.Max(CInt(Nou_Codi_Num_Ultim("LECTURACUPSCAP", "ID_LCC")), CInt(Nou_Codi_Num_Ultim("LECTURACOMPTAELCAP", "ID_LEC")) - 1)
             comm_insert = BD.CreateCommand
             comm_insert.CommandText = "INSERT INTO LECTURACUPSCAP (ID_LCC, NOM_ARXIU_LCC, INICI_LCC)" +
                 " VALUES(?,?,?)"

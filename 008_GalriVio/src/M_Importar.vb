@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
-Imports System.Data.OleDb
+Imports OleDb
 Imports MelviTor.M_Connexio
 Imports MelviTor
 Imports CalreNorDll.FuncionsBDAuxiliarsAnalisi
@@ -52,9 +52,10 @@ Partial Public Module M_Importar
             ' The configuration is loaded only once and kept in DictConfig for later runs.
             If DictConfig.Count = 0 Then M_BD.CarregarConfig(DictConfig)
             RUTA_ARXIU = DictConfig("RUTA_FACTURES_IN")
-            ' Upper-casing lets the Like patterns below match extensions in any case. "*.XLS"
-            ' does not match ".XLSX", so both patterns are needed.
-            ARXIU = UCase(M_Fitxers.Fitxer(RUTA_ARXIU & "\*.*"))
+            ' The name is kept as the folder has it (file names are case-sensitive here); the Like
+            ' patterns below test it upper-cased so extensions match in any case. "*.XLS" does not
+            ' match ".XLSX", so both patterns are needed.
+            ARXIU = M_Fitxers.Fitxer(RUTA_ARXIU & "\*.*")
 
             MISSATGE_LOG = DictConfig("RUTA_FACTURES_LOGS")
             ' The yyyyMMddHHmmss stamp gives every run its own 14-digit log name that sorts by
@@ -74,7 +75,7 @@ Partial Public Module M_Importar
             ' so each branch must move its file out of RUTA_ARXIU or the same file is picked
             ' up again.
             While Len(ARXIU) > 0
-                If ARXIU Like "*.XLS" Or ARXIU Like "*.XLSX" Then
+                If UCase(ARXIU) Like "*.XLS" Or UCase(ARXIU) Like "*.XLSX" Then
                     ArxiuValid = True
                 Else
                     ArxiuValid = False
@@ -96,13 +97,18 @@ Partial Public Module M_Importar
                             Log("IMPORTANT FACTURA COMPANYIA DE MT", Arxiu_Log)
                             DirectCast(FRM.MdiParent, Dependencies.I_Principal).Text_SS("IMPORTANT FACTURA COMPANYIA DE MT")
                             Importar_Factura_MT(FRM)
+                        Case Else
+                            ' A workbook of no known type, or one that cannot be read, goes to the
+                            ' error folder too.
+                            Log("ARXIU NO RECONEGUT (no es pot llegir, o A1 del primer full no és EMP, SECTOR ni RUTA:) : " & ARXIU, Arxiu_Log)
+                            M_Fitxers.MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_ERROR") & "\" & ARXIU)
                     End Select
                 Else
                     ' Files that are not spreadsheets are moved to the error folder, which
                     ' also keeps the loop from finding them again.
                     M_Fitxers.MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_ERROR") & "\" & ARXIU)
                 End If
-                ARXIU = UCase(M_Fitxers.Fitxer(RUTA_ARXIU & "\*.*"))
+                ARXIU = M_Fitxers.Fitxer(RUTA_ARXIU & "\*.*")
             End While
         Catch ex As Exception
             ' Rolling back and clearing TR here means the Finally block commits only a

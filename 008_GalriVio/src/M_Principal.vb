@@ -34,14 +34,19 @@ Module M_Principal
     Friend Data_Server As Date
 
     ''' <summary>
-    ''' Shows the main window non-modally, so Main returns as soon as the form is displayed.
+    ''' Runs the main window, the default instance F_Principal that M_Menus and F_Dock_Mestres
+    ''' address, until it closes.
     ''' </summary>
     Public Sub Main()
 
 
-        Dim F As New F_Principal
+        Dim F As F_Principal = F_Principal
         F.Tag = "1"
-        F.Show()
+        Try
+            Application.Run(F)
+        Catch ex As ObjectDisposedException When F.IsDisposed
+            ' Load closed the window (no login, or a failed start); under Mono Run then finds it disposed.
+        End Try
 
     End Sub
 
