@@ -50,9 +50,10 @@ Partial Public Class F_Principal
                 Me.Text = "GalriVio by ZALTAREX 1.23"
             End If
 
-            ' Everything except languages starts disabled. Offline, the second call enables only
-            ' M_ExeConsultes. Online, the menus stay disabled here until ActivarMenu(False) is
-            ' called after login.
+            ' Everything except languages starts disabled, and every area without permission (offline
+            ' no login fills them). Offline, the second call enables only M_ExeConsultes. Online, the
+            ' menus stay disabled here until ActivarMenu(False) is called after login.
+            MelviTor.M_Permisos.InicialitzarPermisos()
             Me.ActivarMenu(True)
             If MelviTor.M_Connexio.OFFLINE Then
                 Me.ActivarMenu(False)
