@@ -217,4 +217,47 @@ Public Class UsuarisPerfilsTests
         Assert.Equal("", Fila.RowError)
     End Sub
 
+    ' Un usuari fet aquí amb un perfil fet aquí entra pel diàleg d'entrada del programa (F_SubInici, com
+    ' GalriVioTests.Entrar) i en té els permisos del perfil.
+    <Fact>
+    Public Sub UsuariNou_EntraAmbElsPermisosDelSeuPerfil()
+        Dim FP As New Perfils.F_PerfilsM
+        Dim G As DataGridView = Obrir(FP, "P_PERFILS", "W")
+        DirectCast(FP.Controls("B_Nou"), Button).PerformClick()
+        Application.DoEvents()
+        Escriure(G, G.CurrentRow.Index, "DESCRIPCIO_PERC", "Consulta")
+        Triar(FP, "CMB_P_GRUPS", "R")
+        Sortir(G, 0)
+        FP.Close()
+        Dim FU As New Usuaris.F_UsuarisM
+        G = Obrir(FU, "P_USUARIS", "W")
+        DirectCast(FU.Controls("B_Nou"), Button).PerformClick()
+        Application.DoEvents()
+        Dim Nova As Integer = G.CurrentRow.Index
+        Escriure(G, Nova, "NOM_USU", "PERE")
+        Escriure(G, Nova, "CONTRASENYA_USU", "clau")
+        Triar(FU, "CMB_PERFIL_USU", NOU_PERC)
+        Sortir(G, 0)
+        FU.Close()
+
+        Dim P As New GalriVio.F_Principal
+        Dim F As New GalriVio.F_SubInici With {.MyCaller = P}
+        Try
+            F.Show()
+            Application.DoEvents()
+            F.Controls("TXT_USUARI").Text = "PERE"
+            F.Controls("TXT_CONTRASENYA").Text = "clau"
+            DirectCast(F.Controls("B_ACCEPTAR"), Button).PerformClick()
+            Application.DoEvents()
+
+            Assert.True(F.IsDisposed)
+            Assert.Equal("PERE", M_Permisos.U_USUARI)
+            Assert.Equal("R", M_Permisos.DictPermisos("P_GRUPS"))
+            Assert.Equal({"P_GRUPS"}, M_Permisos.DictPermisos.Where(Function(KV) KV.Value <> "X").Select(Function(KV) KV.Key))
+        Finally
+            If Not F.IsDisposed Then F.Close()
+            P.Dispose()
+        End Try
+    End Sub
+
 End Class
