@@ -261,6 +261,12 @@ Public Class GalriVioTests
         Assert.True(Opcio("M_Idiomes").Enabled)
         Assert.False(Opcio("M_CanviUsuari").Enabled)
         If AmbIni Then Assert.Empty(Missatges)
+        ' Els idiomes segueixen actius, però sense usuari no canvien res
+        Opcio("M_Angles").PerformClick()
+        Assert.Equal(0, M_Permisos.V_Language)
+        ' Sense entrada, executar consultes s'obre igualment
+        AmbDialegs(Sub() Opcio("M_ExeConsultes").PerformClick())
+        Assert.IsType(Of ConsultesSQL.F_ConsultesExecMF)(P.MdiChildren.Single)
     End Sub
 
     <Fact>

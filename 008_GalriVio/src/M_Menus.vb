@@ -23,7 +23,8 @@ Module M_Menus
         comm.CommandText = ss
         comm.Parameters.Add("CODI_USU", OleDb.OleDbType.VarChar)
         comm.Parameters("CODI_USU").Value = If(U_CODI, "")
-        xx = comm.ExecuteNonQuery()
+        ' Offline the main database is closed and nobody has logged in: no row is updated either.
+        If Not OFFLINE Then xx = comm.ExecuteNonQuery()
 
         If xx = 1 Then
 

@@ -44,7 +44,7 @@ Public Class PlainTheme
             Return New PlainAutoHideStrip(panel)
         End Function
         Public Function CreateAutoHideWindow(panel As DockPanel) As DockPanel.AutoHideWindowControl Implements DockPanelExtender.IAutoHideWindowFactory.CreateAutoHideWindow
-            Return New DockPanel.AutoHideWindowControl(panel)
+            Return New PlainAutoHideWindow(panel)
         End Function
         Public Function CreateDockWindow(dockPanel As DockPanel, dockState As DockState) As DockWindow Implements DockPanelExtender.IDockWindowFactory.CreateDockWindow
             Return New PlainDockWindow(dockPanel, dockState)
@@ -592,6 +592,27 @@ Public Class PlainTheme
                 e.Graphics.FillRectangle(If(kv.Key = m_Status, SystemBrushes.Highlight, SystemBrushes.ControlDark), kv.Value)
                 e.Graphics.DrawRectangle(SystemPens.ControlLightLight, kv.Value.X, kv.Value.Y, kv.Value.Width - 1, kv.Value.Height - 1)
             Next
+        End Sub
+    End Class
+    ' Finestra emergent de la tira d'ocultació automàtica: la 3.1.1 deixa al tema col·locar-hi la subfinestra.
+    Private Class PlainAutoHideWindow
+        Inherits DockPanel.AutoHideWindowControl
+        Public Sub New(panel As DockPanel)
+            MyBase.New(panel)
+        End Sub
+        Protected Overrides Sub OnLayout(e As LayoutEventArgs)
+            DockPadding.All = 0
+            Select Case DockState
+                Case DockState.DockLeftAutoHide : DockPadding.Right = 2 : m_splitter.Dock = DockStyle.Right
+                Case DockState.DockRightAutoHide : DockPadding.Left = 2 : m_splitter.Dock = DockStyle.Left
+                Case DockState.DockTopAutoHide : DockPadding.Bottom = 2 : m_splitter.Dock = DockStyle.Bottom
+                Case DockState.DockBottomAutoHide : DockPadding.Top = 2 : m_splitter.Dock = DockStyle.Top
+            End Select
+            Dim r As Rectangle = DisplayingRectangle
+            For Each p As DockPane In Controls.OfType(Of DockPane)().ToList
+                p.Bounds = If(p Is ActivePane, r, New Rectangle(-r.Width, r.Y, r.Width, r.Height))
+            Next
+            MyBase.OnLayout(e)
         End Sub
     End Class
 End Class
