@@ -14,35 +14,6 @@ Public Class AmbitsMTests
     Implements IDisposable
 
     ' El que les formes d'Àmbits fan servir de la finestra principal: MDI amb DockPanel.
-    Private Class Principal
-        Inherits Form
-        Implements Dependencies.I_Principal, M_Interfaces.IForms
-
-        Public Property DPanel As DockPanel Implements Dependencies.I_Principal.DPanel
-
-        Public Sub New()
-            IsMdiContainer = True
-            Size = New Size(1200, 800)
-            DPanel = New DockPanel With {.Dock = DockStyle.Fill, .Theme = New DockTheme.PlainTheme, .DocumentStyle = DocumentStyle.DockingMdi}
-            Controls.Add(DPanel)
-        End Sub
-
-        Public Function Classe_F_Principal(ByVal Formulari As Form) As Boolean Implements Dependencies.I_Principal.Classe_F_Principal
-            Return TypeOf Formulari Is Principal
-        End Function
-        Public Sub ActivarMenu(ByVal Inici As Boolean) Implements Dependencies.I_Principal.ActivarMenu
-        End Sub
-        Public Sub Text_SS(ByVal Text As String) Implements Dependencies.I_Principal.Text_SS
-        End Sub
-        Public Sub AplicarPermisos() Implements M_Interfaces.IForms.AplicarPermisos
-        End Sub
-        Public Sub Finalitzar() Implements M_Interfaces.IForms.Finalitzar
-        End Sub
-        Public Sub Guardar(ByVal Registre As DataRow) Implements M_Interfaces.IForms.Guardar
-        End Sub
-        Public Sub Refrescar() Implements M_Interfaces.IForms.Refrescar
-        End Sub
-    End Class
 
     Private ReadOnly Host As New Principal
     Private ReadOnly Vigilant As New Timer With {.Interval = 50}

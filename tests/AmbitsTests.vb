@@ -13,41 +13,13 @@ Public Class AmbitsTests
     Implements IDisposable
 
     Private Const AZ As Long = 19620328
-    Private ReadOnly Principal As Host
+    Private ReadOnly Principal As Tests.Principal
     ' The message box a test expects and the button that answers it; any other box is closed and reported.
     Private Resposta As String
     Private ReadOnly Avisos As New List(Of String)
     Private WithEvents Vigia As New Timer With {.Interval = 100}
 
     ' The main window as the Ambits forms see it (I_Principal): an MDI container holding the DockPanel.
-    Private Class Host
-        Inherits Form
-        Implements Dependencies.I_Principal, M_Interfaces.IForms
-
-        Public Property DPanel As DockPanel Implements Dependencies.I_Principal.DPanel
-
-        Public Sub New()
-            IsMdiContainer = True
-            Size = New Size(1000, 700)
-            DPanel = New DockPanel With {.Dock = DockStyle.Fill, .Theme = New DockTheme.PlainTheme, .DocumentStyle = DocumentStyle.DockingMdi}
-            Controls.Add(DPanel)
-        End Sub
-        Public Function Classe_F_Principal(Formulari As Form) As Boolean Implements Dependencies.I_Principal.Classe_F_Principal
-            Return Formulari Is Me
-        End Function
-        Public Sub ActivarMenu(Inici As Boolean) Implements Dependencies.I_Principal.ActivarMenu
-        End Sub
-        Public Sub Text_SS(Text As String) Implements Dependencies.I_Principal.Text_SS
-        End Sub
-        Public Sub AplicarPermisos() Implements M_Interfaces.IForms.AplicarPermisos
-        End Sub
-        Public Sub Finalitzar() Implements M_Interfaces.IForms.Finalitzar
-        End Sub
-        Public Sub Guardar(Registre As DataRow) Implements M_Interfaces.IForms.Guardar
-        End Sub
-        Public Sub Refrescar() Implements M_Interfaces.IForms.Refrescar
-        End Sub
-    End Class
 
     Public Sub New()
         ObrirBasesNoves()
@@ -70,7 +42,7 @@ Public Class AmbitsTests
         Executar(M_Connexio.BD, "INSERT INTO POLISSES (C_CUPS_PO, NOM_PO) VALUES ('ES002', 'Pista')")
         Executar(M_Connexio.BD, "INSERT INTO POLISSESxINSTALACIONS VALUES ('ES001', 'I1')")
         Executar(M_Connexio.BD, "INSERT INTO POLISSESxINSTALACIONS VALUES ('ES002', 'I1')")
-        Principal = New Host
+        Principal = New Tests.Principal
         Principal.Show()
         Vigia.Start()
     End Sub
