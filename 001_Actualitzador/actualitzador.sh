@@ -23,6 +23,8 @@ fi
 
 cd "$EXE"
 export MONO_IOMAP=all
+# GalriVio, started afterwards, is made for a comma-decimal culture (its number boxes take the comma as the decimal mark).
+export LANG=ca_ES.UTF-8
 if [ -n "$DISPLAY" ]; then
     exec mono Actualitzador.exe
 fi

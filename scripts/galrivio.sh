@@ -12,6 +12,8 @@ sh "$ARREL/008_GalriVio/db/crear_bd.sh" "$EXE" || echo "galrivio.sh: the databas
 
 cd "$EXE"
 export MONO_IOMAP=all
+# The program is made for a comma-decimal culture (its number boxes take the comma as the decimal mark).
+export LANG=ca_ES.UTF-8
 if [ -n "$DISPLAY" ]; then
     exec mono GalriVio.exe "$@"
 fi

@@ -248,6 +248,28 @@ Public Class ConsumsTests
         Assert.Empty(Missatges)
     End Sub
 
+    ' "310,75" escrit en una caixa numèrica, amb la cultura amb què l'engega scripts/galrivio.sh, es desa com 310.75.
+    <Fact>
+    Public Sub Consum_ComaDecimalAmbLaCulturaDelGuioDInici()
+        Dim Arrel As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until IO.File.Exists(IO.Path.Combine(Arrel.FullName, "scripts", "galrivio.sh"))
+            Arrel = Arrel.Parent
+        Loop
+        Dim Lang As String = Text.RegularExpressions.Regex.Match(IO.File.ReadAllText(IO.Path.Combine(Arrel.FullName, "scripts", "galrivio.sh")), "LANG=(\w+)").Groups(1).Value
+        Dim Abans As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(Lang.Replace("_", "-"))
+        Try
+            Dim Sel As F_ConsumsSel = Obrir(New F_ConsumsSel)
+            Cerca(Sel)
+            Dim F As F_Consum = ObrirLinia(Sel, "1/1/1")
+            Escriure(F, "TXTN_COST_TOTAL_MENSUAL_FL", "310,75")
+            Clicar(F, "B_Sortir")
+            Assert.Equal(310.75, Convert.ToDouble(Valor(M_Connexio.BD, "SELECT COST_TOTAL_MENSUAL_FL FROM FACTURALIN WHERE ID_FACTURA_FL = 1 AND ID_FULL_FL = 1 AND LINIA_FL = 1"), Globalization.CultureInfo.InvariantCulture))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Abans
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Consum_ConflicteEnVermellSenseDesar()
         Dim Sel As F_ConsumsSel = Obrir(New F_ConsumsSel)

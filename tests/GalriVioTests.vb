@@ -294,6 +294,29 @@ Public Class GalriVioTests
         Assert.Empty(Missatges)
     End Sub
 
+    ' Amb el valor de llicència del programa, la configuració oberta des del menú desa CONFIG i n'importa la bústia.
+    <Fact>
+    Public Sub Config_DesDelMenuAmbLlicencia_DesaIImporta()
+        Dim Llicencia As FieldInfo = GetType(F_Principal).Assembly.GetType("GalriVio.M_Principal").GetField("AZ_5333883349634344")
+        Llicencia.SetValue(Nothing, 19620328L)
+        Try
+            Dim P As F_Principal = Obrir("ADMIN", "ADMIN")
+            AmbDialegs(AddressOf Opcio("M_Config").PerformClick)
+            Dim F As Form = P.MdiChildren.Single
+            For Each Nom As String In {"IN", "LOGS", "ERROR", "HIST"}
+                Directory.CreateDirectory(Path.Combine(Carpeta, Nom))
+                F.Controls("T_RUTA_FACTURES_" & Nom).Text = Path.Combine(Carpeta, Nom)
+            Next
+            DirectCast(F.Controls("B_Guardar"), Button).PerformClick()
+            Assert.Equal(Path.Combine(Carpeta, "LOGS"), Valor(M_Connexio.BD, "SELECT VALOR_CFG FROM CONFIG WHERE PARAMETRE_CFG = 'RUTA_FACTURES_LOGS'"))
+            AmbDialegs(AddressOf DirectCast(F.Controls("B_Importar"), Button).PerformClick)
+            Assert.Single(Directory.GetFiles(Path.Combine(Carpeta, "LOGS")))
+            Assert.Empty(Missatges)
+        Finally
+            Llicencia.SetValue(Nothing, 0L)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Main_MostraLaInstanciaPerDefecte_ISortirDelMenuAcoblatLaTanca()
         Dim Mostrada, Tancada As Boolean

@@ -21,6 +21,7 @@ Public Class ImportarTests
     Private ReadOnly Host As New Principal
     Private ReadOnly Carpeta As String
     Private Const AZ As Long = 19620328
+    Private Shared ReadOnly LlicenciaDelPrograma As FieldInfo = GetType(GalriVio.F_PConfigMFS).Assembly.GetType("GalriVio.M_Principal").GetField("AZ_5333883349634344")
 
     Public Sub New()
         Carpeta = ObrirBasesNoves()
@@ -33,13 +34,15 @@ Public Class ImportarTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        LlicenciaDelPrograma.SetValue(Nothing, 0L)
         Host.Close()
         Host.Dispose()
     End Sub
 
 #Region "Ajudes"
+    ' F_PConfigMFS llegeix el valor del programa (M_Principal); les altres formes, el seu camp.
     Private Function Obrir(Of T As DockContent)(ByVal F As T, Optional ByVal Llicencia As Long = AZ) As T
-        F.GetType.GetField("AZ_5333883349634344").SetValue(F, Llicencia)
+        If TypeOf F Is GalriVio.F_PConfigMFS Then LlicenciaDelPrograma.SetValue(Nothing, Llicencia) Else F.GetType.GetField("AZ_5333883349634344").SetValue(F, Llicencia)
         F.GetType.GetField("MyCaller").SetValue(F, Host)
         F.Show(Host.DPanel)
         F.MdiParent = Host

@@ -12,7 +12,6 @@ Public Class F_PConfigMFS
     Implements IForms, IForms_TT
 
     Public MyCaller As Form = Nothing
-    Public AZ_5333883349634344 As Long
     Private Rutina As String = "Configuració"
     Public Property ControlToolTip As ToolTip Implements IForms_TT.ControlToolTip
 
@@ -47,8 +46,8 @@ Public Class F_PConfigMFS
 
     Public Sub AplicarPermisos() Implements IForms.AplicarPermisos
         Dim Permis As String = M_Permisos.DictPermisos("P_CONFIG")
-        ' Without the expected value the window is read-only, whatever the permission.
-        If AZ_5333883349634344 <> 19620328 Then
+        ' Without the program's expected value the window is read-only, whatever the permission.
+        If M_Principal.AZ_5333883349634344 <> 19620328 Then
             Permis = "R"
         End If
         Select Case Permis
