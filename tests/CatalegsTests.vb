@@ -20,6 +20,7 @@ Public Class CatalegsTests
     Private Const AZ As Long = 19620328
 
     Public Sub New()
+        Preguntes.Clear()
         ObrirBasesNoves()
         M_Permisos.InicialitzarPermisos()
         For Each Clau As String In M_Permisos.DictPermisos.Keys.ToList
@@ -79,18 +80,22 @@ Public Class CatalegsTests
         Return DirectCast(Ctl(Of DataGridView)(F, "G1").DataSource, BindingSource).Cast(Of DataRowView).Select(Function(R) R(0).ToString).Where(Function(C) C <> "").ToArray
     End Function
 
-    ' Respon el proper quadre de missatge amb Resposta.
-    Private Shared Sub Respondre(ByVal Resposta As DialogResult)
+    ' Respon el proper quadre de missatge (amb Totes, cada un fins que es descarta el rellotge) amb Resposta; el
+    ' seu text queda a Preguntes.
+    Private Shared ReadOnly Preguntes As New List(Of String)
+    Private Shared Function Respondre(ByVal Resposta As DialogResult, Optional ByVal Totes As Boolean = False) As Timer
         Dim T As New Timer With {.Interval = 50}
         AddHandler T.Tick, Sub()
-                               Dim Missatge As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType.Name.Contains("MessageBox"))
+                               Dim Missatge As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType.Name.Contains("MessageBox") AndAlso F.DialogResult = DialogResult.None)
                                If Missatge IsNot Nothing Then
-                                   T.Stop()
+                                   If Not Totes Then T.Stop()
+                                   Preguntes.Add(Convert.ToString(Missatge.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Missatge)))
                                    Missatge.DialogResult = Resposta
                                End If
                            End Sub
         T.Start()
-    End Sub
+        Return T
+    End Function
 
     Private Shared Function Llegir(ByVal Sql As String) As String
         Return Convert.ToString(Valor(M_Connexio.BD, Sql))
@@ -171,15 +176,24 @@ Public Class CatalegsTests
         Assert.True(G.Rows(2).IsNewRow)
     End Sub
 
-    ' Esborrar demana confirmació: amb No no s'esborra res.
+    ' Esborrar demana confirmació amb la pregunta de la forma (el seu MSG.1, no el de la forma oberta abans) en
+    ' l'idioma de l'usuari: amb No no s'esborra res.
     <Fact>
     Public Sub GrupsM_EsborrarSenseConfirmarNoEsborra()
         Dades("INSERT INTO GRUPS_PO VALUES ('G1', 'Escoles')")
-        Dim F As F_GrupsM = Obrir(New F_GrupsM)
-        Respondre(DialogResult.No)
-        Clicar(F, "B_Esborrar")
-        Assert.Equal("1", Llegir("SELECT COUNT(*) FROM GRUPS_PO"))
-        Assert.Equal({"G1"}, Files(F))
+        M_Permisos.V_Language = 1
+        Try
+            Obrir(New F_TitularsM)
+            Dim F As F_GrupsM = Obrir(New F_GrupsM)
+            Assert.Equal("Grupos", F.Text)
+            Respondre(DialogResult.No)
+            Clicar(F, "B_Esborrar")
+            Assert.Equal({"¿Desea eliminar el grupo G1 ?"}, Preguntes)
+            Assert.Equal("1", Llegir("SELECT COUNT(*) FROM GRUPS_PO"))
+            Assert.Equal({"G1"}, Files(F))
+        Finally
+            M_Permisos.V_Language = 0
+        End Try
     End Sub
 
     ' Les relacions s'esborren pel seu codi: la d'un comptador no s'emporta les altres.
