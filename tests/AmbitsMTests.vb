@@ -159,6 +159,28 @@ Public Class AmbitsMTests
         Assert.Equal({"01"}, Files(F, "G1"))
     End Sub
 
+    ' El filtre del combo: comença apagat; And mostra les caixes i filtra; Off les amaga i torna a mostrar-ho tot.
+    <Fact>
+    Public Sub AmbitsM_FiltreDelCombo()
+        Dades("INSERT INTO AMBITS VALUES ('01', 'Nord')", "INSERT INTO AMBITS VALUES ('02', 'Sud')")
+        Dim F As F_AmbitsM = Obrir(New F_AmbitsM)
+        Dim C As ComboBox = Ctl(Of ComboBox)(F, "CMB_Filtre")
+        Dim Triar = Sub(Opcio As String)
+                        C.SelectedIndex = C.FindString(Opcio)
+                        GetType(ComboBox).GetMethod("OnDropDownClosed", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(C, {EventArgs.Empty})
+                        Application.DoEvents()
+                    End Sub
+        Assert.StartsWith("Off", C.Text)
+        Assert.Empty(F.Controls.Find("Filter_CODI_AM", True))
+        Triar("And")
+        Ctl(Of TextBox)(F, "Filter_DESCRIPCIO_AM").Text = "Sud"
+        Application.DoEvents()
+        Assert.Equal({"02"}, Files(F, "G1"))
+        Triar("Off")
+        Assert.Empty(F.Controls.Find("Filter_CODI_AM", True))
+        Assert.Equal({"01", "02"}, Files(F, "G1"))
+    End Sub
+
     <Fact>
     Public Sub AmbitsM_DobleClicPortaLAmbitALaInstallacio()
         Dades("INSERT INTO AMBITS VALUES ('01', 'Nord')", "INSERT INTO INSTALACIONS (CODI_INST, NOM_INST) VALUES ('" & INST1 & "', 'Escola')")

@@ -196,6 +196,23 @@ Public Class CatalegsTests
         End Try
     End Sub
 
+    ' Esborrar mentre s'edita la cel·la de la fila: la graella segueix mostrant les altres files.
+    <Fact>
+    Public Sub GrupsM_EsborrarMentreEsditaLaCella()
+        Dades("INSERT INTO GRUPS_PO VALUES ('A', 'Alfa'), ('B', 'Beta'), ('C', 'Gamma')")
+        Dim F As F_GrupsM = Obrir(New F_GrupsM)
+        Dim G As DataGridView = Ctl(Of DataGridView)(F, "G1")
+        G.CurrentCell = G.Rows(1).Cells(0)
+        G.BeginEdit(True)
+        Using Respostes As Timer = Respondre(DialogResult.Yes, True)
+            Clicar(F, "B_Esborrar")
+        End Using
+        Assert.Equal({"Voleu eliminar el grup B ?"}, Preguntes)
+        Assert.Equal("2", Llegir("SELECT COUNT(*) FROM GRUPS_PO"))
+        Assert.Equal({"A", "C"}, G.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) CStr(R.Cells(0).Value)).ToArray)
+        Assert.True(G.Rows(2).IsNewRow)
+    End Sub
+
     ' Les relacions s'esborren pel seu codi: la d'un comptador no s'emporta les altres.
     <Fact>
     Public Sub EsborrarRelacio_NomesLaDelCodi()

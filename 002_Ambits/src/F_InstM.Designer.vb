@@ -57,7 +57,7 @@ Partial Class F_InstM
         Me._extender.AutoAdjustGridPosition = True
         Me._extender.AutoRefreshMode = GridViewExtensions.RefreshMode.OnInput
         Me._extender.DataGridView = Me.G1
-        Me._extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
+        Me._extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
         DefaultGridFilterFactory1.CreateDistinctGridFilters = False
         DefaultGridFilterFactory1.DefaultGridFilterType = GetType(GridViewExtensions.GridFilters.TextGridFilter)
         DefaultGridFilterFactory1.DefaultShowDateInBetweenOperator = False

@@ -184,12 +184,12 @@ Public Class F_PolissesM
     Friend Sub Filtratge(ByVal cas As String)
         If cas Like "Off*" Then
             _extender.ClearFilters()
-            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
-        ElseIf cas Like "And*" Then
             _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
+        ElseIf cas Like "And*" Then
+            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
             _extender.Operator = GridViewExtensions.LogicalOperators.And
         ElseIf cas Like "Or*" Then
-            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Off
+            _extender.FilterBoxPosition = GridViewExtensions.FilterPosition.Top
             _extender.Operator = GridViewExtensions.LogicalOperators.Or
         Else
             _extender.ClearFilters()

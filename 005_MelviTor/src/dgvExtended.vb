@@ -34,6 +34,11 @@ Public Class dgvExtended
             If Llista IsNot Nothing Then RemoveHandler Llista.ListChanged, AddressOf Llista_ListChanged
             Llista = TryCast(BindingContext(DataSource, DataMember), CurrencyManager)
             If Llista IsNot Nothing Then AddHandler Llista.ListChanged, AddressOf Llista_ListChanged
+            Dim Vista As DataView = If(Llista Is Nothing, Nothing, TryCast(If(TryCast(Llista.List, BindingSource)?.List, Llista.List), DataView))
+            If Vista IsNot Nothing Then
+                RemoveHandler Vista.Table.TableClearing, AddressOf Taula_Buidant
+                AddHandler Vista.Table.TableClearing, AddressOf Taula_Buidant
+            End If
         End If
         MyBase.OnDataBindingComplete(e)
     End Sub
@@ -47,6 +52,12 @@ Public Class dgvExtended
             Rows.RemoveAt(Rows.Count - 1)
         End While
         If Nova Then AllowUserToAddRows = True
+    End Sub
+
+    ' Mono's grid fails on the reset of a cleared table while a cell is being edited (a Refrescar after Eliminar) and is
+    ' left with the blank row alone: the open edit is cancelled first, before the table is emptied.
+    Private Sub Taula_Buidant(ByVal sender As Object, ByVal e As DataTableClearEventArgs)
+        If IsCurrentCellInEditMode Then CancelEdit()
     End Sub
 
     Private Sub AfegirFila()
