@@ -155,6 +155,26 @@ Public Class ConsultesMTests
         Assert.Empty(Files(F, "G2"))
     End Sub
 
+    ' Nou desa abans la línia que s'escrivia, a Criteris i a Agrupacions.
+    <Fact>
+    Public Sub Nou_DesaLaLiniaQueEsEscrivia()
+        Dim F As F_CriterisMF = Obrir(New F_CriterisMF)
+        Clicar(F, "B_Nou")
+        Linia(F, "NOM_FQL", "POT", "TEXT_FQL", "Potència", "TIPUS_FQL", "CALCUL", "CAMP_FQL", "POTENCIA_PO >= [CALCUL]",
+              "VALORS_FQL", 1, "TIPUS_VALORS_FQL", "NUMBER", "TIPUS_CALCUL_FQL", "NUMBER", "CALCUL_FQL", "[VALOR1] / 1000")
+        Clicar(F, "B_Nou")
+        Assert.Equal("POT CALCUL [VALOR1] / 1000", Llegir("SELECT NOM_FQL & ' ' & TIPUS_FQL & ' ' & CALCUL_FQL FROM FORM_CRITERIS_LIN"))
+
+        Dades("INSERT INTO CONSULTES_SQL (CODI_SQL, DESC_SQL) VALUES ('Q1', 'Codis')")
+        Dim A As F_AgrupacionsMF = Obrir(New F_AgrupacionsMF)
+        Clicar(A, "B_Nou")
+        Clicar(A, "B_NouLin")
+        Ctl(Of ComboBox)(A, "CMB_CONSULTA").SelectedValue = "Q1"
+        Clicar(A, "B_Nou")
+        Assert.Equal("Q1", Llegir("SELECT CODI_SQL_ALIN FROM AGRUPALIN"))
+        Assert.Empty(Missatges)
+    End Sub
+
     ' La feina de Consultes: una consulta nova amb text, connexió i formulari de criteris triats a la
     ' forma es desa i s'executa amb els criteris; Carregar, el filtre i Eliminar sobre la llista.
     <Fact>

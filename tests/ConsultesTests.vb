@@ -103,14 +103,15 @@ Public Class ConsultesTests
                  "'ALTA', 'Alta', 'DATE', 'DATAALTA_PO', 2, 'DATE', 'CFecha(''2024-01-01'')', 'CFecha(''2024-12-31'')', '', '', '', '', -1, 0",
                  "'TIPUS', 'Tipus', 'COMBO', 'CUPS_REALFICT_PO = ''[VALOR1]''', 1, 'TEXT', '', '', 'SELECT CODI_CU AS CODI, DESCRIPCIO_CU AS DESCRIPCIO FROM CUPS_REALFICT ORDER BY CODI_CU DESC', '', '', '', 0, 0",
                  "'REVISAR', 'Revisar', 'CHECK', 'REVISAR_PO = [VALOR1]', 1, 'NUMBER', '', '', '', '', '', '', 0, 0",
-                 "'POT', 'Potència mínima', 'CALCUL', 'POTENCIA_PO >= [CALCUL]', 1, 'NUMBER', '', '', '', '', 'NUMBER', '[VALOR1] + 1', 0, 0")
+                 "'POT', 'Potència mínima', 'CALCUL', 'POTENCIA_PO >= [CALCUL]', 1, 'NUMBER', '', '', '', '', 'NUMBER', '[VALOR1] / 2', 0, 0")
         Dim Exec As F_ConsultesExecMF = Nothing
         Dim Cri As F_Cri_Dinamic = Executar_Consulta(Exec)
 
         Cri.Controls("TXT_CUPS_1").Text = "ES%"
         CType(Cri.Controls("CMB_TIPUS_1"), ComboBox).SelectedValue = "R"
         CType(Cri.Controls("CHK_REVISAR_1"), CheckBox).CheckState = CheckState.Checked
-        Cri.Controls("TXT_POT_1").Text = "4"
+        ' El càlcul divideix com Visual Basic: 5 / 2 és 2.5 (no 2), i la pòlissa de potència 2 no hi és.
+        Cri.Controls("TXT_POT_1").Text = "5"
         Clicar(Cri, "B_ENDAVANT")
 
         Assert.Empty(Missatges)
@@ -151,6 +152,29 @@ Public Class ConsultesTests
 
         Assert.Empty(Missatges)
         Assert.Equal({"2", "3"}, Files(Exec))
+    End Sub
+
+    ' Connexions: una fila rebutjada en desar-la (codi repetit), corregida després, es desa.
+    <Fact>
+    Public Sub Connexions_FilaRebutjadaICorregida_EsDesa()
+        Inserir("CONNEXIONS", "CODI_BD, DESC_BD", "'A', 'Primera'", "'B', 'Segona'")
+        Dim Con As New F_ConnexioSel With {.AZ_5333883349634344 = 19620328}
+        Con.Show()
+        Application.DoEvents()
+        Dim BS As BindingSource = CType(Con.Controls("G1"), DataGridView).DataSource
+        BS.Position = 1
+        CType(BS.Current, DataRowView)("CODI_BD") = "A"
+        BS.EndEdit()
+        BS.Position = 0
+        Application.DoEvents()
+        Assert.Single(Missatges)
+        BS.Position = 1
+        CType(BS.Current, DataRowView)("CODI_BD") = "C"
+        CType(BS.Current, DataRowView)("DESC_BD") = "Tercera"
+        BS.EndEdit()
+        BS.Position = 0
+        Application.DoEvents()
+        Assert.Equal("A Primera|C Tercera", CStr(Valor(M_Connexio.BD, "SELECT MIN(CODI_BD & ' ' & DESC_BD) & '|' & MAX(CODI_BD & ' ' & DESC_BD) FROM CONNEXIONS WHERE CODI_BD <> 'INTERN'")))
     End Sub
 
     ' El primer criteri comença amb WHERE, o amb AND si el text ja en té un després de l'últim FROM.

@@ -182,6 +182,8 @@ Public Class F_AgrupacionsMF : Implements IForms, IForms_TT
         Try
             BS.EndEdit()
             Guardar(CurrentRow)
+            BS2.EndEdit()
+            Guardar_Linies()
             Codi = Nou_Codi("AGRUPACAP")
             CM = BD.CreateCommand
             CM.CommandText = "INSERT INTO AGRUPACAP (CODI_ACAP) VALUES (?)"

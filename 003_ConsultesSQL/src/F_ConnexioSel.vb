@@ -212,7 +212,6 @@ Public Class F_ConnexioSel : Implements IForms
                 DT_Dif = DT.GetChanges(DataRowState.Added Or DataRowState.Modified)
                 If DT_Dif IsNot Nothing Then
                     DA.Update(MyRowArray)
-                    DT.AcceptChanges()
                     Registre.ClearErrors()
                 End If
             End If

@@ -166,6 +166,8 @@ Public Class F_CriterisMF : Implements IForms, IForms_TT
         Try
             BS.EndEdit()
             Guardar(CurrentRow)
+            BS2.EndEdit()
+            Guardar_Linies()
             Codi = Nou_Codi("FORM_CRITERIS")
             CM = BD.CreateCommand
             CM.CommandText = "INSERT INTO FORM_CRITERIS (CODI_FQ) VALUES (?)"

@@ -2,7 +2,8 @@
 ' ConsultesSQL calls it: Evaluator(New), eParserSyntax, AddEnvironmentFunctions, Parse(...).value.
 ' The expression is handed on to DynamicExpresso (NuGet DynamicExpresso.Core) once its single-quoted
 ' strings are written double-quoted; the object given to AddEnvironmentFunctions is its "this", so
-' its public fields and functions (Today, DateAdd, CFecha, DataSQL...) are used by bare name.
+' its public fields and functions (Today, DateAdd, CFecha, DataSQL...) are used by bare name. As in Visual
+' Basic, whose syntax the criteria are written in, / divides two whole numbers as Double.
 
 Public Enum eParserSyntax
     sAdaptativa
@@ -26,8 +27,29 @@ Public Class Evaluator
 
     ''' <summary>An empty expression gives Nothing as its value.</summary>
     Public Function Parse(ByVal Expressio As String) As opCode
-        Return New opCode(Interpret.Parse(Cometes(If(Expressio, ""))))
+        Dim Arbre As Expression = New DivisioVB().Visit(Interpret.Parse(Cometes(If(Expressio, ""))).Expression)
+        Return New opCode(Expression.Lambda(Arbre).Compile())
     End Function
+
+    ''' <summary>Rewrites a / between two whole numbers as a division of Doubles.</summary>
+    Private Class DivisioVB
+        Inherits ExpressionVisitor
+
+        Protected Overrides Function VisitBinary(ByVal node As BinaryExpression) As Expression
+            Dim B As Expression = MyBase.VisitBinary(node)
+            Dim D As BinaryExpression = TryCast(B, BinaryExpression)
+            If D Is Nothing OrElse D.NodeType <> ExpressionType.Divide OrElse Not Enter(D.Left.Type) OrElse Not Enter(D.Right.Type) Then Return B
+            Return Expression.Divide(Expression.Convert(D.Left, GetType(Double)), Expression.Convert(D.Right, GetType(Double)))
+        End Function
+
+        Private Shared Function Enter(ByVal T As Type) As Boolean
+            Select Case Type.GetTypeCode(T)
+                Case TypeCode.Byte, TypeCode.SByte, TypeCode.Int16, TypeCode.UInt16, TypeCode.Int32, TypeCode.UInt32, TypeCode.Int64, TypeCode.UInt64
+                    Return True
+            End Select
+            Return False
+        End Function
+    End Class
 
     ''' <summary>'text' becomes "text" ('' inside it stands for one '); double-quoted text is kept.</summary>
     Private Shared Function Cometes(ByVal S As String) As String
@@ -81,15 +103,15 @@ End Class
 ''' <summary>A parsed expression; value evaluates it.</summary>
 Public Class opCode
 
-    Private ReadOnly Expressio As DynamicExpresso.Lambda
+    Private ReadOnly Expressio As [Delegate]
 
-    Friend Sub New(ByVal Lambda As DynamicExpresso.Lambda)
-        Expressio = Lambda
+    Friend Sub New(ByVal Compilada As [Delegate])
+        Expressio = Compilada
     End Sub
 
     Public ReadOnly Property value As Object
         Get
-            Return Expressio.Invoke()
+            Return Expressio.DynamicInvoke()
         End Get
     End Property
 
