@@ -4,7 +4,6 @@ Imports System.Data.Common
 
 Namespace OleDb
     Public Enum OleDbType
-        Empty = 0
         [Integer] = 3
         [Date] = 7
         VarChar = 200
