@@ -196,6 +196,22 @@ Public Class CatalegsTests
         End Try
     End Sub
 
+    ' La forma a la qual es torna (clic a la seva pestanya, o la que es mostra en tancar-ne una altra) torna a
+    ' carregar els seus missatges.
+    <Fact>
+    Public Sub TornarAUnaForma_CarregaElsSeusMissatges()
+        Dim T As F_TitularsM = Obrir(New F_TitularsM)
+        Dim G As F_GrupsM = Obrir(New F_GrupsM)
+        Assert.Equal("Voleu eliminar el grup", M_Forms.MSG(1))
+        T.Pane.ActiveContent = T
+        Application.DoEvents()
+        Assert.Equal("Voleu eliminar el titular", M_Forms.MSG(1))
+        G.Pane.ActiveContent = G
+        G.Close()
+        Application.DoEvents()
+        Assert.Equal("Voleu eliminar el titular", M_Forms.MSG(1))
+    End Sub
+
     ' Esborrar mentre s'edita la cel·la de la fila: la graella segueix mostrant les altres files.
     <Fact>
     Public Sub GrupsM_EsborrarMentreEsditaLaCella()

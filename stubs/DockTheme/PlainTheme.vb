@@ -170,8 +170,14 @@ Public Class PlainTheme
             Return p
         End Function
 
+        ' Under Mono a document brought to the front by its tab, or shown when another closes, raises no Activated as
+        ' on Windows: it is activated here, and its Activated raised where Mono's MDI activation leaves it out.
         Protected Overrides Sub EnsureTabVisible(content As IDockContent)
             Invalidate()
+            Dim f As Form = TryCast(content, Form)
+            If Not PlainDockWindow.EnMono OrElse f Is Nothing OrElse f.MdiParent Is Nothing OrElse f Is PlainDockWindow.Activat Then Return
+            f.Activate()
+            If f IsNot PlainDockWindow.Activat Then GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {EventArgs.Empty})
         End Sub
 
         Protected Overrides Sub OnRefreshChanges()
@@ -303,7 +309,9 @@ Public Class PlainTheme
     ' windows by region, so there the MdiClient is laid over the documents' content area instead, without scroll bars.
     Private Class PlainDockWindow
         Inherits DockWindow
-        Private Shared ReadOnly EnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+        Friend Shared ReadOnly EnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+        ' The document whose Activated was raised last (PlainStrip.EnsureTabVisible raises it for the one shown).
+        Friend Shared Activat As Form
 
         Public Sub New(dockPanel As DockPanel, dockState As DockState)
             MyBase.New(dockPanel, dockState)
@@ -314,7 +322,9 @@ Public Class PlainTheme
         ' cleared while taking the disposed document out: that handler is let go before the close goes on.
         Private Sub ContingutAfegit(sender As Object, e As DockContentEventArgs)
             Dim f As Form = TryCast(e.Content, Form)
-            If f IsNot Nothing Then AddHandler f.FormClosing, AddressOf Tancant
+            If f Is Nothing Then Return
+            AddHandler f.FormClosing, AddressOf Tancant
+            AddHandler f.Activated, Sub() Activat = f
         End Sub
 
         Private Shared Sub Tancant(sender As Object, e As FormClosingEventArgs)
