@@ -105,18 +105,26 @@ Public Class ConsultesTests
                  "'REVISAR', 'Revisar', 'CHECK', 'REVISAR_PO = [VALOR1]', 1, 'NUMBER', '', '', '', '', '', '', 0, 0",
                  "'POT', 'Potència mínima', 'CALCUL', 'POTENCIA_PO >= [CALCUL]', 1, 'NUMBER', '', '', '', '', 'NUMBER', '[VALOR1] / 2', 0, 0")
         Dim Exec As F_ConsultesExecMF = Nothing
-        Dim Cri As F_Cri_Dinamic = Executar_Consulta(Exec)
+        Dim Abans As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ca-ES")
+        Try
+            Dim Cri As F_Cri_Dinamic = Executar_Consulta(Exec)
 
-        Cri.Controls("TXT_CUPS_1").Text = "ES%"
-        CType(Cri.Controls("CMB_TIPUS_1"), ComboBox).SelectedValue = "R"
-        CType(Cri.Controls("CHK_REVISAR_1"), CheckBox).CheckState = CheckState.Checked
-        ' El càlcul divideix com Visual Basic: 5 / 2 és 2.5 (no 2), i la pòlissa de potència 2 no hi és.
-        Cri.Controls("TXT_POT_1").Text = "5"
-        Clicar(Cri, "B_ENDAVANT")
+            Cri.Controls("TXT_CUPS_1").Text = "ES%"
+            CType(Cri.Controls("CMB_TIPUS_1"), ComboBox).SelectedValue = "R"
+            CType(Cri.Controls("CHK_REVISAR_1"), CheckBox).CheckState = CheckState.Checked
+            ' El càlcul divideix com Visual Basic: 5 / 2 és 2.5 (no 2), escrit amb punt a l'SQL en la cultura
+            ' catalana, i la pòlissa de potència 2 no hi és.
+            Cri.Controls("TXT_POT_1").Text = "5"
+            Clicar(Cri, "B_ENDAVANT")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Abans
+        End Try
 
         Assert.Empty(Missatges)
         Assert.Equal({"ES001", "ES007"}, Files(Exec))
         Assert.Contains("DATAALTA_PO BETWEEN #01-01-2024# AND #12-31-2024#", M_Consultes.SQL_Consulta)
+        Assert.Contains("POTENCIA_PO >= 2.5", M_Consultes.SQL_Consulta)
     End Sub
 
     ' La feina: una connexió ODBC es defineix (i es copia) a Connexions i una consulta hi va.

@@ -1240,7 +1240,7 @@ Public Class F_Cri_Dinamic
                         Select Case CriteriaInfo.TIPUS_CALCUL_FQL
 
                             Case "NUMBER"
-                                CriteriResultat = Replace(CriteriResultat, "[CALCUL]", CriterioCalculNUMBER)
+                                CriteriResultat = Replace(CriteriResultat, "[CALCUL]", Replace(CriterioCalculNUMBER, ",", "."))
 
                             Case "DATE"
                                 CriteriResultat = Replace(CriteriResultat, "[CALCUL]", CriterioCalculDATE)
