@@ -162,6 +162,25 @@ Public Class ConsultesTests
         Assert.Equal({"2", "3"}, Files(Exec))
     End Sub
 
+    ' Un nom amb apòstrof escrit en un criteri de text (també al seu HAVING) o de càlcul troba la seva pòlissa.
+    <Theory>
+    <InlineData("TEXT")>
+    <InlineData("CALCUL")>
+    Public Sub CriteriEscrit_AmbApostrof_TrobaLaFila(ByVal Tipus As String)
+        Inserir("POLISSES", "C_CUPS_PO, NOM_PO", "'ES001', 'O''Brien'", "'ES002', 'Obrador'")
+        Consulta("SELECT C_CUPS_PO FROM POLISSES [CRITERIS] GROUP BY C_CUPS_PO, NOM_PO [INSTR_HAVING]", "INTERN", "'', '', ''",
+                 "'NOM', 'Nom', '" & Tipus & "', 'NOM_PO LIKE ''[VALOR1]''', 1, 'TEXT', '', '', '', '', '', '', 0, 0")
+        Executar(M_Connexio.BD, "UPDATE FORM_CRITERIS_LIN SET HAVING_FQL = 'NOM_PO = ''[VALOR1]'''")
+        Executar(M_Connexio.BD, "UPDATE CONSULTES_SQL SET SUFIXES_INSTR_HAVING_SQL = 'NOM_PO'")
+        Dim Exec As F_ConsultesExecMF = Nothing
+        Dim Cri As F_Cri_Dinamic = Executar_Consulta(Exec)
+        Cri.Controls("TXT_NOM_1").Text = "O'Brien"
+        Clicar(Cri, "B_ENDAVANT")
+
+        Assert.Empty(Missatges)
+        Assert.Equal({"ES001"}, Files(Exec))
+    End Sub
+
     ' Connexions: una fila rebutjada en desar-la (codi repetit), corregida després, es desa.
     <Fact>
     Public Sub Connexions_FilaRebutjadaICorregida_EsDesa()

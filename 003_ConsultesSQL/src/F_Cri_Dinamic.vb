@@ -559,8 +559,8 @@ Public Class F_Cri_Dinamic
 
                         CRITERI = CriteriaInfo.CAMP_FQL
 
-                        CRITERI = Replace(CRITERI, "[VALOR1]", Valor_De_Text_1)
-                        CRITERI = Replace(CRITERI, "[VALOR2]", Valor_De_Text_2)
+                        CRITERI = Replace(CRITERI, "[VALOR1]", Replace(Valor_De_Text_1, "'", "''"))
+                        CRITERI = Replace(CRITERI, "[VALOR2]", Replace(Valor_De_Text_2, "'", "''"))
 
                         CRITERI = ProcessarCalcul(CRITERI, CriteriaInfo, Valor_De_Text_1, Valor_De_Text_2)
 
@@ -715,8 +715,8 @@ Public Class F_Cri_Dinamic
 
                         CRITERI = CriteriaInfo.CAMP_FQL
 
-                        CRITERI = Replace(CRITERI, "[VALOR1]", Valor_De_Text_3)
-                        CRITERI = Replace(CRITERI, "[VALOR2]", Valor_De_Text_4)
+                        CRITERI = Replace(CRITERI, "[VALOR1]", Replace(Valor_De_Text_3, "'", "''"))
+                        CRITERI = Replace(CRITERI, "[VALOR2]", Replace(Valor_De_Text_4, "'", "''"))
 
                         CRITERI = ProcessarCalcul(CRITERI, CriteriaInfo, Valor_De_Text_3, Valor_De_Text_4)
 
@@ -1281,8 +1281,8 @@ Public Class F_Cri_Dinamic
 
             Select Case CriteriaInfo.TIPUS_VALORS_FQL
                 Case "NUMBER", "TEXT"
-                    InstrHavingSTR = Replace(InstrHavingSTR, "[VALOR1]", VALOR1)
-                    InstrHavingSTR = Replace(InstrHavingSTR, "[VALOR2]", VALOR2)
+                    InstrHavingSTR = Replace(InstrHavingSTR, "[VALOR1]", Replace(VALOR1, "'", "''"))
+                    InstrHavingSTR = Replace(InstrHavingSTR, "[VALOR2]", Replace(VALOR2, "'", "''"))
 
                 Case "DATE"
                     VALOR1_DATESTR = Replace("[VALOR1]", "[VALOR1]", "CFecha('" & VALOR1 & "')")
