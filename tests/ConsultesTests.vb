@@ -162,6 +162,30 @@ Public Class ConsultesTests
         Assert.Equal({"2", "3"}, Files(Exec))
     End Sub
 
+    ' La feina: després d'una consulta a una connexió OLEDB externa, una consulta a INTERN llegeix la base pròpia.
+    <Fact>
+    Public Sub ConnexioOLEDBExterna_DespresInterna_LlegeixLaBasePropia()
+        Dim Externa As String = Path.Combine(Carpeta, "externa.mdb")
+        Using C As New SqliteConnection("Data Source=" & Externa & ";Version=3")
+            C.Open()
+            Using Ordre As New SqliteCommand("CREATE TABLE POLISSES (C_CUPS_PO TEXT); INSERT INTO POLISSES VALUES ('EXT01');", C)
+                Ordre.ExecuteNonQuery()
+            End Using
+        End Using
+        Inserir("POLISSES", "C_CUPS_PO", "'ES001'")
+        Inserir("CONNEXIONS", "CODI_BD, DESC_BD, TIPUS_BD, CONN_BD, RUTA_BD", "'EXT', 'Externa', 'OLEDB', 'Provider=Microsoft.ACE.OLEDB.12.0;Data Source=', '" & Externa & "'")
+        Inserir("CONSULTES_SQL", "CODI_SQL, DESC_SQL, TEXT_SQL, CONNEXIO_SQL", "'SQE', 'Externa', 'SELECT C_CUPS_PO FROM POLISSES', 'EXT'", "'SQI', 'Interna', 'SELECT C_CUPS_PO FROM POLISSES', 'INTERN'")
+        Dim Exec As New F_ConsultesExecMF With {.AZ_5333883349634344 = 19620328}
+        Exec.Show()
+        Application.DoEvents()
+        For Each Pas As String() In {({"SQE", "EXT01"}), ({"SQI", "ES001"})}
+            CType(Exec.Controls("CMB_CONSULTA"), ComboBox).SelectedValue = Pas(0)
+            Clicar(Exec, "B_Executar")
+            Assert.Equal({Pas(1)}, Files(Exec))
+        Next
+        Assert.Empty(Missatges)
+    End Sub
+
     ' Un nom amb apòstrof escrit en un criteri de text (també al seu HAVING) o de càlcul troba la seva pòlissa.
     <Theory>
     <InlineData("TEXT")>
