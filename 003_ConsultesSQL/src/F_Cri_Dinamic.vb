@@ -1189,6 +1189,7 @@ Public Class F_Cri_Dinamic
             Next
 
         Catch ex As Exception
+            If MyReader IsNot Nothing Then MyReader.Close()
             MessageBox.Show(ex.Message, "F_Cri_Dinamic.GenerarCamps", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -1329,7 +1330,8 @@ Public Class F_Cri_Dinamic
             IN2 = InStr(CriteriResultat, "{")
 
             While IN2 > 0
-                IN1 = InStr(CriteriResultat, "}")
+                IN1 = InStr(IN2, CriteriResultat, "}")
+                If IN1 = 0 Then Exit While
                 INICI = Strings.Left(CriteriResultat, IN2 - 1)
                 MIG = Mid(CriteriResultat, IN2, IN1 - IN2 + 1)
                 FINAL = Mid(CriteriResultat, IN1 + 1)
