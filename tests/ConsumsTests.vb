@@ -292,6 +292,39 @@ Public Class ConsumsTests
         Assert.Single(Missatges)
     End Sub
 
+    ' Un altre usuari canvia un altre camp: aquest es marca, l'edició es manté i es desa en tornar a tancar.
+    <Fact>
+    Public Sub Consum_ConflicteMarcaElCampDelAltreIDesaEnTornarATancar()
+        Dim Sel As F_ConsumsSel = Obrir(New F_ConsumsSel)
+        Cerca(Sel)
+        Dim F As F_Consum = ObrirLinia(Sel, "1/1/1")
+        Escriure(F, "TXTN_COST_EXCES_POTENCIA_FL", "99")
+        Dades("UPDATE FACTURALIN SET ACTIVA1_FL = 7 WHERE ID_FACTURA_FL = 1 AND ID_FULL_FL = 1 AND LINIA_FL = 1")
+        Clicar(F, "B_Sortir")
+        Assert.False(F.IsDisposed)
+        Assert.Equal(Color.Red, Ctl(Of TextBox)(F, "TXTN_ACTIVA1_FL").BackColor)
+        Assert.Equal(99.0, CDbl(Ctl(Of TextBox)(F, "TXTN_COST_EXCES_POTENCIA_FL").Text))
+        Clicar(F, "B_Sortir")
+        Assert.True(F.IsDisposed)
+        Assert.Equal("99", Camp("COST_EXCES_POTENCIA_FL"))
+        Assert.Single(Missatges)
+    End Sub
+
+    ' Un altre usuari esborra la línia mentre s'edita: s'avisa un cop i després es tanca.
+    <Fact>
+    Public Sub Consum_LiniaEsborradaMentreSEditaEsTancaAlSegonCop()
+        Dim Sel As F_ConsumsSel = Obrir(New F_ConsumsSel)
+        Cerca(Sel)
+        Dim F As F_Consum = ObrirLinia(Sel, "1/1/1")
+        Escriure(F, "TXTN_COST_EXCES_POTENCIA_FL", "99")
+        Dades("DELETE * FROM FACTURALIN WHERE ID_FACTURA_FL = 1 AND ID_FULL_FL = 1 AND LINIA_FL = 1")
+        Clicar(F, "B_Sortir")
+        Assert.False(F.IsDisposed)
+        Clicar(F, "B_Sortir")
+        Assert.True(F.IsDisposed)
+        Assert.Single(Missatges)
+    End Sub
+
     <Fact>
     Public Sub Consum_SenseLlicenciaNomesLectura()
         Dim Sel As F_ConsumsSel = Obrir(New F_ConsumsSel, 0)
@@ -304,6 +337,7 @@ Public Class ConsumsTests
         Assert.True(Ctl(Of TextBox)(F, "TXTN_COST_EXCES_POTENCIA_FL").ReadOnly)
         Assert.False(Ctl(Of ComboBox)(F, "CMB_VALIDAT_FL").Enabled)
         Assert.False(Ctl(Of CheckBox)(F, "CHK_EN_ALERTA_FL").Enabled)
+        Assert.False(Ctl(Of DateTimePicker)(F, "DT_DATA_FACTURA_FL").Enabled)
         Assert.True(Ctl(Of Button)(F, "B_Sortir").Enabled)
         Clicar(F, "B_Sortir")
         Assert.True(F.IsDisposed)

@@ -42,6 +42,8 @@ Partial Public Class F_Consum
                 DirectCast(CtrlPermisos, CheckBox).Enabled = False
               ElseIf TypeOf (CtrlPermisos) Is Button Then
                 DirectCast(CtrlPermisos, Button).Enabled = False
+              ElseIf TypeOf (CtrlPermisos) Is DateTimePicker Then
+                DirectCast(CtrlPermisos, DateTimePicker).Enabled = False
               End If
           End Select
         Next
@@ -103,8 +105,12 @@ Partial Public Class F_Consum
 
     Catch ex As DBConcurrencyException
 
-      ' On a concurrency conflict, refill DT from the database. Fill returns the number of rows it
-      ' added or refreshed, so 0 means the record is no longer there.
+      ' On a concurrency conflict, refill DT from the database. The key lets Fill find the row, and
+      ' PreserveChanges keeps the user's values as current and takes the database's as original.
+      ' Fill returns the number of rows it added or refreshed, so 0 means the record is no longer
+      ' there.
+      DT.PrimaryKey = {DT.Columns("ID_FACTURA_FL"), DT.Columns("ID_FULL_FL"), DT.Columns("LINIA_FL")}
+      DA.FillLoadOption = LoadOption.PreserveChanges
       Dim di As Integer = DA.Fill(DT) 'Provem de cridar al refresh, per actualitzar les dades del DT i poder realitzar un update del DT. 
 
       'PODEN SUCCEIR 2 COSES CORR0MPER quan di=0 el cas es que algu l'hagi esborrat els get change el filtrem i tot fi de proces
@@ -115,9 +121,10 @@ Partial Public Class F_Consum
           ' The row was already deleted here, so accept the deletion and retry the save.
           Guardar(DT.Rows(0))
         Else
-          ' Drop the row locally, then pass the conflict to the caller.
-          ex.Row.Delete()
-          ex.Row.AcceptChanges()
+          ' Drop the form's row (ex.Row is the GetChanges copy), then pass the conflict to the
+          ' caller.
+          DT.Rows(0).Delete()
+          DT.Rows(0).AcceptChanges()
           ' A Throw inside this Catch is not handled by the Catch ex As Exception below. It goes
           ' up to whoever called Guardar.
           Throw ex
@@ -127,8 +134,9 @@ Partial Public Class F_Consum
         Dim i As Integer
         regact = DT.Rows(0)
 
-        ' Every column whose current value differs from its original value after the refill gets
-        ' its control painted red, so the user sees which fields do not match.
+        ' Every column whose current value (the user's) differs from its original value (the
+        ' database's) after the refill gets its control painted red, so the user sees which fields
+        ' do not match. The next save then sends the user's values.
         For i = 0 To DT.Columns.Count - 1
           ' Values are compared as strings. DBNull.ToString gives "", so a null and an empty
           ' string count as equal and are not highlighted.
