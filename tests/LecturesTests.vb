@@ -244,7 +244,9 @@ Public Class LecturesTests
         Assert.Equal(180, CDbl(Valor(M_Connexio.BD, "SELECT LECT_ACTIVA_P1_LEL" & Linia)))
         Assert.Equal(80, CDbl(Valor(M_Connexio.BD, "SELECT CONSUM_ACTIVA_P1_LEL" & Linia)))
         Assert.Equal(5, CDbl(Valor(M_Connexio.BD, "SELECT CONSUM_REACTIVA_P1_LEL" & Linia)))
-        Assert.Equal(180 + 300 + 450 + 600 + 750 + 900, CDbl(Valor(M_Connexio.BD, "SELECT TOTAL_CONSUM_ACTIVA_LEL" & Linia)))
+        ' Els totals són dels consums del període, no de les lectures del comptador.
+        Assert.Equal(80 + 100 + 150 + 200 + 250 + 300, CDbl(Valor(M_Connexio.BD, "SELECT TOTAL_CONSUM_ACTIVA_LEL" & Linia)))
+        Assert.Equal(1080 / Math.Sqrt(1080 ^ 2 + 105 ^ 2), CDbl(Valor(M_Connexio.BD, "SELECT COSPHI_LEL" & Linia)), 9)
         ' La llista que l'ha obert mostra la lectura desada.
         Assert.Equal({"180", "100"}, Columna(F, "G1", "LECT_ACTIVA_P1_LEL"))
         F.Close()

@@ -273,10 +273,9 @@ Public Module M_GrupLectures
 
         'Calcul cosphi
         Dim COSPHI As Double
-        ' These totals add the six readings entered on the form, not the consumptions computed
-        ' above.
-        Dim TOTAL_ACTIVA As Double = LECT_ACTIVA_P1_AVUI + LECT_ACTIVA_P2_AVUI + LECT_ACTIVA_P3_AVUI + LECT_ACTIVA_P4_AVUI + LECT_ACTIVA_P5_AVUI + LECT_ACTIVA_P6_AVUI
-        Dim TOTAL_REACTIVA As Double = LECT_REACTIVA_P1_AVUI + LECT_REACTIVA_P2_AVUI + LECT_REACTIVA_P3_AVUI + LECT_REACTIVA_P4_AVUI + LECT_REACTIVA_P5_AVUI + LECT_REACTIVA_P6_AVUI
+        ' These totals add the six consumptions computed above.
+        Dim TOTAL_ACTIVA As Double = CONSUM_ACTIVA_P1 + CONSUM_ACTIVA_P2 + CONSUM_ACTIVA_P3 + CONSUM_ACTIVA_P4 + CONSUM_ACTIVA_P5 + CONSUM_ACTIVA_P6
+        Dim TOTAL_REACTIVA As Double = CONSUM_REACTIVA_P1 + CONSUM_REACTIVA_P2 + CONSUM_REACTIVA_P3 + CONSUM_REACTIVA_P4 + CONSUM_REACTIVA_P5 + CONSUM_REACTIVA_P6
         ' Apparent energy is the hypotenuse of the active and reactive totals. For example, 30 and
         ' 40 give 50.
         Dim ENERGIA_APARENT As Double = Math.Sqrt((TOTAL_ACTIVA ^ 2) + (TOTAL_REACTIVA ^ 2))
