@@ -1,4 +1,5 @@
 Imports MelviTor
+Imports WeifenLuo.WinFormsUI.Docking
 Imports Xunit
 
 ''' <summary>
@@ -151,6 +152,46 @@ Public Class BDTests
         Assert.Equal(4, Comptar("LECTURACOMPTAELLIN", "ID_LECTURACOMPTAEL_LEL = 1"))
         Assert.Equal(4, Comptar("LECTURACUPSLIN", "ID_LECTURACUPS_LL = 1"))
         Assert.Null(M_Connexio.TR)
+    End Sub
+
+    ' Un error en esborrar un full (aquí les línies de CUPS refusen l'esborrat) també ho desfà tot, capçaleres incloses.
+    <Fact>
+    Public Sub EsborrarGrupLectures_UnErrorEnUnFullHoDesfaTot()
+        GrupLectures(1)
+        Executar(M_Connexio.BD, "CREATE TRIGGER BLOQUEJAT BEFORE DELETE ON LECTURACUPSLIN BEGIN SELECT RAISE(ABORT, 'Bloquejat'); END")
+
+        Assert.False(M_BD.Esborrar_Grup_Lectures(1))
+
+        Assert.Equal({1, 2, 4, 1, 2, 4}, FilesDelGrup(1))
+        Assert.Null(M_Connexio.TR)
+    End Sub
+
+    ' El país d'un client que no en té és "", com la descripció d'un client sense raó social.
+    <Fact>
+    Public Sub PaisClientPotencial_SensePais()
+        Inserir("CLIENTS", "NIF_CLI, CIF_CLI", "'B10000000', 'B10000000'")
+        Assert.Equal("", M_BD.Pais_Client_Potencial("B10000000"))
+    End Sub
+
+    ' Els texts DOCK_ del formulari: "DOCK_X." és el títol de la pestanya i "DOCK_X.CONTROL" el text del control.
+    <Fact>
+    Public Sub CarregarTextsDocks_TitolIControls()
+        Executar(M_Connexio.DL, "INSERT INTO TEXTS (F_OBJECT, F_CONTROL, F_TEXT, F_LANGUAGE) VALUES ('F_PROVA', 'DOCK_GESTIO.', 'Gestió', 0)")
+        Executar(M_Connexio.DL, "INSERT INTO TEXTS (F_OBJECT, F_CONTROL, F_TEXT, F_LANGUAGE) VALUES ('F_PROVA', 'DOCK_GESTIO.L_TITOL', 'Consultes', 0)")
+        M_Permisos.V_Language = 0
+        ' Un error es mostra en un quadre de missatge, que es tanca perquè la prova no s'aturi.
+        Dim Rellotge As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler Rellotge.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(F) F.GetType.Name.Contains("MessageBox")).ToList.ForEach(Sub(F) F.Close())
+
+        Using Formulari As New Form With {.Name = "F_Prova"}, Dock As New DockContent With {.Name = "Dock_Gestio", .TopLevel = False}
+            Dim Titol As New Label With {.Name = "L_Titol"}
+            Dock.Controls.Add(Titol)
+            Formulari.Controls.Add(Dock)
+            M_Forms.Carregar_Texts_Docks_Form(Formulari)
+            Rellotge.Dispose()
+            Assert.Equal("Gestió", Dock.TabText)
+            Assert.Equal("Consultes", Titol.Text)
+        End Using
     End Sub
 
     ' Els missatges MSG.n del formulari i de l'idioma de l'usuari van a MSG(n); els altres no.

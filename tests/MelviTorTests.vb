@@ -35,4 +35,33 @@ Public Class MelviTorTests
         Assert.Equal(Esperat, M_Comuns.CONDICIO_DATA_PERIODE("INICI", "FI", Selector(Desde, Desde_Marcat), Selector(Fins, Fins_Marcat)))
     End Sub
 
+    ' Les cerques en una graella lligada a una taula salten les cel·les nul·les i la línia en blanc de fila nova.
+    <Fact>
+    Public Sub CercaAGraella_SaltaNulsIFilaNova()
+        Dim DT As New DataTable
+        DT.Columns.Add("CODI", GetType(Integer))
+        DT.Columns.Add("NOM", GetType(String))
+        DT.Rows.Add(DBNull.Value, DBNull.Value)
+        DT.Rows.Add(1, "Un")
+        Using Formulari As New Form, G As New DataGridView With {.DataSource = DT}
+            Formulari.Controls.Add(G)
+            Formulari.Show()
+            Assert.Equal(1, M_Class.FindStringValue(G, "NOM", "Un").Index)
+            Assert.Equal(1, M_Class.FindIntegerValue(G, "CODI", 1).Index)
+            Assert.Null(M_Class.FindIntegerValue(G, "CODI", 0))
+        End Using
+    End Sub
+
+    ' Posicio en una graella buida (sense línia de fila nova) la deixa sense cel·la actual.
+    <Fact>
+    Public Sub Posicio_GraellaBuida()
+        Using Formulari As New Form, G As New DataGridView With {.AllowUserToAddRows = False}
+            G.Columns.Add("CODI", "Codi")
+            Formulari.Controls.Add(G)
+            Formulari.Show()
+            M_Forms.Posicio(G, 2)
+            Assert.Null(G.CurrentCell)
+        End Using
+    End Sub
+
 End Class

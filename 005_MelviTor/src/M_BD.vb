@@ -130,7 +130,7 @@ Public Module M_BD
         ' OLE DB matches ? placeholders by position, not by name. A Nothing argument is sent as an
         ' empty string.
         CMD.Parameters.AddWithValue("@CLIENT", If(CLIENT, ""))
-        RES = CStr(CMD.ExecuteScalar)
+        RES = CStr(NN(CMD.ExecuteScalar, ""))
 
         Return RES
     End Function
@@ -162,10 +162,11 @@ Public Module M_BD
 
         If RD.Read Then
             ' A missing parameter and one stored as empty both come back as "".
-            Return CStr(RD("VALOR_CFG"))
+            CarregarParametreConfig = CStr(RD("VALOR_CFG"))
         Else
-            Return ""
+            CarregarParametreConfig = ""
         End If
+        RD.Close() : CMD.Dispose()
     End Function
 
     ''' <summary>
@@ -187,6 +188,7 @@ Public Module M_BD
         While RD.Read
             Diccionari.Add(CStr(RD("PARAMETRE_CFG")), CStr(RD("VALOR_CFG")))
         End While
+        RD.Close() : CMD.Dispose()
 
         Return Diccionari
     End Function
@@ -442,7 +444,7 @@ Public Module M_BD
     ''' <summary>
     ''' Deletes one sheet's lines and then the sheet itself, for both the COMPTAEL and the CUPS
     ''' tables. It opens no transaction of its own. Returns True if either sheet delete removed
-    ''' rows. Exceptions return False instead of propagating.
+    ''' rows. Exceptions go on to the caller, which rolls its transaction back.
     ''' </summary>
     Public Function Esborrar_Grup_Lectures_Full(ByVal ID_GRUP_LECTURES As Integer, ByVal ID_GRUP_LECTURES_FULL As Integer) As Boolean
         Dim strSQL As String
@@ -513,7 +515,7 @@ Public Module M_BD
             End If
 
         Catch ex As Exception
-            Return False
+            Throw
 
         Finally
             If Not CMD Is Nothing Then

@@ -32,12 +32,13 @@ Public Module M_Class
     End Class
 
     ''' <summary>
-    ''' Returns the first row whose cell text equals VALOR, or Nothing when no row matches.
+    ''' Returns the first row whose cell text equals VALOR, or Nothing when no row matches. Null
+    ''' cells and the grid's blank new-row line are skipped.
     ''' </summary>
     Public Function FindStringValue(ByRef dgv As DataGridView, ByVal CAMP As String, ByVal VALOR As String) As DataGridViewRow
         Dim RESP As DataGridViewRow
         For Each row As DataGridViewRow In dgv.Rows
-            If CStr(row.Cells(CAMP).Value) = VALOR Then
+            If Not row.IsNewRow AndAlso Not IsDBNull(row.Cells(CAMP).Value) AndAlso CStr(row.Cells(CAMP).Value) = VALOR Then
                 RESP = row
                 Return RESP
             End If
@@ -48,7 +49,7 @@ Public Module M_Class
     Public Function FindIntegerValue(ByRef dgv As DataGridView, ByVal CAMP As String, ByVal VALOR As Integer) As DataGridViewRow
         Dim RESP As DataGridViewRow
         For Each row As DataGridViewRow In dgv.Rows
-            If CInt(row.Cells(CAMP).Value) = VALOR Then
+            If Not row.IsNewRow AndAlso Not IsDBNull(row.Cells(CAMP).Value) AndAlso CInt(row.Cells(CAMP).Value) = VALOR Then
                 RESP = row
                 Return RESP
             End If

@@ -93,12 +93,14 @@ Public Module M_Comuns
                     If Val(RD("CODI")) = N_ACTUAL Then
                         N_ACTUAL = N_ACTUAL + 1
                     Else
+                        RD.Close()
                         Return N_ACTUAL
                     End If
                 Else
                     If Val(RD("CODI")) = N_ACTUAL Then
                         N_ACTUAL = N_ACTUAL + 1
                     Else
+                        RD.Close()
                         Return N_ACTUAL.ToString.PadLeft(LONGITUD, "0")
                     End If
                 End If
@@ -197,6 +199,7 @@ Public Module M_Comuns
             RD = Nothing
             Return Valor_Camp_1
         Catch ex As Exception
+            If RD IsNot Nothing Then RD.Close()
             MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try

@@ -50,10 +50,13 @@ Public Module M_Connexio
 
         FileOpen(1, RutaLocal & INI, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
 
-        For i = 1 To 2
-            linies(i) = LineInput(1)
-        Next
-        FileClose(1)
+        Try
+            For i = 1 To 2
+                linies(i) = LineInput(1)
+            Next
+        Finally
+            FileClose(1)
+        End Try
         BBDD = linies(1)
         GalriVioFontSize = 8.25
         If IsNumeric(linies(2)) Then

@@ -43,8 +43,8 @@ Public Module M_Forms
                 CTRL = rs("F_CONTROL").ToString.ToUpper
                 missatge_Cat = rs("F_TEXT").ToString
                 ' The suffix is converted to Short implicitly, so "MSG.12" fills MSG(12). A
-                ' non-numeric suffix or a number outside 0-99 throws. The Catch then shows the
-                ' error and the rest of the rows are not loaded.
+                ' non-numeric suffix or a number outside 0-99 throws. The Catch then closes the
+                ' reader, shows the error and the rest of the rows are not loaded.
                 num_msg = Replace(CTRL, "MSG.", "")
                 ' Omplir Array de Missatges
                 MSG(num_msg) = missatge_Cat
@@ -53,6 +53,7 @@ Public Module M_Forms
             rs = Nothing
             cmdDB = Nothing
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
             MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -85,6 +86,8 @@ Public Module M_Forms
                 End If
             End If
         Catch ex As Exception
+            ' An empty grid has no last row, so its current cell stays as it is.
+            If DGV.Rows.Count = 0 Then Exit Sub
             ' de vegades col·locar DGV.CurrentRow i ens cau el programa
             ' per estar a una fila no vàlida, per exemple ... 
             ' el cas de "Nou registre a GridView"
@@ -246,6 +249,7 @@ Public Module M_Forms
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
             MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -463,10 +467,10 @@ Public Module M_Forms
                     tp.Text = Descripcio
                 Else
                     ' Control de DataGrid
-                    If CTRL Like "G_*" Then
+                    If CTRL Like "G_*.*" Then
                         Dim G As String = CTRL
-                        ' Needs a dot after the grid name. Without one, InStr returns 0 and Left
-                        ' gets -1, which throws and stops the remaining rows.
+                        ' Needs a dot after the grid name. A G_ name without one is a control
+                        ' whose text is set below.
                         CTRL = Left(G, InStr(1, G, ".") - 1) ' Agafarà del DG1.2 el DG1
                         num_columna = Mid(G, InStr(1, G, ".") + 1) ' Agafarà del DG1.2 el 2
                         v_column = CType(tp.Controls(CTRL), DataGridView).Columns(num_columna)
@@ -490,6 +494,7 @@ Public Module M_Forms
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
             MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -505,7 +510,7 @@ Public Module M_Forms
             OBJ = i_form.Name.ToUpper
             ' Carrega de Texts
             cmdDB = DL.CreateCommand
-            cmdDB.CommandText = "SELECT F_CONTROL, TEXT FROM TEXTS WHERE F_OBJECT = ? AND F_CONTROL LIKE 'DOCK_%' AND F_LANGUAGE = ?"
+            cmdDB.CommandText = "SELECT F_CONTROL, F_TEXT FROM TEXTS WHERE F_OBJECT = ? AND F_CONTROL LIKE 'DOCK_%' AND F_LANGUAGE = ?"
             cmdDB.Parameters.AddWithValue("?", OBJ)
             cmdDB.Parameters.AddWithValue("?", M_Permisos.V_Language)
             rs = cmdDB.ExecuteReader
@@ -517,7 +522,7 @@ Public Module M_Forms
                 ' the dock's TabText instead.
                 F_Dock = Mid(F_Control, 1, pos - 1)
                 texte = Mid(F_Control, pos + 1)            ' TabPage al que es vol accedir
-                Text = rs("TEXT").ToString
+                Text = rs("F_TEXT").ToString
                 ' Dock_Gestio.ConteGestio
                 If texte = "" Then
                     CType(i_form.Controls(F_Dock), DockContent).TabText = Text
@@ -587,7 +592,7 @@ Public Module M_Forms
                     ' remaining rows are not applied.
                     v_itemMenu = Ref_ToolStripMenuItem(CTRL, v_menu)
                     v_itemMenu.Text = Descripcio
-                ElseIf CTRL Like "G*" Then
+                ElseIf CTRL Like "G*.*" Then
                     ' Control de DataGrid
                     Dim G As String = CTRL
                     CTRL = Left(G, InStr(1, G, ".") - 1) ' Agafarà del DG1.2 el DG1
@@ -606,6 +611,7 @@ Public Module M_Forms
         Catch ex As Exception
             ' CTRL is added so the message shows which row failed. Rows after the failing one are
             ' not applied.
+            If rs IsNot Nothing Then rs.Close()
             MessageBox.Show(ex.Message & " " & CTRL, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
