@@ -229,6 +229,7 @@ Public Class ImportarTests
         Assert.Contains("No han estat informats tots els camps! Falten [IVA1]", Text)
         Assert.Contains("ARXIU NO RECONEGUT (no es pot llegir, o A1 del primer full no és EMP, SECTOR ni RUTA:) : desconegut.xlsx", Text)
         Assert.Contains("Data en blanc. Comptador 000000000002", Text)
+        Assert.DoesNotContain("ARXIU IMPORTAT", Text)
         Assert.Equal("0", Fila("SELECT COUNT(*) FROM FACTURALIN")(0))
         Assert.Equal({"0", "0", "1"}, Fila("SELECT (SELECT COUNT(*) FROM LECTURACOMPTAELCAP), (SELECT COUNT(*) FROM LECTURACOMPTAELLIN), (SELECT COUNT(*) FROM LECTURACUPSCAP)"))
         F.Close()

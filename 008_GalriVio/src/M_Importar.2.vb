@@ -855,8 +855,10 @@ Partial Public Module M_Importar
             If Not XLWorkbook Is Nothing Then
                 XLWorkbook.Close()
             End If
-            XLApp.Workbooks.Close()
-            XLApp.Quit()
+            If Not XLApp Is Nothing Then
+                XLApp.Workbooks.Close()
+                XLApp.Quit()
+            End If
             If Not Rng Is Nothing Then Marshal.ReleaseComObject(Rng)
             If Not XLSheet Is Nothing Then Marshal.ReleaseComObject(XLSheet)
             If Not XLWorkbook Is Nothing Then Marshal.ReleaseComObject(XLWorkbook)
@@ -895,10 +897,12 @@ Partial Public Module M_Importar
             ' import succeeded or failed.
             NUM_ARXIU = Registre_FACTURACAP(ARXIU, False)
 
-            Log("ARXIU IMPORTAT: " & ARXIU, Arxiu_Log)
-            CType(FRM.MdiParent, Dependencies.I_Principal).Text_SS("ARXIU IMPORTAT: " & ARXIU)
-            ' A failed file is already in the error folder.
-            If Not Error_Detectat Then MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_HIST") & "\" & ARXIU)
+            ' A failed file is already in the error folder, with its error logged.
+            If Not Error_Detectat Then
+                Log("ARXIU IMPORTAT: " & ARXIU, Arxiu_Log)
+                CType(FRM.MdiParent, Dependencies.I_Principal).Text_SS("ARXIU IMPORTAT: " & ARXIU)
+                MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_HIST") & "\" & ARXIU)
+            End If
 
         End Try
 

@@ -683,8 +683,10 @@ Partial Public Module M_Importar
                 Workbook.Close(Nothing, Nothing, Nothing)
             End If
 
-            Xl.Workbooks.Close()
-            Xl.Quit()
+            If Not Xl Is Nothing Then
+                Xl.Workbooks.Close()
+                Xl.Quit()
+            End If
 
             If Not R Is Nothing Then Marshal.ReleaseComObject(R)
             If Not Sheet Is Nothing Then Marshal.ReleaseComObject(Sheet)
@@ -727,11 +729,13 @@ Partial Public Module M_Importar
             System.GC.WaitForPendingFinalizers()
             NUM_ARXIU = Registre_FACTURACAP(ARXIU, False)
 
-            Log("ARXIU IMPORTAT: " & ARXIU, Arxiu_Log)
-            DirectCast(FRM.MdiParent, I_Principal).Text_SS("ARXIU IMPORTAT: " & ARXIU)
+            ' A failed file is already in the error folder, with its error logged.
+            If Not Error_Detectat Then
+                Log("ARXIU IMPORTAT: " & ARXIU, Arxiu_Log)
+                DirectCast(FRM.MdiParent, I_Principal).Text_SS("ARXIU IMPORTAT: " & ARXIU)
 
-            ' A failed file is already in the error folder.
-            If Not Error_Detectat Then MelviTor.M_Fitxers.MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_HIST") & "\" & ARXIU)
+                MelviTor.M_Fitxers.MoureFitxer(RUTA_ARXIU & "\" & ARXIU, DictConfig("RUTA_FACTURES_HIST") & "\" & ARXIU)
+            End If
         End Try
 
     End Sub
