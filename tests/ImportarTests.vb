@@ -148,10 +148,10 @@ Public Class ImportarTests
         Return (Nom, Totes.ToArray)
     End Function
 
-    ' Una factura BT: el full FA05 (districte 05) amb una línia per estat.
+    ' Una factura BT: el full FA05 (districte 05) amb una línia per estat (la S sense adreça).
     Private Function FacturaBT(ByVal Capcalera As List(Of String)) As (String, Object()())
         Dim Linia = Function(Estat As String, Data As Date) New Dictionary(Of String, Object) From {
-            {"EMP", "E1"}, {"CONTR", "C1"}, {"CUPS EXT", "ES0001"}, {"DIREC", "Carrer Major 1"}, {"POT.CON1", 10}, {"POT.CON2", 15},
+            {"EMP", "E1"}, {"CONTR", "C1"}, {"CUPS EXT", "ES0001"}, {"DIREC", If(Estat = "N", "Carrer Major 1", Nothing)}, {"POT.CON1", 10}, {"POT.CON2", 15},
             {"POT.CON3", 12}, {"L. DES. P. A. 1/ PUNTA", 100}, {"L. HAS. P. A. 1/ PUNTA", 400}, {"ACT.TOT", 1000}, {"IMP.FINAL", 150},
             {"FFACTURA", Data}, {"F.DES", "20240101"}, {"F.HAS", "20240131"}, {"TARIFA ATR", "2.0TD"}, {"EST", Estat}}
         Return Full("FA05", Capcalera, 1, Linia("N", #2/5/2024#), Linia("S", #3/5/2024#))

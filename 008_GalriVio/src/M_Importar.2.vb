@@ -511,7 +511,7 @@ Partial Public Module M_Importar
                         Columna_Avui = DictCols("CUPS EXT")
                         CUPS = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
                         Columna_Avui = DictCols("DIREC")
-                        DIRECCIO = CStr(CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value).Trim
+                        DIRECCIO = Trim(CStr(CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value))
                         Columna_Avui = DictCols("POT.CON1")
                         VISOR_P6 = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
                         Columna_Avui = DictCols("POT.CON2")
