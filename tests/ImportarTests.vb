@@ -161,9 +161,11 @@ Public Class ImportarTests
 #End Region
 
     ' Factura BT, factura MT i lectures deixades a la bústia: cada llibre a les seves taules i a
-    ' l'històric, la pòlissa al dia, l'alerta N-S-Y resolta; un segon cop el mateix full se salta.
+    ' l'històric, la pòlissa al dia, l'alerta N-S-Y resolta, les lectures amb el consum des de
+    ' l'anterior; un segon cop el mateix full se salta.
     <Fact>
     Public Sub Importar_FacturesILecturesAlHistoric()
+        Dades("INSERT INTO LECTURACUPSLIN (ID_LECTURACUPS_LL, ID_FULL_LL, LINIA_LL, C_CUPS_LL, DATA_LECTURA_LL, LECT_ACTIVA_P1_LL, LECT_REACTIVA_P1_LL) VALUES (99, 1, 4, 'ES0001', #12-31-2023#, 100, 50)")
         Dim F As GalriVio.F_PConfigMFS = Configurar()
         Llibre("factura_bt.xlsx", FacturaBT(CapBT))
         Dim CapMT As List(Of String) = (New List(Of String) From {"SECTOR"}).Concat(Capcaleres("CadenaCampsObligatoris_MT")).ToList
@@ -173,7 +175,7 @@ Public Class ImportarTests
             {"TCONFAC1", 500}, {"ICONFAC1", 800}, {"TCONFAC2", 518}, {"ICONFAC2", 300}}))
         Dim CapL As List(Of String) = Capcaleres("CadenaCampsObligatoris_LECTURES")
         Llibre("lectures.xlsx", Full("R1", CapL, 3,
-            New Dictionary(Of String, Object) From {{"ID_COMPTADOR", "ES0001"}, {"DATA_LECTURA", #1/31/2024#}, {"ACTIVA_P1", 400}, {"REACTIVA_P1", 50}, {"OBSR", "ok"}},
+            New Dictionary(Of String, Object) From {{"ID_COMPTADOR", "ES0001"}, {"DATA_LECTURA", #1/31/2024#}, {"ACTIVA_P1", 400}, {"REACTIVA_P1", 450}, {"OBSR", "ok"}},
             New Dictionary(Of String, Object) From {{"ID_COMPTADOR", "000000000001"}, {"DATA_LECTURA", #1/31/2024#}, {"ACTIVA_P1", 70}, {"OBSR", ""}}))
 
         Clicar(F, "B_Importar")
@@ -190,8 +192,9 @@ Public Class ImportarTests
         ' MT: costos per codi de concepte, potència la més gran dels sis períodes.
         Assert.Equal({"800", "300", "450", "N"}, Fila("SELECT COST_ENERGIA_ACTIVA_FL, COST_POTENCIA_FL, POT_CONTRACTADA_FL, EST_FL FROM FACTURALIN WHERE C_CUPS_FL = 'ES0002'"))
         Assert.Equal("MT", Fila("SELECT CONTRACTE_BT_MT_PO FROM POLISSES WHERE C_CUPS_PO = 'ES0002'")(0))
-        ' Lectures: CUPS (ES...) i comptador propi, amb el mateix número d'arxiu a les dues capçaleres.
-        Assert.Equal({"400", "400"}, Fila("SELECT LECT_ACTIVA_P1_LL, CONSUM_ACTIVA_P1_LL FROM LECTURACUPSLIN WHERE C_CUPS_LL = 'ES0001'"))
+        ' Lectures: CUPS (ES...) i comptador propi, amb el mateix número d'arxiu a les dues capçaleres;
+        ' els totals i el cos phi, del consum des de la lectura anterior (300 i 400).
+        Assert.Equal({"400", "300", "300", "400", "500", "0.6"}, Fila("SELECT LECT_ACTIVA_P1_LL, CONSUM_ACTIVA_P1_LL, TOTAL_CONSUM_ACTIVA_LL, TOTAL_ENERGIA_REACTIVA_LL, TOTAL_CONSUMIT_LL, COSPHI_LL FROM LECTURACUPSLIN WHERE C_CUPS_LL = 'ES0001' AND ID_LECTURACUPS_LL <> 99"))
         Assert.Equal("70", Fila("SELECT LECT_ACTIVA_P1_LEL FROM LECTURACOMPTAELLIN WHERE C_COMPTAEL_LEL = '000000000001'")(0))
         Assert.Equal(Fila("SELECT ID_LCC FROM LECTURACUPSCAP")(0), Fila("SELECT ID_LEC FROM LECTURACOMPTAELCAP")(0))
 

@@ -341,13 +341,13 @@ Partial Public Module M_Importar
                             ConsumRP4 = ConsumCalculat(C_Comptador, LecturaP4_Anterior, D_LecturaR_P4)
                             ConsumRP5 = ConsumCalculat(C_Comptador, LecturaP5_Anterior, D_LecturaR_P5)
                             ConsumRP6 = ConsumCalculat(C_Comptador, LecturaP6_Anterior, D_LecturaR_P6)
-                            T_Consumit_Com = D_Lectura_P1 + D_Lectura_P2 + D_Lectura_P3 + D_Lectura_P4 + D_Lectura_P5 + D_Lectura_P6
-                            T_Consumit_Reac = D_LecturaR_P1 + D_LecturaR_P2 + D_LecturaR_P3 + D_LecturaR_P4 + D_LecturaR_P5 + D_LecturaR_P6
-                            ' Power factor is active over apparent energy, both taken from the raw
-                            ' readings rather than from the consumptions. For example, active 300
+                            T_Consumit_Com = ConsumP1 + ConsumP2 + ConsumP3 + ConsumP4 + ConsumP5 + ConsumP6
+                            T_Consumit_Reac = ConsumRP1 + ConsumRP2 + ConsumRP3 + ConsumRP4 + ConsumRP5 + ConsumRP6
+                            ' Power factor is active over apparent energy, both taken from the
+                            ' consumptions since the previous reading. For example, active 300
                             ' and reactive 400 give T_Consumit 500 and Cospi 0.6. When both sums
-                            ' are 0 the division gives NaN rather than an exception. A row whose
-                            ' twelve readings are all zero is not stored anyway.
+                            ' are 0, as for readings unchanged since the previous one, the
+                            ' division gives NaN rather than an exception.
                             T_Consumit = Math.Sqrt((T_Consumit_Com ^ 2) + (T_Consumit_Reac ^ 2))
                             Cospi = T_Consumit_Com / T_Consumit
                             ' This check runs for every new reading before it is written. One
