@@ -83,6 +83,8 @@ Partial Public Module M_Importar
             comm_insert.Parameters.Add("INICI_LEC", OleDbType.Date)
             comm_insert.Parameters("INICI_LEC").Value = Now
             comm_insert.ExecuteNonQuery()
+            comm_insert.Dispose()
+            comm_insert = Nothing
         End If
 
         Return ID_LEC
@@ -144,6 +146,8 @@ Partial Public Module M_Importar
             comm_insert.Parameters.Add("INICI_LCC", OleDbType.Date)
             comm_insert.Parameters("INICI_LCC").Value = Now
             comm_insert.ExecuteNonQuery()
+            comm_insert.Dispose()
+            comm_insert = Nothing
         End If
 
         Return ID_LCC
@@ -253,6 +257,8 @@ Partial Public Module M_Importar
             comm_insert.Parameters("INICI_LEF").Value = Now
             If (TR IsNot Nothing) Then comm_insert.Transaction = TR
             comm_insert.ExecuteNonQuery()
+            comm_insert.Dispose()
+            comm_insert = Nothing
         End If
 
         Return ID_LEF
@@ -321,6 +327,8 @@ Partial Public Module M_Importar
             comm_insert.Parameters("INICI_LF").Value = Now
             If (TR IsNot Nothing) Then comm_insert.Transaction = TR
             comm_insert.ExecuteNonQuery()
+            comm_insert.Dispose()
+            comm_insert = Nothing
         End If
 
         Return ID_LF
