@@ -60,10 +60,16 @@ Public Class CatalegsTests
         Application.DoEvents()
     End Sub
 
+    ' Fila -1 és la capçalera de la columna: el DataGridView de Mono no en dona CellDoubleClick, com fa el de
+    ' Windows, i es crida el gestor de la forma.
     Private Shared Sub DobleClic(ByVal F As Control, ByVal Fila As Integer)
         Dim G As DataGridView = Ctl(Of DataGridView)(F, "G1")
-        G.CurrentCell = G.Rows(Fila).Cells(0)
-        GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(G, {New DataGridViewCellEventArgs(0, Fila)})
+        If Fila < 0 Then
+            F.GetType.GetMethod("G1_CellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(F, {G, New DataGridViewCellEventArgs(0, Fila)})
+        Else
+            G.CurrentCell = G.Rows(Fila).Cells(0)
+            GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(G, {New DataGridViewCellEventArgs(0, Fila)})
+        End If
         Application.DoEvents()
     End Sub
 
@@ -318,6 +324,49 @@ Public Class CatalegsTests
         Assert.Null(Oberta(Of F_Tipus_InstM)())
         FI.Close()
         Assert.Equal("ESC", Llegir("SELECT TIPUS_INST FROM INSTALACIONS"))
+    End Sub
+
+    ' Desar una fila que la base de dades rebutja (codi repetit) ho diu i la fila queda per desar; corregida i
+    ' tancada la forma amb Sortir sense canviar de fila, es desa.
+    <Theory>
+    <InlineData("F_GrupsM", "GRUPS_PO", "CODI_GR")>
+    <InlineData("F_TitularsM", "TITULAR_PO", "CODI_TIT")>
+    <InlineData("F_TipusM", "CUPS_REALFICT", "CODI_CU")>
+    <InlineData("F_RelacionsM", "RELACIO_COMPTAEL", "CODI_REL")>
+    <InlineData("F_Tipus_InstM", "TIPUS_INST", "CODI_TI")>
+    <InlineData("F_RutesM", "RUTES", "CODI_RU")>
+    Public Sub Cataleg_ErrorEnDesarEsDiuIEnTancarEsDesa(ByVal Nom As String, ByVal Taula As String, ByVal Codi As String)
+        Dades("INSERT INTO " & Taula & " VALUES ('A', 'Alfa')", "INSERT INTO " & Taula & " VALUES ('B', 'Beta')")
+        Dim F As DockContent = Obrir(Forma(Nom))
+        Dim BS As BindingSource = Ctl(Of DataGridView)(F, "G1").DataSource
+        Dim Codis As String = "SELECT Min(" & Codi & ") & '|' & Max(" & Codi & ") FROM " & Taula
+        Using Respostes As Timer = Respondre(DialogResult.OK, True)
+            BS.Position = 1
+            CType(BS.Current, DataRowView)(Codi) = "A"
+            BS.Position = 0
+            Assert.Single(Preguntes)
+            Assert.Equal("A|B", Llegir(Codis))
+            Assert.Equal(DataRowState.Modified, CType(BS(1), DataRowView).Row.RowState)
+
+            BS.Position = 1
+            CType(BS.Current, DataRowView)(Codi) = "C"
+            Clicar(F, "B_Sortir")
+        End Using
+        Assert.Equal("A|C", Llegir(Codis))
+    End Sub
+
+    ' Doble clic en una llista buida, a la capçalera sense fila actual (només lectura) o a la fila nova en blanc:
+    ' no passa res i la forma segueix oberta.
+    <Fact>
+    Public Sub Cataleg_DobleClicALaLlistaBuida()
+        For Each Nom As String In {"F_GrupsM", "F_TitularsM", "F_TipusM", "F_RelacionsM", "F_Tipus_InstM", "F_RutesM"}
+            For Each Llicencia As Long In {0, AZ}
+                Dim F As DockContent = Obrir(Forma(Nom), Llicencia)
+                DobleClic(F, If(Llicencia = 0, -1, 0))
+                Assert.False(F.IsDisposed, Nom)
+                F.Close()
+            Next
+        Next
     End Sub
 
 End Class

@@ -124,6 +124,8 @@ Public Class F_GrupsM
     End Sub
 
     Private Sub G1_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles G1.CellDoubleClick
+        ' An empty list, or the blank new row, has nothing to choose.
+        If G1.CurrentRow Is Nothing OrElse G1.CurrentRow.IsNewRow Then Exit Sub
         ' Cells are looked up by field name, which relies on the generated column names matching
         ' the query.
         Dim CODI As String = G1.CurrentRow.Cells("CODI_GR").Value.ToString
@@ -221,6 +223,7 @@ Public Class F_GrupsM
             myCmd.Parameters.AddWithValue("@DESCRIPCIO_GR", NewDESCRIPCIO_GR)
             myCmd.Parameters.AddWithValue("@ANTIC_CODI_GR", OLDCODI)
             numrows = myCmd.ExecuteNonQuery
+            If numrows = 0 Then Throw New DBConcurrencyException(M_Forms.MSG(4))
 
             ' Accepting the changes before Guardar means the adapter has nothing left to resend
             ' for this row.
@@ -304,6 +307,11 @@ Public Class F_GrupsM
 
     Public Sub Finalitzar() Implements M_Interfaces.IForms.Finalitzar
         If Not BS Is Nothing Then
+            ' The row being edited is saved before the table is released; leaving its cell first
+            ' lets the grid drop a blank new row nothing was typed in.
+            G1.CurrentCell = Nothing
+            BS.EndEdit()
+            Guardar(CurrentRow)
             BS.Dispose()
             BS = Nothing
         End If
@@ -344,7 +352,7 @@ Public Class F_GrupsM
             ' G1_RowHeaderMouseClick later offers to save or discard it.
             Registre.RowError = M_Forms.MSG(4)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -136,6 +136,8 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
     End Sub
 
     Private Sub G1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles G1.CellDoubleClick
+        ' An empty list, or the blank new row, has nothing to choose.
+        If G1.CurrentRow Is Nothing OrElse G1.CurrentRow.IsNewRow Then Exit Sub
         Dim Codi As String = G1.CurrentRow.Cells("CODI_REL").Value.ToString
         Dim Rel As String = G1.CurrentRow.Cells("DESCRIPCIO_REL").Value.ToString
         Dim F_Combo As ComboBox = Nothing
@@ -240,6 +242,7 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
             Command.Parameters.AddWithValue("@Rel", Rel)
             Command.Parameters.AddWithValue("@CodiOriginal", CodiOriginal)
             LinAfect = Command.ExecuteNonQuery
+            If LinAfect = 0 Then Throw New DBConcurrencyException(M_Forms.MSG(4))
             '
             ' Netejem errors abans de tornar a guardar
             '
@@ -325,7 +328,9 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
     End Sub
 
     Public Sub Finalitzar() Implements IForms.Finalitzar
-        ' The binding source is released before the table it is bound to.
+        ' The row being edited is saved (leaving its cell first lets the grid drop a blank new row
+        ' nothing was typed in), and the binding source released, before the table it is bound to.
+        If BS IsNot Nothing Then G1.CurrentCell = Nothing : BS.EndEdit() : Guardar(CurrentRow)
         If BS IsNot Nothing Then BS.Dispose()
         BS = Nothing
         If DT IsNot Nothing Then DT.Dispose()
@@ -359,6 +364,7 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
             ' G1_RowHeaderMouseClick ask whether to save or discard.
             Registre.RowError = M_Forms.MSG(4)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

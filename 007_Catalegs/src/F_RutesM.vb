@@ -124,6 +124,8 @@ Public Class F_RutesM
     End Sub
 
     Private Sub G1_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles G1.CellDoubleClick
+        ' An empty list, or the blank new row, has nothing to choose.
+        If G1.CurrentRow Is Nothing OrElse G1.CurrentRow.IsNewRow Then Exit Sub
         Dim CODI As String = G1.CurrentRow.Cells("CODI_RU").Value.ToString
         Dim DESCRIPCIO As String = G1.CurrentRow.Cells("DESCRIPCIO_RU").Value.ToString
         Dim myCMB As ComboBox
@@ -227,6 +229,7 @@ Public Class F_RutesM
             myCmd.Parameters.AddWithValue("@DESCRIPCIO_RU", NewDESCRIPCIO_RU)
             myCmd.Parameters.AddWithValue("@ANTIC_CODI_RU", OLDCODI)
             numrows = myCmd.ExecuteNonQuery
+            If numrows = 0 Then Throw New DBConcurrencyException(M_Forms.MSG(4))
 
             ' Accepting the changes before Guardar means the adapter has nothing left to resend
             ' for this row.
@@ -310,6 +313,11 @@ Public Class F_RutesM
 
     Public Sub Finalitzar() Implements M_Interfaces.IForms.Finalitzar
         If Not BS Is Nothing Then
+            ' The row being edited is saved before the table is released; leaving its cell first
+            ' lets the grid drop a blank new row nothing was typed in.
+            G1.CurrentCell = Nothing
+            BS.EndEdit()
+            Guardar(CurrentRow)
             BS.Dispose()
             BS = Nothing
         End If
@@ -350,7 +358,7 @@ Public Class F_RutesM
             ' G1_RowHeaderMouseClick later offers to save or discard it.
             Registre.RowError = M_Forms.MSG(4)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -157,7 +157,9 @@ Public Class F_TipusM : Implements IForms, IForms_TT
     Private Sub G1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles G1.CellDoubleClick
         Dim Cmb As System.Windows.Forms.ComboBox = Nothing, T As System.Windows.Forms.TabControl = Nothing
         Dim TP As TabPage = Nothing, Car As String, T1 As String
-        ' The values come from the current row, not from e.RowIndex.
+        ' The values come from the current row, not from e.RowIndex. An empty list, or the blank
+        ' new row, has nothing to choose.
+        If G1.CurrentRow Is Nothing OrElse G1.CurrentRow.IsNewRow Then Exit Sub
         Car = G1.CurrentRow.Cells("CODI_CU").Value.ToString
         T1 = G1.CurrentRow.Cells("DESCRIPCIO_CU").Value.ToString
        
@@ -262,6 +264,7 @@ Public Class F_TipusM : Implements IForms, IForms_TT
             Cmd.Parameters.AddWithValue("DESCRIPCIO_CU", Columna_Tipus)
             Cmd.Parameters.AddWithValue("CODI_CU_ORIG", Columna_Codi1)
             n = Cmd.ExecuteNonQuery
+            If n = 0 Then Throw New DBConcurrencyException(MSG(4))
             CurrentRow.ClearErrors()
             ' The row is marked unchanged before Guardar so the adapter does not send it a second
             ' time with stale original values.
@@ -369,6 +372,11 @@ Public Class F_TipusM : Implements IForms, IForms_TT
 
     Public Sub Finalitzar() Implements IForms.Finalitzar
         If BS IsNot Nothing Then
+            ' The row being edited is saved before the table is released; leaving its cell first
+            ' lets the grid drop a blank new row nothing was typed in.
+            G1.CurrentCell = Nothing
+            BS.EndEdit()
+            Guardar(CurrentRow)
             BS.Dispose()
             BS = Nothing
         End If
@@ -411,6 +419,7 @@ Public Class F_TipusM : Implements IForms, IForms_TT
             ' discard the row.
             Registre.RowError = MSG(4)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

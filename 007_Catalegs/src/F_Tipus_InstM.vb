@@ -96,6 +96,8 @@ Public Class F_Tipus_InstM
     End Sub
 
     Private Sub G1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles G1.CellDoubleClick
+        ' An empty list, or the blank new row, has nothing to choose.
+        If G1.CurrentRow Is Nothing OrElse G1.CurrentRow.IsNewRow Then Exit Sub
         Dim Codi As String = G1.CurrentRow.Cells("CODI_TI").Value.ToString
         Dim Descripcio As String = G1.CurrentRow.Cells("DESCRIPCIO_TI").Value.ToString
         Dim TC As TabControl = Nothing
@@ -192,6 +194,7 @@ Public Class F_Tipus_InstM
             Cmd.Parameters.AddWithValue("@DESCRIPCIO_TI", Descripcio_Ac)
             Cmd.Parameters.AddWithValue("@CODI_TI_OR", Codi_Or)
             Resp = Cmd.ExecuteNonQuery
+            If Resp = 0 Then Throw New DBConcurrencyException(M_Forms.MSG(4))
             CurrentRow.ClearErrors()
             ' After AcceptChanges the row is Unchanged, so the Guardar call below writes nothing
             ' for it.
@@ -267,7 +270,9 @@ Public Class F_Tipus_InstM
     End Sub
 
     Public Sub Finalitzar() Implements M_Interfaces.IForms.Finalitzar
-        ' Each field is set to Nothing after disposal, so a repeated call skips it.
+        ' Each field is set to Nothing after disposal, so a repeated call skips it. The row being
+        ' edited is saved first; leaving its cell lets the grid drop a blank new row left empty.
+        If BS IsNot Nothing Then G1.CurrentCell = Nothing : BS.EndEdit() : Call Guardar(CurrentRow)
         If BS IsNot Nothing Then BS.Dispose() : BS = Nothing
         If DT IsNot Nothing Then DT.Dispose() : DT = Nothing
         If DA IsNot Nothing Then DA.Dispose() : DA = Nothing
@@ -292,6 +297,7 @@ Public Class F_Tipus_InstM
             ' message, so the user can later save or discard it.
             Registre.RowError = M_Forms.MSG(4)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

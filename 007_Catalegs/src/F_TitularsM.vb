@@ -104,6 +104,8 @@ Public Class F_TitularsM
 #Region "Accio"
     Private Sub G1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles G1.CellDoubleClick
         Dim Codi As String, Titular As String
+        ' An empty list, or the blank new row, has nothing to choose.
+        If G1.CurrentRow Is Nothing OrElse G1.CurrentRow.IsNewRow Then Exit Sub
         Codi = G1.CurrentRow.Cells("CODI_TIT").Value.ToString
         Titular = G1.CurrentRow.Cells("DESCRIPCIO_TIT").Value.ToString
 
@@ -196,6 +198,7 @@ Public Class F_TitularsM
             CMD.Parameters.AddWithValue("DESCRIPCIO_TIT", newDESCRIPCIO_TIT)
             CMD.Parameters.AddWithValue("OLD_CODI_TIT", oldCODI_TIT)
             TransaccionOK = CMD.ExecuteNonQuery
+            If TransaccionOK = 0 Then Throw New DBConcurrencyException(MSG(4))
             ' Clearing the error stops RowHeaderMouseClick from asking again, and AcceptChanges
             ' marks the row unchanged so Guardar does not send it to the adapter a second time.
             CurrentRow.ClearErrors()
@@ -274,6 +277,11 @@ Public Class F_TitularsM
 #Region "Interfície"
     Public Sub Finalitzar() Implements MelviTor.M_Interfaces.IForms.Finalitzar
         If BS IsNot Nothing Then
+            ' The row being edited is saved before the table is released; leaving its cell first
+            ' lets the grid drop a blank new row nothing was typed in.
+            G1.CurrentCell = Nothing
+            BS.EndEdit()
+            Guardar(CurrentRow)
             BS.Dispose()
             BS = Nothing
         End If
@@ -311,6 +319,7 @@ Public Class F_TitularsM
             ' offers to force the save (GuardarUltim) or discard the edit (DescartarUltim).
             Registre.RowError = MSG(4)      'Actualitzat pel Servidor
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
