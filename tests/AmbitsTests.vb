@@ -118,6 +118,19 @@ Public Class AmbitsTests
         DT.Rows.Add(Codi)
         Return Obrir(New F_Inst With {.AZ_5333883349634344 = AZ, .MyCaller = Sel, .Tag = DT.Rows(0)})
     End Function
+
+    Private Function ObrirComptador(Inst As F_Inst, Codi As String) As F_Comptador
+        Dim DT As New DataTable
+        DT.Columns.Add("C_COMPTAEL_COMP")
+        DT.Rows.Add(Codi)
+        Return Obrir(New F_Comptador With {.AZ_5333883349634344 = AZ, .MyCaller = Inst, .Tag = DT.Rows(0)})
+    End Function
+
+    ' Types in a box as a user would: the text and, on leaving the box, its value into the record.
+    Private Shared Sub Escriure(F As Control, Caixa As String, Text As String)
+        Ctl(Of TextBox)(F, Caixa).Text = Text
+        Ctl(Of TextBox)(F, Caixa).DataBindings(0).WriteValue()
+    End Sub
 #End Region
 
 #Region "Selection screens"
@@ -275,9 +288,92 @@ Public Class AmbitsTests
         Assert.Same(F, FR.MyCaller)
         Assert.Equal(AZ, FR.AZ_5333883349634344)
     End Sub
+
+    <Fact>
+    Public Sub F_Comptador_AmbConflicteEnTancarMarcaElQueDifereixIElTancamentSeguentDesa()
+        Dim F = ObrirComptador(ObrirInst("I1"), "C1")
+        Escriure(F, "TXT_NOM_COMP", "Comptador nou")
+        ' Another user sets the location meanwhile.
+        Executar(M_Connexio.BD, "UPDATE COMPTADORSELEC SET UBICACIO_COMP = 'Pati' WHERE C_COMPTAEL_COMP = 'C1'")
+        Respondre("OK")
+        Ctl(Of Button)(F, "B_Sortir").PerformClick()
+
+        Assert.False(F.IsDisposed)
+        Assert.Equal(Color.Red, Ctl(Of TextBox)(F, "TXT_NOM_COMP").BackColor)
+        Assert.Equal(Color.Red, Ctl(Of TextBox)(F, "TXT_UBICACIO_COMP").BackColor)
+        Assert.NotEqual(Color.Red, Ctl(Of TextBox)(F, "TXT_C_COMPTAEL_COMP").BackColor)
+        Ctl(Of Button)(F, "B_Sortir").PerformClick()
+        Assert.True(F.IsDisposed)
+        Assert.Equal("Comptador nou", Txt("SELECT NOM_COMP FROM COMPTADORSELEC WHERE C_COMPTAEL_COMP = 'C1'"))
+    End Sub
+
+    <Fact>
+    Public Sub EsborratPerUnAltreUsuari_LaFitxaAvisaIEsTancaLaSegonaVegadaODespresDeRefrescar()
+        Dim Inst = ObrirInst("I1")
+        Dim F = ObrirComptador(Inst, "C1")
+        Escriure(F, "TXT_NOM_COMP", "Comptador nou")
+        Executar(M_Connexio.BD, "DELETE FROM COMPTADORSELEC WHERE C_COMPTAEL_COMP = 'C1'")
+        Respondre("OK")
+        Ctl(Of Button)(F, "B_Sortir").PerformClick()
+        Assert.False(F.IsDisposed)
+        Ctl(Of Button)(F, "B_Sortir").PerformClick()
+        Assert.True(F.IsDisposed)
+        Assert.Equal({"C2"}, Files(Ctl(Of DataGridView)(Inst, "G_CXI"), "C_COMPTAEL_COMP"))
+
+        ' Refreshed after the record was deleted elsewhere, each editor closes.
+        Dim F2 = ObrirComptador(Inst, "C2")
+        Executar(M_Connexio.BD, "DELETE FROM COMPTADORSELEC WHERE C_COMPTAEL_COMP = 'C2'")
+        Ctl(Of Button)(F2, "B_Refrescar").PerformClick()
+        Ctl(Of Button)(F2, "B_Sortir").PerformClick()
+        Assert.True(F2.IsDisposed)
+        Executar(M_Connexio.BD, "DELETE FROM INSTALACIONS WHERE CODI_INST = 'I1'")
+        Ctl(Of Button)(Inst, "B_Refrescar").PerformClick()
+        Ctl(Of TabControl)(Inst, "T_Inst").SelectedIndex = 1
+        Ctl(Of Button)(Inst, "B_Sortir").PerformClick()
+        Assert.True(Inst.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub UnDesatFallitEnTancar_DeixaLaFitxaObertaAmbElsCanvis()
+        Dim Inst = ObrirInst("I1")
+        Dim F = ObrirComptador(Inst, "C1")
+        ' A code another meter has already: the save fails, the error is shown, the edit stays.
+        Escriure(F, "TXT_C_COMPTAEL_COMP", "C2")
+        Respondre("OK")
+        Ctl(Of Button)(F, "B_Sortir").PerformClick()
+        Assert.False(F.IsDisposed)
+        Escriure(F, "TXT_C_COMPTAEL_COMP", "C9")
+        Ctl(Of Button)(F, "B_Sortir").PerformClick()
+        Assert.True(F.IsDisposed)
+        Assert.Equal("Comptador pont", Txt("SELECT NOM_COMP FROM COMPTADORSELEC WHERE C_COMPTAEL_COMP = 'C9'"))
+
+        Escriure(Inst, "TXT_CODI_INST", "I2")
+        Respondre("OK")
+        Ctl(Of Button)(Inst, "B_Sortir").PerformClick()
+        Assert.False(Inst.IsDisposed)
+        Escriure(Inst, "TXT_CODI_INST", "I9")
+        Ctl(Of Button)(Inst, "B_Sortir").PerformClick()
+        Assert.True(Inst.IsDisposed)
+        Assert.Equal("Escola Pont", Txt("SELECT NOM_INST FROM INSTALACIONS WHERE CODI_INST = 'I9'"))
+    End Sub
 #End Region
 
 #Region "Installation editor"
+    <Fact>
+    Public Sub F_Inst_AmbConflicteAvisaEnCanviarDePestanyaIElTancamentSeguentDesa()
+        Dim F = ObrirInst("I1")
+        Escriure(F, "TXT_NOM_INST", "Escola del Pont")
+        Executar(M_Connexio.BD, "UPDATE INSTALACIONS SET ADREÇA_INST = 'Carrer Nou 2' WHERE CODI_INST = 'I1'")
+        Respondre("OK")
+        Ctl(Of TabControl)(F, "T_Inst").SelectedIndex = 1
+
+        Assert.Equal(Color.Red, Ctl(Of TextBox)(F, "TXT_NOM_INST").BackColor)
+        Assert.Equal(Color.Red, Ctl(Of TextBox)(F, "TXT_ADREÇA_INST").BackColor)
+        Ctl(Of Button)(F, "B_Sortir").PerformClick()
+        Assert.True(F.IsDisposed)
+        Assert.Equal("Escola del Pont", Txt("SELECT NOM_INST FROM INSTALACIONS WHERE CODI_INST = 'I1'"))
+    End Sub
+
     <Fact>
     Public Sub F_Inst_CarregaEditaIGuardaAlCanviarDePestanyaIEnTancar()
         Dim F = ObrirInst("I1")

@@ -56,8 +56,10 @@ Public Class F_Comptador
     Private Sub F_Comptador_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' Save comes before Finalitzar, which disposes DT and DA and sets them to Nothing.
-            ' Nothing may touch them after that.
-            Guardar(DT.Rows(0))
+            ' Nothing may touch them after that. A meter removed elsewhere leaves DT empty: nothing to save.
+            If DT.Rows.Count > 0 Then Guardar(DT.Rows(0))
+            ' A save that failed (Guardar has shown why) leaves the row modified: the form stays open.
+            If DT.GetChanges(DataRowState.Modified) IsNot Nothing Then e.Cancel = True : Exit Sub
             Finalitzar()
             If CalRefrescar Then
                 CType(MyCaller, M_Interfaces.IForms).Refrescar()
@@ -106,6 +108,10 @@ Public Class F_Comptador
         Dim DAB As New OleDbCommandBuilder(DA)
         DA.UpdateCommand = DAB.GetUpdateCommand()
         DA.Fill(DT)
+        ' Keyed on the code, a refill after a conflict brings the stored values into the row's
+        ' original version and keeps the user's edits as its current one, instead of adding a row.
+        DT.PrimaryKey = {DT.Columns("C_COMPTAEL_COMP")}
+        DA.FillLoadOption = LoadOption.PreserveChanges
         BS_C.DataSource = DT
 
 
@@ -331,17 +337,17 @@ Public Class F_Comptador
                     DBExcepcio.Row.AcceptChanges()
                     Guardar(DT.Rows(0))
                 Else
-                    ' The row is gone from the database, so the local copy is discarded too. The
+                    ' The row is gone from the database, so DT's row is discarded too. The
                     ' exception is passed up so the closing form stays open.
-                    DBExcepcio.Row.Delete()
-                    DBExcepcio.Row.AcceptChanges()
+                    DT.Rows(0).Delete()
+                    DT.Rows(0).AcceptChanges()
                     Throw DBExcepcio
                 End If
             Else
                 Dim CurrentDataRow As DataRow
                 CurrentDataRow = DT.Rows(0)
-                ' Each column's Current and Original versions are compared as text. Every column
-                ' that differs turns its control red, showing the fields another user changed.
+                ' Each column's Current (the user's) and Original (the stored) versions are compared as
+                ' text. Every column that differs turns its control red, showing where the two disagree.
                 For inti As Integer = 0 To DT.Columns.Count - 1
                     If Not CurrentDataRow(inti, DataRowVersion.Current).ToString = CurrentDataRow(inti, DataRowVersion.Original).ToString Then 'Per seleccionar el nom de les columnes que canven a la bbdd.
                         Select Case DT.Columns(inti).ColumnName

@@ -48,8 +48,8 @@ Public Class F_Inst
     ''' </summary>
     Public MyCaller As Form = Nothing
     ''' <summary>
-    ''' Set only when saving on close hits a concurrency conflict. The next close that gets through
-    ''' then asks MyCaller to refresh.
+    ''' Set when saving on close or on a tab change hits a concurrency conflict. The next close
+    ''' that gets through then asks MyCaller to refresh.
     ''' </summary>
     Private CalRefrescar As Boolean = False
     Dim Rutina As String
@@ -78,10 +78,13 @@ Public Class F_Inst
 
     Private Sub F_Inst_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Guardar shows and swallows every error except a DBConcurrencyException, which it
-        ' rethrows. That one is caught below and keeps the form open.
+        ' rethrows. That one is caught below and keeps the form open; so does any other failed save.
         Try
             ' No es demana confirmació per guardar: en sortir es guarda automàticament
-            Guardar(DT.Rows(0))
+            ' An installation removed elsewhere leaves DT empty: nothing to save.
+            If DT.Rows.Count > 0 Then Guardar(DT.Rows(0))
+            ' A save that failed (Guardar has shown why) leaves the row modified: the form stays open.
+            If DT.GetChanges(DataRowState.Modified) IsNot Nothing Then e.Cancel = True : Exit Sub
             ' Finalitzar disposes the data objects and the form itself, so it must follow the
             ' save. MyCaller is still set afterwards, which the refresh below needs.
             Finalitzar()
@@ -327,6 +330,10 @@ Public Class F_Inst
         Dim cb As New OleDb.OleDbCommandBuilder(DA)
         DA.UpdateCommand = cb.GetUpdateCommand
         DA.Fill(DT)
+        ' Keyed on the code, a refill after a conflict brings the stored values into the row's
+        ' original version and keeps the user's edits as its current one, instead of adding a row.
+        DT.PrimaryKey = {DT.Columns("CODI_INST")}
+        DA.FillLoadOption = LoadOption.PreserveChanges
         BS_I.DataSource = DT
 
         'DT del despleglable d'ambits
@@ -533,9 +540,9 @@ Public Class F_Inst
                     ex.Row.AcceptChanges()
                     Guardar(DT.Rows(0))
                 Else
-                    ' The local row is dropped and the error passed on.
-                    ex.Row.Delete()
-                    ex.Row.AcceptChanges()
+                    ' DT's row is dropped and the error passed on.
+                    DT.Rows(0).Delete()
+                    DT.Rows(0).AcceptChanges()
                     Throw ex
                 End If
             Else
@@ -543,8 +550,8 @@ Public Class F_Inst
                 'que no hi ha més files al DT)
                 Dim FileaWChange As DataRow = DT.Rows(0)
 
-                ' Each column whose current value differs from its original one paints its control
-                ' red, showing the user what was changed locally.
+                ' Each column whose current value (the user's) differs from its original one (the
+                ' stored one) paints its control red, showing the user where the two disagree.
                 For j As Integer = 0 To DT.Columns.Count - 1
                     If FileaWChange(j, DataRowVersion.Current).ToString <> FileaWChange(j, DataRowVersion.Original).ToString Then
                         Select Case DT.Columns(j).ColumnName
@@ -572,7 +579,7 @@ Public Class F_Inst
                     End If
                 Next
                 ' A Throw inside a Catch block is not caught by a later Catch of the same Try, so
-                ' this reaches the caller. Of the shown callers only FormClosing catches it.
+                ' this reaches the caller: FormClosing or the tab change.
                 Throw ex
             End If
 
@@ -815,9 +822,13 @@ Public Class F_Inst
     End Sub
 
     Private Sub T_Inst_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles T_Inst.SelectedIndexChanged
-        ' Every tab switch saves. A DBConcurrencyException passed on by Guardar is not caught
-        ' here.
-        Guardar(DT.Rows(0))
+        ' Every tab switch saves. A DBConcurrencyException passed on by Guardar is shown as on close.
+        Try
+            If DT.Rows.Count > 0 Then Guardar(DT.Rows(0))
+        Catch ex As DBConcurrencyException
+            MessageBox.Show(MSG(1), Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            CalRefrescar = True
+        End Try
     End Sub
 
     Private Sub B_AMBIT_Click(sender As System.Object, e As System.EventArgs) Handles B_AMBIT.Click
