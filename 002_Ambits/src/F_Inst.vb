@@ -707,6 +707,7 @@ Public Class F_Inst
 
             G_PXI.Enabled = True
         Catch ex As Exception
+            G_PXI.Enabled = True
             MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -809,6 +810,7 @@ Public Class F_Inst
 
             G_CXI.Enabled = True
         Catch ex As Exception
+            G_CXI.Enabled = True
             MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
