@@ -212,6 +212,7 @@ Partial Public Module M_Importar
             CMD.Parameters.Add("INICI_FC", OleDbType.Date)
             CMD.Parameters("INICI_FC").Value = Now()
             CMD.ExecuteNonQuery()
+            CMD.Dispose()
         End If
         Return RESULTAT
     End Function
@@ -300,6 +301,7 @@ Partial Public Module M_Importar
                 CMD.Transaction = TR
             End If
             CMD.ExecuteNonQuery()
+            CMD.Dispose()
         End If
         Return RESULTAT
     End Function
