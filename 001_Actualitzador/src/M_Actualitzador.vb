@@ -87,9 +87,11 @@ Module	M_Actualitzador
             If Instruccio_Installer <> "" And HiHaNovaVersio = True Then
                 Text_Status = "Instal·lant nova versió..."
                 Linia(Text_Status)
-                ' "msiexec.exe", found in any letter case, is 11 characters. E.g.
-                ' "C:\W\msiexec.exe /i a.msi": insp 17, FileName "C:\W\msiexec.exe", Args "/i a.msi".
-                Dim insp As Integer = InStr(1, Instruccio_Installer, "msiexec.exe", CompareMethod.Text) + 11
+                ' The installer (msiexec.exe or another) ends at the first ".exe", found in any letter case; a line
+                ' with none is the installer alone. E.g. "C:\W\msiexec.exe /i a.msi": insp 17, FileName
+                ' "C:\W\msiexec.exe", Args "/i a.msi".
+                Dim insp As Integer = InStr(1, Instruccio_Installer, ".exe", CompareMethod.Text) + 4
+                If insp = 4 Then insp = Len(Instruccio_Installer) + 1
                 Dim FileName As String = Mid(Instruccio_Installer, 1, insp - 1)
                 Dim Args As String = Mid(Instruccio_Installer, insp + 1)
                 'AppInstall
