@@ -186,14 +186,16 @@ Public Class ConsultesTests
         Assert.Empty(Missatges)
     End Sub
 
-    ' Un nom amb apòstrof escrit en un criteri de text (també al seu HAVING) o de càlcul troba la seva pòlissa.
+    ' Un nom amb apòstrof escrit en un criteri de text (també al seu HAVING) o de càlcul, o passat per un càlcul
+    ' de text ('[VALOR1]' posat a [CALCUL]), troba la seva pòlissa.
     <Theory>
-    <InlineData("TEXT")>
-    <InlineData("CALCUL")>
-    Public Sub CriteriEscrit_AmbApostrof_TrobaLaFila(ByVal Tipus As String)
+    <InlineData("TEXT", "[VALOR1]")>
+    <InlineData("CALCUL", "[VALOR1]")>
+    <InlineData("TEXT", "[CALCUL]")>
+    Public Sub CriteriEscrit_AmbApostrof_TrobaLaFila(ByVal Tipus As String, ByVal Valor As String)
         Inserir("POLISSES", "C_CUPS_PO, NOM_PO", "'ES001', 'O''Brien'", "'ES002', 'Obrador'")
         Consulta("SELECT C_CUPS_PO FROM POLISSES [CRITERIS] GROUP BY C_CUPS_PO, NOM_PO [INSTR_HAVING]", "INTERN", "'', '', ''",
-                 "'NOM', 'Nom', '" & Tipus & "', 'NOM_PO LIKE ''[VALOR1]''', 1, 'TEXT', '', '', '', '', '', '', 0, 0")
+                 "'NOM', 'Nom', '" & Tipus & "', 'NOM_PO LIKE ''" & Valor & "''', 1, 'TEXT', '', '', '', '', 'TEXT', '''[VALOR1]''', 0, 0")
         Executar(M_Connexio.BD, "UPDATE FORM_CRITERIS_LIN SET HAVING_FQL = 'NOM_PO = ''[VALOR1]'''")
         Executar(M_Connexio.BD, "UPDATE CONSULTES_SQL SET SUFIXES_INSTR_HAVING_SQL = 'NOM_PO'")
         Dim Exec As F_ConsultesExecMF = Nothing

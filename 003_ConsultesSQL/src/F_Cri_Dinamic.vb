@@ -1210,8 +1210,8 @@ Public Class F_Cri_Dinamic
 
             Select Case CriteriaInfo.TIPUS_VALORS_FQL
                 Case "NUMBER", "TEXT"
-                    CriterioCalculSTR = Replace(CriterioCalculSTR, "[VALOR1]", VALOR1)
-                    CriterioCalculSTR = Replace(CriterioCalculSTR, "[VALOR2]", VALOR2)
+                    CriterioCalculSTR = Replace(CriterioCalculSTR, "[VALOR1]", Replace(VALOR1, "'", "''"))
+                    CriterioCalculSTR = Replace(CriterioCalculSTR, "[VALOR2]", Replace(VALOR2, "'", "''"))
                 Case "DATE"
                     CriterioCalculSTR = Replace(CriterioCalculSTR, "[VALOR1]", "CFecha('" & VALOR1 & "')")
                     CriterioCalculSTR = Replace(CriterioCalculSTR, "[VALOR2]", "CFecha('" & VALOR2 & "')")
@@ -1247,7 +1247,7 @@ Public Class F_Cri_Dinamic
                                 CriteriResultat = Replace(CriteriResultat, "[CALCUL]", CriterioCalculDATE)
 
                             Case "TEXT"
-                                CriteriResultat = Replace(CriteriResultat, "[CALCUL]", CriterioCalculTEXT)
+                                CriteriResultat = Replace(CriteriResultat, "[CALCUL]", Replace(CriterioCalculTEXT, "'", "''"))
 
                             Case Else
                                 Exit Do
