@@ -14,7 +14,6 @@ Public Module M_BD
         Dim SQLSTR As String = ""
         Dim CMD As OleDbCommand = Nothing
         Dim RD As OleDbDataReader = Nothing
-        Dim RESP As String = ""
         Dim idx As Double
 
         ' The ascending ORDER BY is required because the scan below stops at the first value that
@@ -51,7 +50,6 @@ Public Module M_BD
         Dim SQLSTR As String = ""
         Dim CMD As OleDbCommand = Nothing
         Dim RD As OleDbDataReader = Nothing
-        Dim RESP As String = ""
         Dim idx As Long
 
         SQLSTR = "SELECT MAX(CLNG(" & CAMP & ")) AS MAXIM FROM " & TAULA & " WHERE ISNUMERIC(" & CAMP & ")"
@@ -122,7 +120,6 @@ Public Module M_BD
     Public Function Pais_Client_Potencial(ByVal CLIENT As String) As String
         Dim strSQL As String
         Dim CMD As OleDbCommand
-        Dim RES As String
 
         strSQL = "SELECT PAIS_CLI FROM CLIENTS WHERE CIF_CLI = ?"
         CMD = BD.CreateCommand
@@ -130,22 +127,17 @@ Public Module M_BD
         ' OLE DB matches ? placeholders by position, not by name. A Nothing argument is sent as an
         ' empty string.
         CMD.Parameters.AddWithValue("@CLIENT", If(CLIENT, ""))
-        RES = CStr(NN(CMD.ExecuteScalar, ""))
-
-        Return RES
+        Return CStr(NN(CMD.ExecuteScalar, ""))
     End Function
     Public Function Client_Desc(ByVal CLIENT As String) As String
         Dim strSQL As String
         Dim CMD As OleDbCommand
-        Dim RES As String
 
         strSQL = "SELECT RAO_SOCIAL_CLI FROM CLIENTS WHERE NIF_CLI = ?"
         CMD = BD.CreateCommand
         CMD.CommandText = strSQL
         CMD.Parameters.AddWithValue("@CLIENT", If(CLIENT, ""))
-        RES = CStr(NN(CMD.ExecuteScalar, ""))
-
-        Return RES
+        Return CStr(NN(CMD.ExecuteScalar, ""))
     End Function
 
     Public Function CarregarParametreConfig(ByVal QUIN As String) As String

@@ -36,22 +36,18 @@ Public Module M_Class
     ''' cells and the grid's blank new-row line are skipped.
     ''' </summary>
     Public Function FindStringValue(ByRef dgv As DataGridView, ByVal CAMP As String, ByVal VALOR As String) As DataGridViewRow
-        Dim RESP As DataGridViewRow
         For Each row As DataGridViewRow In dgv.Rows
             If Not row.IsNewRow AndAlso Not IsDBNull(row.Cells(CAMP).Value) AndAlso CStr(row.Cells(CAMP).Value) = VALOR Then
-                RESP = row
-                Return RESP
+                Return row
             End If
         Next
         Return Nothing
     End Function
 
     Public Function FindIntegerValue(ByRef dgv As DataGridView, ByVal CAMP As String, ByVal VALOR As Integer) As DataGridViewRow
-        Dim RESP As DataGridViewRow
         For Each row As DataGridViewRow In dgv.Rows
             If Not row.IsNewRow AndAlso Not IsDBNull(row.Cells(CAMP).Value) AndAlso CInt(row.Cells(CAMP).Value) = VALOR Then
-                RESP = row
-                Return RESP
+                Return row
             End If
         Next
         Return Nothing

@@ -172,11 +172,8 @@ Public Module M_Comuns
         Dim CMD As OleDb.OleDbCommand
         Dim RD As OleDb.OleDbDataReader
         Dim SQL As String = ""
-        Dim N_USUARI As Int16 = 1
         Dim N_CAMP As String = ""
-        Dim Contingut As Int16
         Dim Valor_Camp_1 As Boolean = False
-        Dim Lon As Int16 = 0
 
         Try
             Rutina = "GalriVio: Valor_Permis"
@@ -209,24 +206,18 @@ Public Module M_Comuns
     ''' Replaces a database null with the given default; every other value passes through unchanged.
     ''' </summary>
     Public Function NN(ByVal OBJ As Object, ByVal OBJNN As Object) As Object
-        Dim N_OBJ As Object
         If IsDBNull(OBJ) Then
-            N_OBJ = OBJNN
-        Else
-            N_OBJ = OBJ
+            Return OBJNN
         End If
-        Return N_OBJ
+        Return OBJ
     End Function
 
     Public Function NBlanc(ByVal ORI As String, ByVal DEST As String) As String
-        Dim N_OBJ As String
         ' Len of Nothing is 0, so a null string also takes the default.
         If IsDBNull(ORI) Or Len(ORI) = 0 Then
-            N_OBJ = DEST
-        Else
-            N_OBJ = ORI
+            Return DEST
         End If
-        Return N_OBJ
+        Return ORI
     End Function
 
     ''' <summary>
@@ -236,21 +227,16 @@ Public Module M_Comuns
     ''' must not join it with AND.
     ''' </summary>
     Public Function CONDICIO_DATA(ByVal CAMP As String, ByVal DAT1 As DateTimePicker, ByVal DAT2 As DateTimePicker) As String
-        Dim CHK_DATA1, CHK_DATA2 As Boolean
         Dim DTA1, DTA2 As DateTime
         Dim Z As String = ""
-        CHK_DATA1 = False
-        CHK_DATA2 = False
         Dim opcio As Int32
 
         If DAT1.Checked Then
-            CHK_DATA1 = True
             opcio = 2
             DTA1 = DAT1.Value
         End If
 
         If DAT2.Checked Then
-            CHK_DATA2 = True
             opcio += 1
             DTA2 = DAT2.Value
         End If
@@ -276,21 +262,16 @@ Public Module M_Comuns
     ''' the upper date and ends no earlier than the lower one.
     ''' </summary>
     Public Function CONDICIO_DATA_PERIODE(ByVal CAMP1 As String, ByVal CAMP2 As String, ByVal DAT1 As DateTimePicker, ByVal DAT2 As DateTimePicker) As String
-        Dim CHK_DATA1, CHK_DATA2 As Boolean
         Dim DTA1, DTA2 As DateTime
         Dim Z As String = ""
-        CHK_DATA1 = False
-        CHK_DATA2 = False
         Dim opcio As Int32
 
         If DAT1.Checked Then
-            CHK_DATA1 = True
             opcio = 2
             DTA1 = DAT1.Value
         End If
 
         If DAT2.Checked Then
-            CHK_DATA2 = True
             opcio += 1
             DTA2 = DAT2.Value
         End If
@@ -310,22 +291,17 @@ Public Module M_Comuns
     End Function
 
     Public Function CONDICIO_DATA_NOSQL(ByVal CAMP As String, ByVal DAT1 As DateTimePicker, ByVal DAT2 As DateTimePicker) As String
-        Dim CHK_DATA1, CHK_DATA2 As Boolean
         Dim DTA1, DTA2 As DateTime
         Dim Z As String
-        CHK_DATA1 = False
-        CHK_DATA2 = False
         Z = ""
         Dim opcio As Int32
 
         If DAT1.Checked Then
-            CHK_DATA1 = True
             opcio = 2
             DTA1 = DAT1.Value
         End If
 
         If DAT2.Checked Then
-            CHK_DATA2 = True
             opcio += 1
             DTA2 = DAT2.Value
         End If
@@ -351,9 +327,7 @@ Public Module M_Comuns
     ''' part is dropped.
     ''' </summary>
     Public Function DataSQL(ByVal DATA As DateTime) As String
-        Dim Z As String
-        Z = "#" & Format(DATA, "MM-dd-yyyy") & "#"
-        Return Z
+        Return "#" & Format(DATA, "MM-dd-yyyy") & "#"
     End Function
 
     ''' <summary>
@@ -498,19 +472,19 @@ Public Module M_Comuns
         Dim T_Off As String = ""
         Dim T_Res As String = ""
         CMB_FILTRE.Items.Clear()
-        ' 0 Catalan, 1 Spanish, 2 English; any other value adds four empty items.
+        ' Any other language value adds four empty items.
         Select Case V_Language
-            Case 0
+            Case Eidiomes.CATALA
                 T_And = "And: Tots els criteris"
                 T_Or = "Or: Algun dels criteris"
                 T_Off = "Off: Desactivar filtre"
                 T_Res = "Reset: Netejar criteris"
-            Case 1
+            Case Eidiomes.CASTELLA
                 T_And = "And: Todos los criterios"
                 T_Or = "Or: Alguno de los criterios"
                 T_Off = "Off: Desactivar filtro"
                 T_Res = "Reset: Limpiar criterios"
-            Case 2
+            Case Eidiomes.ANGLES
                 T_And = "And: All criteria"
                 T_Or = "Or: Some of the criteria"
                 T_Off = "Off: Disable filter"
@@ -538,11 +512,9 @@ Public Module M_Comuns
     End Sub
 
     Public Function QuantesParaules(ByVal CADENA As String, ByVal PARAULA As String) As Int32
-        Dim Q As Int32
         ' PARAULA is a regex pattern, so characters such as . or ( are special. Matching is
         ' case-sensitive and counts non-overlapping matches.
-        Q = Regex.Matches(CADENA, PARAULA).Count
-        Return Q
+        Return Regex.Matches(CADENA, PARAULA).Count
     End Function
 
     Public Sub SetCombobox(ByVal CTRL As ComboBox, ByVal VALOR As String, ByVal DESCRIPCIO As String, ByVal BINDING As BindingSource, ByVal CAMP_VALOR As String)

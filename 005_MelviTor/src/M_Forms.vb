@@ -18,8 +18,8 @@ Public Module M_Forms
     ''' that form, so other indexes keep texts loaded for an earlier form.
     ''' </summary>
     Public MSG(0 To 99) As String
-    Public IntX As Integer = Screen.PrimaryScreen.Bounds.Width
-    Public IntY As Integer = Screen.PrimaryScreen.Bounds.Height
+    Public AmpladaPantalla As Integer = Screen.PrimaryScreen.Bounds.Width
+    Public AlcadaPantalla As Integer = Screen.PrimaryScreen.Bounds.Height
 
     Public Sub Carregar_Missatges(i_form As Form)
 
@@ -28,7 +28,7 @@ Public Module M_Forms
         Dim rs As OleDb.OleDbDataReader
         Dim cmdDB As OleDb.OleDbCommand
         Dim num_msg As Short
-        Dim missatge_Cat As String
+        Dim missatge As String
         Try
             Rutina = "GalriVio: Messages"
             ' Guardar Nom del Formulari en majuscules
@@ -41,13 +41,13 @@ Public Module M_Forms
             rs = cmdDB.ExecuteReader
             While rs.Read()
                 CTRL = rs("F_CONTROL").ToString.ToUpper
-                missatge_Cat = rs("F_TEXT").ToString
+                missatge = rs("F_TEXT").ToString
                 ' The suffix is converted to Short implicitly, so "MSG.12" fills MSG(12). A
                 ' non-numeric suffix or a number outside 0-99 throws. The Catch then closes the
                 ' reader, shows the error and the rest of the rows are not loaded.
                 num_msg = Replace(CTRL, "MSG.", "")
                 ' Omplir Array de Missatges
-                MSG(num_msg) = missatge_Cat
+                MSG(num_msg) = missatge
             End While
             rs.Close()
             rs = Nothing
@@ -63,8 +63,8 @@ Public Module M_Forms
 
         ' Uses the primary screen size taken once at start-up. Bounds includes the taskbar area
         ' and does not follow the screen the form is on.
-        i_form.Width = IntX
-        i_form.Height = IntY
+        i_form.Width = AmpladaPantalla
+        i_form.Height = AlcadaPantalla
         '' Posicio
         i_form.Location = New Point(0, 0)
 
@@ -203,7 +203,7 @@ Public Module M_Forms
         Dim OBJ As String
         Dim rs As OleDb.OleDbDataReader
         Dim cmdDB As OleDb.OleDbCommand
-        Dim missatge_Cat As String
+        Dim missatge As String
         Dim Cont As Control
         Try
             Rutina = "GalriVio: Textes ToolTip Idiomes"
@@ -218,10 +218,10 @@ Public Module M_Forms
             rs = cmdDB.ExecuteReader
             While rs.Read()
                 CTRL = rs("F_CONTROL").ToString.ToUpper
-                missatge_Cat = rs("F_TEXT").ToString
+                missatge = rs("F_TEXT").ToString
                 ' Empty texts are skipped, so the control keeps no tooltip rather than an empty
                 ' one.
-                If Len(missatge_Cat) > 0 Then
+                If Len(missatge) > 0 Then
                     If CTRL Like "T_*" Then
                         ' A T_ row must have two dots, as TABCONTROL.PAGE.CONTROL, for example
                         ' T_MAIN.TP1.TXTNAME. With fewer dots, IndexOf returns -1 and Substring
@@ -243,7 +243,7 @@ Public Module M_Forms
                     ' A name that finds no control leaves Cont as Nothing. SetToolTip then throws,
                     ' and the remaining rows are not applied.
                     O_TT.SetToolTip(Cont, Nothing)
-                    O_TT.SetToolTip(Cont, missatge_Cat)
+                    O_TT.SetToolTip(Cont, missatge)
                 End If
             End While
             rs.Close()
@@ -333,7 +333,7 @@ Public Module M_Forms
 
         ' Si es apreta la tecla INTRO el comportament
         ' ha de ser com el TAB
-        If e.KeyChar.ToString = Chr(13) Then
+        If e.KeyChar.ToString = vbCr Then
             If TypeOf (v_control) Is TextBox Then
                 ' Multiline boxes move on only when text is selected, as it is right after
                 ' GotFocus selects all. Otherwise Enter inserts a new line.
@@ -363,7 +363,7 @@ Public Module M_Forms
             End If
         End If
         ' Si es fa un Esc es fa un Undo
-        If e.KeyChar.ToString = Chr(27) Then
+        If e.KeyChar = ChrW(Keys.Escape) Then
             If TypeOf (v_control) Is TextBox Then
                 CType(v_control, TextBox).Undo()
             End If
@@ -376,25 +376,24 @@ Public Module M_Forms
         ' REX no tinc cap dada positiva de moment tot és numèric.
         If v_control.Name Like "TXTN*" Then
             Dim XX As TextBox = DirectCast(v_control, TextBox)
-            Dim KC As Char = e.KeyChar
-            If IsNumeric(e.KeyChar) And e.KeyChar <> Chr(45) Then
+            If IsNumeric(e.KeyChar) And e.KeyChar <> "-"c Then
                 ' The key is tested as if appended at the end, whatever the caret position. "12"
                 ' then "3" gives "123", which is accepted.
                 e.Handled = Not IsNumeric(XX.Text + e.KeyChar)
-            ElseIf e.KeyChar = Chr(44) Then
+            ElseIf e.KeyChar = ","c Then
                 ' IsNumeric follows the current culture, so whether a ',' passes depends on its
                 ' separators. Replacing a selected "," is always allowed.
                 If Not (XX.SelectedText = "," Or IsNumeric(XX.Text + e.KeyChar)) Then
                     e.Handled = True
                 End If
-            ElseIf e.KeyChar = Chr(45) Then
+            ElseIf e.KeyChar = "-"c Then
                 ' '-' only at position 0 and only if the text does not already start with one.
-                If XX.SelectionStart <> 0 Or Left(XX.Text, 1) = Chr(45) Then
+                If XX.SelectionStart <> 0 Or Left(XX.Text, 1) = "-" Then
                     e.Handled = True
                 End If
-            ElseIf e.KeyChar = Chr(37) Then
+            ElseIf e.KeyChar = "%"c Then
                 ' '%' only at the end and only once.
-                If Right(XX.Text, 1) = Chr(37) Or XX.SelectionStart <> Len(XX.Text) Then
+                If Right(XX.Text, 1) = "%" Or XX.SelectionStart <> Len(XX.Text) Then
                     e.Handled = True
                 End If
             ElseIf Not Char.IsControl(e.KeyChar) Then
@@ -423,7 +422,7 @@ Public Module M_Forms
                 SendKeys.Send("{TAB}")
             End If
         ElseIf TypeOf e Is KeyPressEventArgs Then
-            If DirectCast(e, KeyPressEventArgs).KeyChar.ToString = Chr(13) Then
+            If DirectCast(e, KeyPressEventArgs).KeyChar.ToString = vbCr Then
                 SendKeys.Send("{UP}")
                 SendKeys.Send("{TAB}")
             End If
@@ -717,7 +716,6 @@ Public Module M_Forms
     End Sub
 
     Public Function Carregar_Parametres_Report(Report As String, Idioma As Short) As Dictionary(Of String, String)
-        Dim dict As Dictionary(Of String, String)
         Dim cmdDB As OleDb.OleDbCommand
         Dim CTRL As String
         Dim rs As OleDb.OleDbDataReader
@@ -748,12 +746,10 @@ Public Module M_Forms
             rs.Close()
             rs = Nothing
             cmdDB = Nothing
-            dict = dict1
-            Return dict
+            Return dict1
         Catch ex As Exception
             MessageBox.Show(ex.Message, Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            dict = Nothing
-            Return dict
+            Return Nothing
         End Try
 
     End Function

@@ -62,8 +62,8 @@ Partial Public Class F_Principal
             MelviTor.M_Forms.Carregar_Form(Me, Nothing)
             Me.Carregar_Panels()
 
-            ' IntX and IntY are read after Carregar_Form, so this line must stay below that call.
-            Me.MinimumSize = New System.Drawing.Size(MelviTor.M_Forms.IntX, MelviTor.M_Forms.IntY)
+            ' AmpladaPantalla and AlcadaPantalla are read after Carregar_Form, so this line must stay below that call.
+            Me.MinimumSize = New System.Drawing.Size(MelviTor.M_Forms.AmpladaPantalla, MelviTor.M_Forms.AlcadaPantalla)
             Me.ControlToolTip = Me.TT
             Me.DPanel = Me.DP
             ' The designer leaves DP hidden; it is shown only after the docked menu has been
