@@ -95,8 +95,7 @@ Public Class F_Comptador
         ' OleDb binds parameters by position, not by name. This single value fills the one "?" in
         ' the query.
         OLE_CMD.Parameters.AddWithValue("C_COMPTAEL_COMP", strDades)
-        Dim Comanda As String = "SELECT * FROM COMPTADORSELEC WHERE C_COMPTAEL_COMP = ?"
-        Return Comanda
+        Return "SELECT * FROM COMPTADORSELEC WHERE C_COMPTAEL_COMP = ?"
     End Function
     Private Sub Form_Bindings()
         Dim OLE_CMD As New OleDbCommand

@@ -548,12 +548,12 @@ Public Class F_Inst
             Else
                 'Es comparen les columnes de la fila recuperada amb les versions originals per veure quina ha canviat (només de la primera, ja
                 'que no hi ha més files al DT)
-                Dim FileaWChange As DataRow = DT.Rows(0)
+                Dim FilaActual As DataRow = DT.Rows(0)
 
                 ' Each column whose current value (the user's) differs from its original one (the
                 ' stored one) paints its control red, showing the user where the two disagree.
                 For j As Integer = 0 To DT.Columns.Count - 1
-                    If FileaWChange(j, DataRowVersion.Current).ToString <> FileaWChange(j, DataRowVersion.Original).ToString Then
+                    If FilaActual(j, DataRowVersion.Current).ToString <> FilaActual(j, DataRowVersion.Original).ToString Then
                         Select Case DT.Columns(j).ColumnName
                             Case "CODI_INST"
                                 TXT_CODI_INST.BackColor = Color.Red
@@ -695,9 +695,8 @@ Public Class F_Inst
             Rutina = Me.Text
             ' The current DataRowView becomes the Tag of F_Polissa, and VINC "F_INST" tells it
             ' which key to read.
-            Dim Linia = BS_PXI.Current
             F_P.AZ_5333883349634344 = AZ_5333883349634344
-            F_P.Tag = Linia
+            F_P.Tag = BS_PXI.Current
             F_P.VINC = "F_INST"
             F_P.MyCaller = Me
 
@@ -799,9 +798,8 @@ Public Class F_Inst
 
 
             Rutina = Me.Text
-            Dim Linia = BS_CXI.Current
             F_C.AZ_5333883349634344 = AZ_5333883349634344
-            F_C.Tag = Linia
+            F_C.Tag = BS_CXI.Current
             F_C.MyCaller = Me
 
 
@@ -854,7 +852,7 @@ Public Class F_Inst
 
     End Sub
 
-#Region "Implementació interficie I_Comu"
+#Region "Propietats"
     Public Property BS As System.Windows.Forms.BindingSource Implements Dependencies.I_Inst.BS
         Get
             ' _BS refers to BS_I from Load onward.
@@ -874,21 +872,21 @@ Public Class F_Inst
     End Function
 #End Region
 
-    Private Sub B_RELACIO_Click(sender As System.Object, e As System.EventArgs) Handles B_TIPUS_INST.Click
+    Private Sub B_TIPUS_INST_Click(sender As System.Object, e As System.EventArgs) Handles B_TIPUS_INST.Click
         Call Hourglass(Me, True)
         Rutina = Me.Text
         B_TIPUS_INST.Enabled = False
 
         Dim DockP As DockPanel
-        Dim F_R As New F_Tipus_InstM
+        Dim F_TI As New F_Tipus_InstM
         Dim FP As Dependencies.I_Principal = MdiParent
         DockP = Nothing
 
         If FP.Classe_F_Principal(Me.MdiParent) Then DockP = FP.DPanel
-        F_R.AZ_5333883349634344 = AZ_5333883349634344
-        F_R.MyCaller = Me
-        F_R.Show(DockP)
-        F_R.MdiParent = MdiParent
+        F_TI.AZ_5333883349634344 = AZ_5333883349634344
+        F_TI.MyCaller = Me
+        F_TI.Show(DockP)
+        F_TI.MdiParent = MdiParent
         B_TIPUS_INST.Enabled = True
         Call Hourglass(Me, False)
 

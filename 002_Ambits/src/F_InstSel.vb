@@ -94,7 +94,6 @@ Public Class F_InstSel
             .Text = ""
         End With
 
-        DB_Command = New OleDbCommand
         DB_Command = MelviTor.M_Connexio.BD.CreateCommand
         DB_Command.CommandText = MelviTor.M_BD.CTipus_Inst_Null_CMB
         DA_TI.SelectCommand = DB_Command

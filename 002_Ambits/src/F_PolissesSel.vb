@@ -105,7 +105,6 @@ Public Class F_PolissesSel
             .Text = ""
         End With
 
-        CMD_INST = New OleDb.OleDbCommand
         CMD_INST = M_Connexio.BD.CreateCommand
         CMD_INST.CommandText = M_BD.CInstalacions_Null_CMB
         DA_INST.SelectCommand = CMD_INST
@@ -120,7 +119,6 @@ Public Class F_PolissesSel
             .Text = ""
         End With
 
-        CMD_AM = New OleDb.OleDbCommand
         CMD_AM = M_Connexio.BD.CreateCommand
         CMD_AM.CommandText = M_BD.CAmbits_Null_CMB
         DA_AM.SelectCommand = CMD_AM

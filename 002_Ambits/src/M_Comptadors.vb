@@ -64,8 +64,8 @@ Public Module M_Comptadors
             TR.Commit()
             Crear_Comptador = DRow
         Catch ex As Exception
-            If Tr IsNot Nothing Then
-                Tr.Rollback()
+            If TR IsNot Nothing Then
+                TR.Rollback()
             End If
             MessageBox.Show(ex.Message, NomProc, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Throw ex
@@ -92,12 +92,10 @@ Public Module M_Comptadors
     ''' </summary>
     Public Function GenerarSQLCriteris_FComptadorsSel(ByVal FORMULARI As System.Windows.Forms.Form) As String
         Const CRITERI_AND As Boolean = True
-        Const CRITERI_WHERE As Boolean = False
-        Dim SQLSEL As String = ""
         Dim SQLAMBIT As String = ""
         Dim SQLINST As String = ""
         Dim SQLRELACIO As String = ""
-        Dim SQLUBI As String = ""
+        Dim SQLNOM As String = ""
         Dim ESAND As Boolean = False
 
         ' The form name is upper-cased, so the match does not depend on case.
@@ -155,20 +153,20 @@ Public Module M_Comptadors
 
                 'Concretem el NOM
                 If Len(FORM.TXT_NOM.Text) = 0 Or FORM.TXT_NOM.Text = "%" Then
-                    SQLUBI = ""
+                    SQLNOM = ""
                 Else
-                    SQLUBI = "NOM_COMP LIKE '%" & FORM.TXT_NOM.Text.Replace("'", "''") & "%'"
+                    SQLNOM = "NOM_COMP LIKE '%" & FORM.TXT_NOM.Text.Replace("'", "''") & "%'"
                 End If
                 ' This is the last criterion, so the flag is not updated here.
-                If Len(SQLUBI) > 0 Then
+                If Len(SQLNOM) > 0 Then
                     If ESAND = True Then
-                        SQLUBI = " AND " & SQLUBI
+                        SQLNOM = " AND " & SQLNOM
                     ElseIf ESAND = False Then
-                        SQLUBI = " WHERE " & SQLUBI
+                        SQLNOM = " WHERE " & SQLNOM
                     End If
                 End If
                 'Final
-                GenerarSQLCriteris_FComptadorsSel = SQLAMBIT & SQLINST & SQLRELACIO & SQLUBI
+                GenerarSQLCriteris_FComptadorsSel = SQLAMBIT & SQLINST & SQLRELACIO & SQLNOM
 
             Case Else
                 GenerarSQLCriteris_FComptadorsSel = ""

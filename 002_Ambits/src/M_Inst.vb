@@ -56,8 +56,8 @@ Public Module M_Inst
             TR.Commit()
             Crear_Inst = DRow
         Catch ex As Exception
-            If Tr IsNot Nothing Then
-                Tr.Rollback()
+            If TR IsNot Nothing Then
+                TR.Rollback()
             End If
             MessageBox.Show(ex.Message, NomProc, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Throw ex
@@ -84,8 +84,6 @@ Public Module M_Inst
     ''' </summary>
     Public Function GenerarSQLCriteris_FInstSel(ByVal FRM As F_InstSel) As String
         Const CRITERI_AND As Boolean = True
-        Const CRITERI_WHERE As Boolean = False
-        Dim SQLSEL As String = ""
         Dim SQLAMBIT As String = ""
         Dim SQLTIPUS As String = ""
         Dim SQLNOM As String = ""
