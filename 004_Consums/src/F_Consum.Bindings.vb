@@ -17,7 +17,7 @@ Partial Public Class F_Consum
 
         Dim cmb As OleDbCommandBuilder
 
-        Dim cmd As New OleDbCommand
+        Dim cmd As OleDbCommand
         ' The command is created on the shared connection M_Connexio.BD, so the adapter reads and
         ' updates through it. Its text is the query returned by CFacturalin.
         cmd = M_Connexio.BD.CreateCommand
@@ -264,10 +264,10 @@ Partial Public Class F_Consum
         TXT_CODI_ALERTA_FL.MaxLength = 25
 
         'Validat
-        Dim Mesos As New List(Of MelviTor.M_Comuns.Tipus)
+        Dim Validat As New List(Of MelviTor.M_Comuns.Tipus)
         ' GenerarLlistaValidat fills the list before it becomes the combo's DataSource. Each
         ' item's Descripcio is shown and its Valor is what goes to VALIDAT_FL.
-        M_Factures.GenerarLlistaValidat(Mesos)
+        M_Factures.GenerarLlistaValidat(Validat)
         ' Suggest with ListItems proposes matching descriptions while typing. It does not restrict
         ' the text to them.
         CMB_VALIDAT_FL.AutoCompleteMode = AutoCompleteMode.Suggest
@@ -276,7 +276,7 @@ Partial Public Class F_Consum
         ' DataSource, DisplayMember and ValueMember are all set before the SelectedValue binding
         ' below. Binding SelectedValue while ValueMember is empty fails, because the list then has
         ' no property to compare against.
-        CMB_VALIDAT_FL.DataSource = Mesos
+        CMB_VALIDAT_FL.DataSource = Validat
         CMB_VALIDAT_FL.DisplayMember = "Descripcio"
         CMB_VALIDAT_FL.ValueMember = "Valor"
         ' VALIDAT_FL has to equal the Valor of one item in the list, in both value and type. If it

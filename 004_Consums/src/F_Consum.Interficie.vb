@@ -354,10 +354,9 @@ Partial Public Class F_Consum
 
     ' Nothing assigned to an Integer gives 0, so only controls with TabIndex above 0 qualify.
     Dim indice As Integer = Nothing
-    Dim cn = T_CONSUM.SelectedIndex
 
     ' SelectedIndex is -1 when no tab is selected, and then SelectedTab would be Nothing.
-    If cn < 0 Then Exit Sub
+    If T_CONSUM.SelectedIndex < 0 Then Exit Sub
 
     ' Picks the tab-stop control with the lowest TabIndex on the new tab page. If none qualifies,
     ' focus is left unchanged.
