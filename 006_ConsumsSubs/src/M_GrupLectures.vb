@@ -23,49 +23,48 @@ Public Module M_GrupLectures
     ''' each further condition is joined with " AND ".
     ''' </summary>
     Public Function GenerarSQLCriteris_LecturesSubConsumsSel(ByVal FRM As F_LecturesSubConsumsSel) As String
-        Dim sSQL As String = ""
-        Dim SQL_1 As String = ""
-        Dim SQL_4 As String = ""
-        Dim SQL_5 As String = ""
-        Dim SQL_6 As String = ""
-        Dim SQL_8 As String = ""
-        Dim SQL_7 As String = ""
-        Dim SQL_10 As String = ""
-        Dim SQL_2 As String = ""
-        Dim SQL_11 As String = ""
+        Dim SQL_ARXIU As String = ""
+        Dim SQL_FULL As String = ""
+        Dim SQL_GRUP As String = ""
+        Dim SQL_AMBIT As String = ""
+        Dim SQL_COMPTADOR As String = ""
+        Dim SQL_NOM_COMP As String = ""
+        Dim SQL_INST As String = ""
+        Dim SQL_DATA As String = ""
+        Dim SQL_VALIDAT As String = ""
         ' Records whether a WHERE has already been written, so each later condition knows whether
         ' to open with WHERE or AND.
         Dim Paraula_WHERE As Boolean = False
-        SQL_1 = ""
-        SQL_4 = ""
-        SQL_5 = ""
-        SQL_6 = ""
-        SQL_8 = ""
-        SQL_7 = ""
-        SQL_10 = ""
-        SQL_2 = ""
-        SQL_11 = ""
+        SQL_ARXIU = ""
+        SQL_FULL = ""
+        SQL_GRUP = ""
+        SQL_AMBIT = ""
+        SQL_COMPTADOR = ""
+        SQL_NOM_COMP = ""
+        SQL_INST = ""
+        SQL_DATA = ""
+        SQL_VALIDAT = ""
 
         '########################################################################
         If Len(FRM.TXT_NOM_ARXIU_LEC.Text) = 0 Or FRM.TXT_NOM_ARXIU_LEC.Text = "%" Then
-            SQL_1 = ""
+            SQL_ARXIU = ""
         Else
             ' An empty box or a lone "%" adds no filter. Otherwise this matches a substring, and
             ' single quotes are doubled to keep the text inside the SQL literal.
-            SQL_1 = " WHERE NOM_ARXIU_LEC LIKE '%" & Replace(FRM.TXT_NOM_ARXIU_LEC.Text, "'", "''") & "%'"
+            SQL_ARXIU = " WHERE NOM_ARXIU_LEC LIKE '%" & Replace(FRM.TXT_NOM_ARXIU_LEC.Text, "'", "''") & "%'"
             Paraula_WHERE = True
         End If
 
         '########################################################################
         If Len(FRM.TXT_FULL_LEF.Text) = 0 Or FRM.TXT_FULL_LEF.Text = "%" Then
-            SQL_4 = ""
+            SQL_FULL = ""
         Else
-            SQL_4 = "FULL_LEF LIKE '%" & Replace(FRM.TXT_FULL_LEF.Text, "'", "''") & "%'"
+            SQL_FULL = "FULL_LEF LIKE '%" & Replace(FRM.TXT_FULL_LEF.Text, "'", "''") & "%'"
             If Paraula_WHERE = False Then
-                SQL_4 = " WHERE " & SQL_4
+                SQL_FULL = " WHERE " & SQL_FULL
                 Paraula_WHERE = True
             Else
-                SQL_4 = " AND " & SQL_4
+                SQL_FULL = " AND " & SQL_FULL
             End If
         End If
 
@@ -73,107 +72,106 @@ Public Module M_GrupLectures
         If Len(FRM.CMB_GRUP_PO.Text) > 0 Then
             ' The box's text decides whether to filter, but the value comes from SelectedValue, so
             ' the box must have a selected item whenever it shows text.
-            SQL_5 = "GRUP_PO = '" & Replace(FRM.CMB_GRUP_PO.SelectedValue.ToString, "'", "''") & "'"
+            SQL_GRUP = "GRUP_PO = '" & Replace(FRM.CMB_GRUP_PO.SelectedValue.ToString, "'", "''") & "'"
             Select Case Paraula_WHERE
                 Case True
-                    SQL_5 = " AND " & SQL_5
+                    SQL_GRUP = " AND " & SQL_GRUP
                 Case False
-                    SQL_5 = " WHERE " & SQL_5
+                    SQL_GRUP = " WHERE " & SQL_GRUP
                     Paraula_WHERE = True
             End Select
         Else
-            SQL_5 = ""
+            SQL_GRUP = ""
         End If
 
         '########################################################################
         If Len(FRM.CMB_AMBIT.Text) > 0 Then
-            SQL_6 = "AMBIT_INST = '" & Replace(FRM.CMB_AMBIT.SelectedValue.ToString, "'", "''") & "'"
+            SQL_AMBIT = "AMBIT_INST = '" & Replace(FRM.CMB_AMBIT.SelectedValue.ToString, "'", "''") & "'"
             Select Case Paraula_WHERE
                 Case True
-                    SQL_6 = " AND " & SQL_6
+                    SQL_AMBIT = " AND " & SQL_AMBIT
                 Case False
-                    SQL_6 = " WHERE " & SQL_6
+                    SQL_AMBIT = " WHERE " & SQL_AMBIT
                     Paraula_WHERE = True
             End Select
         Else
-            SQL_6 = ""
+            SQL_AMBIT = ""
         End If
 
         '########################################################################
         If Len(FRM.TXT_C_COMPTAEL_LEL.Text) = 0 Or FRM.TXT_C_COMPTAEL_LEL.Text = "%" Then
-            SQL_8 = ""
+            SQL_COMPTADOR = ""
         Else
             ' Unlike the name filters, the meter code must match exactly; it is not a LIKE.
-            SQL_8 = "C_COMPTAEL_LEL = '" & Replace(FRM.TXT_C_COMPTAEL_LEL.Text, "'", "''") & "'"
+            SQL_COMPTADOR = "C_COMPTAEL_LEL = '" & Replace(FRM.TXT_C_COMPTAEL_LEL.Text, "'", "''") & "'"
             If Paraula_WHERE = False Then
-                SQL_8 = " WHERE " & SQL_8
+                SQL_COMPTADOR = " WHERE " & SQL_COMPTADOR
                 Paraula_WHERE = True
             Else
-                SQL_8 = " AND " & SQL_8
+                SQL_COMPTADOR = " AND " & SQL_COMPTADOR
             End If
         End If
 
         '########################################################################
         If Len(FRM.TXT_NOM_COMP.Text) = 0 Or FRM.TXT_NOM_COMP.Text = "%" Then
-            SQL_7 = ""
+            SQL_NOM_COMP = ""
         Else
-            SQL_7 = "NOM_COMP LIKE '%" & Replace(FRM.TXT_NOM_COMP.Text, "'", "''") & "%'"
+            SQL_NOM_COMP = "NOM_COMP LIKE '%" & Replace(FRM.TXT_NOM_COMP.Text, "'", "''") & "%'"
             If Paraula_WHERE = False Then
-                SQL_7 = " WHERE " & SQL_7
+                SQL_NOM_COMP = " WHERE " & SQL_NOM_COMP
                 Paraula_WHERE = True
             Else
-                SQL_7 = " AND " & SQL_7
+                SQL_NOM_COMP = " AND " & SQL_NOM_COMP
             End If
         End If
 
         '########################################################################
         If Len(FRM.CMB_INSTALACIO.Text) > 0 Then
-            SQL_10 = "CODI_INST = '" & Replace(FRM.CMB_INSTALACIO.SelectedValue.ToString, "'", "''") & "'"
+            SQL_INST = "CODI_INST = '" & Replace(FRM.CMB_INSTALACIO.SelectedValue.ToString, "'", "''") & "'"
             Select Case Paraula_WHERE
                 Case True
-                    SQL_10 = " AND " & SQL_10
+                    SQL_INST = " AND " & SQL_INST
                 Case False
-                    SQL_10 = " WHERE " & SQL_10
+                    SQL_INST = " WHERE " & SQL_INST
                     Paraula_WHERE = True
             End Select
         Else
-            SQL_10 = ""
+            SQL_INST = ""
         End If
 
         '########################################################################
-        SQL_2 = MelviTor.M_Comuns.CONDICIO_DATA("DATA_LECTURA_LEL", FRM.DT_DATA_LECTURA_ENTRE, FRM.DT_DATA_LECTURA_Y)
+        SQL_DATA = MelviTor.M_Comuns.CONDICIO_DATA("DATA_LECTURA_LEL", FRM.DT_DATA_LECTURA_ENTRE, FRM.DT_DATA_LECTURA_Y)
         ' An empty result from CONDICIO_DATA means no date condition is added.
-        If Len(SQL_2) > 0 Then
+        If Len(SQL_DATA) > 0 Then
             If Paraula_WHERE = False Then
-                SQL_2 = " WHERE " & SQL_2
+                SQL_DATA = " WHERE " & SQL_DATA
                 Paraula_WHERE = True
             Else
-                SQL_2 = " AND " & SQL_2
+                SQL_DATA = " AND " & SQL_DATA
             End If
         End If
 
         '########################################################################
         Select Case FRM.CHK_VALIDAT_LEL.CheckState
             Case CheckState.Checked
-                SQL_11 = "VALIDAT_LEL = 'S'"
+                SQL_VALIDAT = "VALIDAT_LEL = 'S'"
             Case CheckState.Indeterminate
-                SQL_11 = ""
+                SQL_VALIDAT = ""
             Case CheckState.Unchecked
-                SQL_11 = "VALIDAT_LEL = 'P'"
+                SQL_VALIDAT = "VALIDAT_LEL = 'P'"
         End Select
-        If Len(SQL_11) > 0 Then
+        If Len(SQL_VALIDAT) > 0 Then
             If Paraula_WHERE = False Then
-                SQL_11 = " WHERE " & SQL_11
+                SQL_VALIDAT = " WHERE " & SQL_VALIDAT
                 Paraula_WHERE = True
             Else
-                SQL_11 = " AND " & SQL_11
+                SQL_VALIDAT = " AND " & SQL_VALIDAT
             End If
         End If
 
         ' Pieces must be joined in the order they were built. Each one chose WHERE or AND from the
         ' pieces before it, so reordering could put an AND ahead of the WHERE.
-        sSQL = SQL_1 & SQL_4 & SQL_5 & SQL_6 & SQL_8 & SQL_7 & SQL_10 & SQL_2 & SQL_11
-        Return sSQL
+        Return SQL_ARXIU & SQL_FULL & SQL_GRUP & SQL_AMBIT & SQL_COMPTADOR & SQL_NOM_COMP & SQL_INST & SQL_DATA & SQL_VALIDAT
     End Function
     ''' <summary>
     ''' Fills the consumption, total, apparent energy and power factor fields of a reading form from
@@ -227,7 +225,7 @@ Public Module M_GrupLectures
         ' The array needs at least 12 values. Indexes 0-5 are the previous active readings for
         ' P1-P6 and 6-11 the reactive ones; a shorter array throws when indexed below.
         LECTURES_ANTERIORS = MelviTor.M_Importar.LecturesAnteriors_LECTURACOMPTAEL(ID_COMPTADOR, DATA_LECTURA)
-        'CONVERTeisCIO directa:
+        'CONVERSIO directa:
         FRMLEC = CType(FRM, F_LecturaSubConsum)
         'Captura de LECTURES_DATA ACTIVA
         LECT_ACTIVA_P1_AVUI = CType(FRMLEC.TXTN_LECT_ACTIVA_P1_LEL.Text, Double)
