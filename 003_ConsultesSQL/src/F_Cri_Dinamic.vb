@@ -107,16 +107,16 @@ Public Class F_Cri_Dinamic
         ExecutionForm.SQL_CRITERIS_V = ""
         ExecutionForm.SQL_HAVING = ""
         ExecutionForm.SQL_INSTR_HAVING = ""
-        Dim RUTINA As String = ""
+        Dim Missatge As String = ""
         Select Case M_Permisos.V_Language
             Case M_Comuns.Eidiomes.CATALA
-                RUTINA = "Execució abortada!"
+                Missatge = "Execució abortada!"
             Case M_Comuns.Eidiomes.CASTELLA
-                RUTINA = "¡Ejecución abortada!"
+                Missatge = "¡Ejecución abortada!"
             Case M_Comuns.Eidiomes.ANGLES
-                RUTINA = "Execution aborted!"
+                Missatge = "Execution aborted!"
         End Select
-        MsgBox(RUTINA, MsgBoxStyle.Critical, "Zaltarex")
+        MsgBox(Missatge, MsgBoxStyle.Critical, "Zaltarex")
         Me.Close()
     End Sub
 
@@ -295,8 +295,8 @@ Public Class F_Cri_Dinamic
 
     Private Sub Refrescar() Implements M_Interfaces.IForms.Refrescar
 
-        Dim I As Eval3.Evaluator = New Eval3.Evaluator(Eval3.eParserSyntax.sAdaptativa, False)
-        I.AddEnvironmentFunctions(New FuncionsEvaluador)
+        Dim V As Eval3.Evaluator = New Eval3.Evaluator(Eval3.eParserSyntax.Vb, False)
+        V.AddEnvironmentFunctions(New FuncionsEvaluador)
 
         Dim NomControl As String
         Dim KeyLin As Integer
@@ -330,13 +330,13 @@ Public Class F_Cri_Dinamic
                         NomControl = "DT_" & CriteriaInfo.NOM_FQL & "_" & CStr(I_DATE)
                         Select Case I_DATE
                             Case 1
-                                If IsDate(I.Parse(CriteriaInfo.VALOR_DEFAULT1_FQL).value) Then
-                                    CType(Controls(NomControl), DateTimePicker).Value = I.Parse(CriteriaInfo.VALOR_DEFAULT1_FQL).value
+                                If IsDate(V.Parse(CriteriaInfo.VALOR_DEFAULT1_FQL).value) Then
+                                    CType(Controls(NomControl), DateTimePicker).Value = V.Parse(CriteriaInfo.VALOR_DEFAULT1_FQL).value
                                     CType(Controls(NomControl), DateTimePicker).Checked = True
                                 End If
                             Case 2
-                                If IsDate(I.Parse(CriteriaInfo.VALOR_DEFAULT2_FQL).value) Then
-                                    CType(Controls(NomControl), DateTimePicker).Value = I.Parse(CriteriaInfo.VALOR_DEFAULT2_FQL).value
+                                If IsDate(V.Parse(CriteriaInfo.VALOR_DEFAULT2_FQL).value) Then
+                                    CType(Controls(NomControl), DateTimePicker).Value = V.Parse(CriteriaInfo.VALOR_DEFAULT2_FQL).value
                                     CType(Controls(NomControl), DateTimePicker).Checked = True
                                 End If
                         End Select
@@ -369,9 +369,7 @@ Public Class F_Cri_Dinamic
     End Sub
 
     Private Sub B_ENDAVANT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ENDAVANT.Click
-        Dim CriterisSQL As String
-        CriterisSQL = GenerarSQLCriteris(Form_Criteris)
-        ExecutionForm.SQL_CRITERIS = CriterisSQL
+        ExecutionForm.SQL_CRITERIS = GenerarSQLCriteris(Form_Criteris)
         ExecutionForm.SQL_CRITERIS_X = M_Consultes.Criteris_X
         ExecutionForm.SQL_CRITERIS_V = M_Consultes.Criteris_V
         ExecutionForm.SQL_HAVING = M_Consultes.Having_Total
@@ -386,17 +384,12 @@ Public Class F_Cri_Dinamic
         Dim NomControlText2 As String = ""
         Dim InStr_From As Integer
         Dim InStr_Where As Integer
-        Dim Goto_From As Integer
+        Dim InStr_Criteris As Integer
         Dim Criteris_SQL As String = ""
         Dim RecorteSQL As String
         Dim V As Eval3.Evaluator
 
-        Dim Sufijos_X As String = ""
-        Dim Sufijos_V As String = ""
-        Dim Sufijos_Having As String = ""
-        Dim Sufijos_Instr_Having As String = ""
-
-        V = New Eval3.Evaluator(Eval3.eParserSyntax.sAdaptativa, False)
+        V = New Eval3.Evaluator(Eval3.eParserSyntax.Vb, False)
         V.AddEnvironmentFunctions(New FuncionsEvaluador)
 
         If Not IsNothing(SUFIXES_X) Then
@@ -423,15 +416,10 @@ Public Class F_Cri_Dinamic
         Me.HiHaHaving = False
         Me.HiHaHaving_Instr = False
 
-        Sufijos_X = M_Criteris.GenerarSufixes_X()
-        Sufijos_V = M_Criteris.GenerarSufixes_V()
-        Sufijos_Having = M_Criteris.GenerarSufixes_Having()
-        Sufijos_Instr_Having = M_Criteris.GenerarSufixes_Instr_Having()
-
-        SUFIXES_X = Split(Sufijos_X, ",")
-        SUFIXES_V = Split(Sufijos_V, ",")
-        SUFIXES_HAVING = Split(Sufijos_Having, ",")
-        SUFIXES_INSTR_HAVING = Split(Sufijos_Instr_Having, ",")
+        SUFIXES_X = Split(M_Criteris.GenerarSufixes_X(), ",")
+        SUFIXES_V = Split(M_Criteris.GenerarSufixes_V(), ",")
+        SUFIXES_HAVING = Split(M_Criteris.GenerarSufixes_Having(), ",")
+        SUFIXES_INSTR_HAVING = Split(M_Criteris.GenerarSufixes_Instr_Having(), ",")
 
         M_Consultes.Criteris_X = ""
         M_Consultes.Criteris_V = ""
@@ -446,11 +434,11 @@ Public Class F_Cri_Dinamic
 
         InStr_Where = 0
         InStr_From = 0
-        Goto_From = 0
+        InStr_Criteris = 0
         RecorteSQL = ""
 
-        Goto_From = InStr(M_Consultes.SQL_Consulta, "[CRITERIS]")
-        RecorteSQL = Mid(M_Consultes.SQL_Consulta, 1, Goto_From)
+        InStr_Criteris = InStr(M_Consultes.SQL_Consulta, "[CRITERIS]")
+        RecorteSQL = Mid(M_Consultes.SQL_Consulta, 1, InStr_Criteris)
         InStr_From = InStr(RecorteSQL, "FROM")
 
         While InStr_From > 0
@@ -875,7 +863,7 @@ Public Class F_Cri_Dinamic
         Dim MyCombo As MelviTor.M_Class.MyCombo
         Dim MyDateIni As DateTimePickerBC
         Dim MyReader As OleDb.OleDbDataReader
-        Dim V As Eval3.Evaluator = New Eval3.Evaluator(Eval3.eParserSyntax.sAdaptativa, False)
+        Dim V As Eval3.Evaluator = New Eval3.Evaluator(Eval3.eParserSyntax.Vb, False)
         Dim Consulta_SQL As String
         Dim KeyLin As Integer
         Dim I_TEXT As Integer
@@ -1030,7 +1018,6 @@ Public Class F_Cri_Dinamic
                         If (M_Consultes.CON IsNot Nothing) Then
 
 
-                            aMyComm = New OleDb.OleDbCommand
                             aMyComm = M_Consultes.CON.CreateCommand
                             aMyComm.CommandText = CriteriaInfo.CONSULTA_FQL
 
@@ -1076,7 +1063,6 @@ Public Class F_Cri_Dinamic
 
                         Else
 
-                            aMyCommODBC = New Odbc.OdbcCommand
                             aMyCommODBC = M_Consultes.CON_O.CreateCommand
                             aMyCommODBC.CommandText = CriteriaInfo.CONSULTA_FQL
 
@@ -1202,7 +1188,7 @@ Public Class F_Cri_Dinamic
         Dim CriterioCalculTEXT As String
 
         CriteriResultat = CRITERI
-        V = New Eval3.Evaluator(Eval3.eParserSyntax.sAdaptativa, False)
+        V = New Eval3.Evaluator(Eval3.eParserSyntax.Vb, False)
         CriterioCalculTEXT = ""
         CriterioCalculSTR = CriteriaInfo.CALCUL_FQL
 
@@ -1275,7 +1261,7 @@ Public Class F_Cri_Dinamic
         Dim VALOR2_DATESTR As String
         Dim Criteri As String = ""
 
-        V = New Eval3.Evaluator(Eval3.eParserSyntax.sAdaptativa, False)
+        V = New Eval3.Evaluator(Eval3.eParserSyntax.Vb, False)
         InstrHavingSTR = CriteriaInfo.HAVING_FQL
 
         If Len(InstrHavingSTR) > 0 Then
@@ -1286,8 +1272,8 @@ Public Class F_Cri_Dinamic
                     InstrHavingSTR = Replace(InstrHavingSTR, "[VALOR2]", Replace(VALOR2, "'", "''"))
 
                 Case "DATE"
-                    VALOR1_DATESTR = Replace("[VALOR1]", "[VALOR1]", "CFecha('" & VALOR1 & "')")
-                    VALOR2_DATESTR = Replace("[VALOR2]", "[VALOR2]", "CFecha('" & VALOR2 & "')")
+                    VALOR1_DATESTR = "CFecha('" & VALOR1 & "')"
+                    VALOR2_DATESTR = "CFecha('" & VALOR2 & "')"
 
                     V.AddEnvironmentFunctions(New FuncionsEvaluador)
 
@@ -1317,7 +1303,7 @@ Public Class F_Cri_Dinamic
         Dim IN2 As Integer
 
         CriteriResultat = CRITERI
-        V = New Eval3.Evaluator(Eval3.eParserSyntax.sAdaptativa, False)
+        V = New Eval3.Evaluator(Eval3.eParserSyntax.Vb, False)
 
         INICI = ""
         MIG = ""
@@ -1349,10 +1335,7 @@ Public Class F_Cri_Dinamic
     End Function
 
     Private Sub B_SQL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_SQL.Click
-        Dim CriterisSQL As String
-        CriterisSQL = GenerarSQLCriteris(Form_Criteris)
-
-        MessageBox.Show(CriterisSQL, "GalriVio", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show(GenerarSQLCriteris(Form_Criteris), "GalriVio", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
     End Sub
 End Class

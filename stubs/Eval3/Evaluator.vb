@@ -6,7 +6,7 @@
 ' Basic, whose syntax the criteria are written in, / divides two whole numbers as Double.
 
 Public Enum eParserSyntax
-    sAdaptativa
+    Vb
 End Enum
 
 Public Class Evaluator
