@@ -111,12 +111,8 @@ Public Class F_GrupsM
     End Sub
 
     Private Function Consulta() As String
-        Dim res As String
-
         'Cercar grups
-        res = "SELECT CODI_GR, DESCRIPCIO_GR FROM GRUPS_PO ORDER BY DESCRIPCIO_GR"
-
-        Return res
+        Return "SELECT CODI_GR, DESCRIPCIO_GR FROM GRUPS_PO ORDER BY DESCRIPCIO_GR"
     End Function
 
     Private Sub B_Sortir_Click(sender As System.Object, e As System.EventArgs) Handles B_Sortir.Click

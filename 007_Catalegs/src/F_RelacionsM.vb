@@ -125,10 +125,8 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
         '
         ' Create Select comand
         ' 
-        Dim SQL As String
         ' Column order must stay as is, because G1_Init addresses the columns by index 0 and 1.
-        SQL = "SELECT CODI_REL, DESCRIPCIO_REL FROM RELACIO_COMPTAEL ORDER BY DESCRIPCIO_REL"
-        Return SQL
+        Return "SELECT CODI_REL, DESCRIPCIO_REL FROM RELACIO_COMPTAEL ORDER BY DESCRIPCIO_REL"
     End Function
 
     Private Sub B_Sortir_Click(sender As Object, e As System.EventArgs) Handles B_Sortir.Click
@@ -150,8 +148,8 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
                 ' other non-null caller still closes this form.
                 Select Case UCase(MyCaller.Name)
                     Case "F_COMPTADOR"
-                        Dim MC As TabControl = MyCaller.Controls("T_COMPTADOR")
-                        Dim TP As TabPage = MC.TabPages("TP_DADES")
+                        Dim TC As TabControl = MyCaller.Controls("T_COMPTADOR")
+                        Dim TP As TabPage = TC.TabPages("TP_DADES")
                         Dim I_Comp As I_Comptador = MyCaller
                         If I_Comp.Classe_F_Comptador(MyCaller) Then
                             F_Combo = TP.Controls("CMB_RELACIO_COMP")
@@ -288,7 +286,7 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
     Private Sub B_Esborrar_Click(sender As System.Object, e As System.EventArgs) Handles B_Esborrar.Click
         Try
             Dim Resp As DialogResult = Windows.Forms.DialogResult.No
-            Dim Esborramnet As Boolean = False
+            Dim Eliminat As Boolean = False
             Dim Codi As String = ""
             '
             ' Resposta
@@ -300,8 +298,8 @@ Public Class F_RelacionsM : Implements IForms, IForms_TT
 
             If Resp = Windows.Forms.DialogResult.Yes Then
                 Codi = G1.Item("CODI_REL", G1.CurrentRow.Index).Value.ToString
-                Esborramnet = M_Relacions.Esborrar_Relacio(Codi)
-                If Not Esborramnet Then
+                Eliminat = M_Relacions.Esborrar_Relacio(Codi)
+                If Not Eliminat Then
                     MessageBox.Show(M_Forms.MSG(2), Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     Refrescar()

@@ -111,12 +111,8 @@ Public Class F_RutesM
     End Sub
 
     Private Function Consulta() As String
-        Dim res As String
-
         'Cercar rutes
-        res = "SELECT CODI_RU, DESCRIPCIO_RU FROM RUTES ORDER BY DESCRIPCIO_RU"
-
-        Return res
+        Return "SELECT CODI_RU, DESCRIPCIO_RU FROM RUTES ORDER BY DESCRIPCIO_RU"
     End Function
 
     Private Sub B_Sortir_Click(sender As System.Object, e As System.EventArgs) Handles B_Sortir.Click

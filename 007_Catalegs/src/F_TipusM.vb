@@ -156,12 +156,12 @@ Public Class F_TipusM : Implements IForms, IForms_TT
     End Sub
     Private Sub G1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles G1.CellDoubleClick
         Dim Cmb As System.Windows.Forms.ComboBox = Nothing, T As System.Windows.Forms.TabControl = Nothing
-        Dim TP As TabPage = Nothing, Car As String, T1 As String
+        Dim TP As TabPage = Nothing, Codi As String, Descripcio As String
         ' The values come from the current row, not from e.RowIndex. An empty list, or the blank
         ' new row, has nothing to choose.
         If G1.CurrentRow Is Nothing OrElse G1.CurrentRow.IsNewRow Then Exit Sub
-        Car = G1.CurrentRow.Cells("CODI_CU").Value.ToString
-        T1 = G1.CurrentRow.Cells("DESCRIPCIO_CU").Value.ToString
+        Codi = G1.CurrentRow.Cells("CODI_CU").Value.ToString
+        Descripcio = G1.CurrentRow.Cells("DESCRIPCIO_CU").Value.ToString
        
 #Region "Inserta el codi al CMB que crida"
         Try
@@ -175,7 +175,7 @@ Public Class F_TipusM : Implements IForms, IForms_TT
                             T = CType(MyCaller.Controls("T_POLISSA"), TabControl)
                             TP = T.TabPages("TP_POLISSA")
                             Cmb = CType(TP.Controls("CMB_CUPS_REALFICT_PO"), ComboBox)
-                            SetCombobox(Cmb, Car, T1, F_PO.BS, "CUPS_REALFICT_PO")
+                            SetCombobox(Cmb, Codi, Descripcio, F_PO.BS, "CUPS_REALFICT_PO")
                         End If
 
                 End Select
@@ -243,10 +243,10 @@ Public Class F_TipusM : Implements IForms, IForms_TT
     Private Sub GuardarUltim()
         '______________________________________________________________________________
         '
-        Dim Cmd As OleDbCommand, Columna_Codi As String, Columna_Tipus As String, Columna_Codi1 As String
+        Dim Cmd As OleDbCommand, Columna_Codi As String, Columna_Tipus As String, Columna_Codi_Original As String
         Dim SQLString As String, n As Integer, Columna_Tipus1 As String
         Try
-            Columna_Codi1 = CurrentRow("CODI_CU", DataRowVersion.Original).ToString
+            Columna_Codi_Original = CurrentRow("CODI_CU", DataRowVersion.Original).ToString
             Columna_Codi = CurrentRow("CODI_CU", DataRowVersion.Current).ToString
 
             Columna_Tipus1 = CurrentRow("DESCRIPCIO_CU", DataRowVersion.Original).ToString
@@ -262,7 +262,7 @@ Public Class F_TipusM : Implements IForms, IForms_TT
             Cmd.CommandText = SQLString
             Cmd.Parameters.AddWithValue("CODI_CU", Columna_Codi)
             Cmd.Parameters.AddWithValue("DESCRIPCIO_CU", Columna_Tipus)
-            Cmd.Parameters.AddWithValue("CODI_CU_ORIG", Columna_Codi1)
+            Cmd.Parameters.AddWithValue("CODI_CU_ORIG", Columna_Codi_Original)
             n = Cmd.ExecuteNonQuery
             If n = 0 Then Throw New DBConcurrencyException(MSG(4))
             CurrentRow.ClearErrors()
@@ -307,7 +307,7 @@ Public Class F_TipusM : Implements IForms, IForms_TT
         '______________________________________________________________________________
         '
         Try
-            Dim Resp As DialogResult = Windows.Forms.DialogResult.No, K As Boolean = False
+            Dim Resp As DialogResult = Windows.Forms.DialogResult.No, Eliminat As Boolean = False
             Dim Codi As String = ""
             ' Rutina is assigned only here, so message captions elsewhere stay empty until a
             ' delete has been attempted.
@@ -318,8 +318,8 @@ Public Class F_TipusM : Implements IForms, IForms_TT
 
             If Resp = Windows.Forms.DialogResult.Yes Then
                 Codi = G1("CODI_CU", G1.CurrentRow.Index).Value.ToString
-                K = M_Tipus.Esborrar_Tipus(Codi)
-                If Not K Then
+                Eliminat = M_Tipus.Esborrar_Tipus(Codi)
+                If Not Eliminat Then
                     MessageBox.Show(MSG(2), Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     ' The grid is reloaded only when the delete reports success.

@@ -173,7 +173,7 @@ Public Class F_Tipus_InstM
         Dim Codi_Ac As String
         Dim Descripcio_Or As String
         Dim Descripcio_Ac As String
-        Dim Resp As Integer
+        Dim LinAfect As Integer
         Try
             ' A row added since the last accept has no Original version, so reading it throws and
             ' the error ends in the message box below.
@@ -193,8 +193,8 @@ Public Class F_Tipus_InstM
             Cmd.Parameters.AddWithValue("@CODI_TI", Codi_Ac)
             Cmd.Parameters.AddWithValue("@DESCRIPCIO_TI", Descripcio_Ac)
             Cmd.Parameters.AddWithValue("@CODI_TI_OR", Codi_Or)
-            Resp = Cmd.ExecuteNonQuery
-            If Resp = 0 Then Throw New DBConcurrencyException(M_Forms.MSG(4))
+            LinAfect = Cmd.ExecuteNonQuery
+            If LinAfect = 0 Then Throw New DBConcurrencyException(M_Forms.MSG(4))
             CurrentRow.ClearErrors()
             ' After AcceptChanges the row is Unchanged, so the Guardar call below writes nothing
             ' for it.

@@ -179,7 +179,7 @@ Public Class F_TitularsM
     Private Sub GuardarUltim()
         Dim CMD As OleDbCommand
         Dim CMD_update As String
-        Dim TransaccionOK As Integer
+        Dim LinAfect As Integer
         Try
             Dim oldCODI_TIT As String = CurrentRow("CODI_TIT", DataRowVersion.Original).ToString
             Dim newCODI_TIT As String = CurrentRow("CODI_TIT", DataRowVersion.Current).ToString
@@ -197,8 +197,8 @@ Public Class F_TitularsM
             CMD.Parameters.AddWithValue("CODI_TIT", newCODI_TIT)
             CMD.Parameters.AddWithValue("DESCRIPCIO_TIT", newDESCRIPCIO_TIT)
             CMD.Parameters.AddWithValue("OLD_CODI_TIT", oldCODI_TIT)
-            TransaccionOK = CMD.ExecuteNonQuery
-            If TransaccionOK = 0 Then Throw New DBConcurrencyException(MSG(4))
+            LinAfect = CMD.ExecuteNonQuery
+            If LinAfect = 0 Then Throw New DBConcurrencyException(MSG(4))
             ' Clearing the error stops RowHeaderMouseClick from asking again, and AcceptChanges
             ' marks the row unchanged so Guardar does not send it to the adapter a second time.
             CurrentRow.ClearErrors()

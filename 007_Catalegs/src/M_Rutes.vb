@@ -64,14 +64,14 @@ Module M_Rutes
     Private Sub Omplir_Brigades_Temp_Polisses(RUTA As String, RUTA_DESC As String)
         Dim SQL As String
         Dim CMD_R1 As OleDb.OleDbCommand
-        Dim REAd_R1 As OleDb.OleDbDataReader
+        Dim READ_R1 As OleDb.OleDbDataReader
 
         ' Grouping by C_CUPS_PI gives at most one installation row per supply point, so a point
         ' linked to several installations is still listed once. First() takes whichever row comes
         ' first in the group, and no order is set.
         Dim PXI_FIRST As String = "(SELECT C_CUPS_PI, First(CODI_INST) AS CODI_INST, First(AMBIT_INST) AS AMBIT_INST, First(NOM_INST) AS NOM_INST, First(TIPUS_INST) AS TIPUS_INST FROM INSTALACIONS INNER JOIN POLISSESxINSTALACIONS ON INSTALACIONS.CODI_INST = POLISSESxINSTALACIONS.CODI_INST_PI GROUP BY POLISSESxINSTALACIONS.C_CUPS_PI) AS PXI_FIRST"
-        Dim cmd_r20 As OleDb.OleDbCommand
-        Dim read_r20 As OleDb.OleDbDataReader
+        Dim cmd_r2 As OleDb.OleDbCommand
+        Dim read_r2 As OleDb.OleDbDataReader
 
         'selectiona cada ruta
         SQL = "SELECT AMBIT_INST, TIPUS_INST, CODI_INST, NOM_INST, C_CUPS_PO, NOM_PO," & _
@@ -85,11 +85,10 @@ Module M_Rutes
         CMD_R1 = BD.CreateCommand()
         CMD_R1.CommandText = SQL
         CMD_R1.Parameters.AddWithValue("?", If(RUTA, ""))
-        REAd_R1 = CMD_R1.ExecuteReader()
+        READ_R1 = CMD_R1.ExecuteReader()
 
-        While REAd_R1.Read()
+        While READ_R1.Read()
             Dim sqli As String
-            Dim linies_afectades As Long
             Dim cmd_i1 As OleDb.OleDbCommand
             ' 'N' row: one per supply point, holding the flags for which active and reactive
             ' periods must be read. CBool on a DBNull flag throws, which aborts the whole run with
@@ -97,70 +96,69 @@ Module M_Rutes
             sqli = "INSERT INTO BRIGADES_TEMP (CODI_RU, DESCRIPCIO_RU, AMBIT_INST, TIPUS_INST, CODI_INST, NOM_INST, ID_COMPTADOR, NOM," & _
                 " ACTIVA_P1, ACTIVA_P2, ACTIVA_P3, ACTIVA_P4, ACTIVA_P5, ACTIVA_P6," & _
                 " REACTIVA_P1, REACTIVA_P2, REACTIVA_P3, REACTIVA_P4, REACTIVA_P5, REACTIVA_P6, TIPUS_ROW)" & _
-                        " VALUES ('" & Replace(RUTA, "'", "''") & "','" & Replace(RUTA_DESC, "'", "''") & "','" & Replace(REAd_R1.Item("AMBIT_INST").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
-                              Replace(REAd_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
-                              Replace(REAd_R1.Item("C_CUPS_PO").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_PO").ToString, "'", "''") & "'," & _
-                              CBool(REAd_R1.Item("LECT_P1_A_PO")) & "," & CBool(REAd_R1.Item("LECT_P2_A_PO")) & "," & CBool(REAd_R1.Item("LECT_P3_A_PO")) & "," & _
-                              CBool(REAd_R1.Item("LECT_P4_A_PO")) & "," & CBool(REAd_R1.Item("LECT_P5_A_PO")) & "," & CBool(REAd_R1.Item("LECT_P6_A_PO")) & "," & _
-                              CBool(REAd_R1.Item("LECT_P1_R_PO")) & "," & CBool(REAd_R1.Item("LECT_P2_R_PO")) & "," & CBool(REAd_R1.Item("LECT_P3_R_PO")) & "," & _
-                              CBool(REAd_R1.Item("LECT_P4_R_PO")) & "," & CBool(REAd_R1.Item("LECT_P5_R_PO")) & "," & CBool(REAd_R1.Item("LECT_P6_R_PO")) & _
+                        " VALUES ('" & Replace(RUTA, "'", "''") & "','" & Replace(RUTA_DESC, "'", "''") & "','" & Replace(READ_R1.Item("AMBIT_INST").ToString, "'", "''") & "','" & Replace(READ_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
+                              Replace(READ_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(READ_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
+                              Replace(READ_R1.Item("C_CUPS_PO").ToString, "'", "''") & "','" & Replace(READ_R1.Item("NOM_PO").ToString, "'", "''") & "'," & _
+                              CBool(READ_R1.Item("LECT_P1_A_PO")) & "," & CBool(READ_R1.Item("LECT_P2_A_PO")) & "," & CBool(READ_R1.Item("LECT_P3_A_PO")) & "," & _
+                              CBool(READ_R1.Item("LECT_P4_A_PO")) & "," & CBool(READ_R1.Item("LECT_P5_A_PO")) & "," & CBool(READ_R1.Item("LECT_P6_A_PO")) & "," & _
+                              CBool(READ_R1.Item("LECT_P1_R_PO")) & "," & CBool(READ_R1.Item("LECT_P2_R_PO")) & "," & CBool(READ_R1.Item("LECT_P3_R_PO")) & "," & _
+                              CBool(READ_R1.Item("LECT_P4_R_PO")) & "," & CBool(READ_R1.Item("LECT_P5_R_PO")) & "," & CBool(READ_R1.Item("LECT_P6_R_PO")) & _
                               ",'N')"
             cmd_i1 = DL.CreateCommand
             cmd_i1.CommandText = sqli
-            linies_afectades = cmd_i1.ExecuteNonQuery()
+            cmd_i1.ExecuteNonQuery()
             'desallotjar objetes
             cmd_i1.Dispose()
             cmd_i1 = Nothing
 
             'agafa les dues darrers lectures de cada comptador--------------------------------------------------------
-            Dim sqlr20 As String
+            Dim sqlr2 As String
 
             'selectiona les 2 darreres lectures de cada comptador
-            sqlr20 = "SELECT TOP 2 C_CUPS_LL, DATA_LECTURA_LL, LECT_ACTIVA_P1_LL, LECT_ACTIVA_P2_LL, LECT_ACTIVA_P3_LL, LECT_ACTIVA_P4_LL, LECT_ACTIVA_P5_LL, LECT_ACTIVA_P6_LL," & _
+            sqlr2 = "SELECT TOP 2 C_CUPS_LL, DATA_LECTURA_LL, LECT_ACTIVA_P1_LL, LECT_ACTIVA_P2_LL, LECT_ACTIVA_P3_LL, LECT_ACTIVA_P4_LL, LECT_ACTIVA_P5_LL, LECT_ACTIVA_P6_LL," & _
                             " LECT_REACTIVA_P1_LL, LECT_REACTIVA_P2_LL, LECT_REACTIVA_P3_LL, LECT_REACTIVA_P4_LL, LECT_REACTIVA_P5_LL, LECT_REACTIVA_P6_LL," & _
                             " OBSR_LL FROM LECTURACUPSLIN" & _
                             " WHERE C_CUPS_LL = ?" & _
                             " ORDER BY DATA_LECTURA_LL DESC"
-            cmd_r20 = BD.CreateCommand
-            cmd_r20.CommandText = sqlr20
-            cmd_r20.Parameters.AddWithValue("?", REAd_R1.Item("C_CUPS_PO").ToString)
-            read_r20 = cmd_r20.ExecuteReader()
-            While read_r20.Read()
+            cmd_r2 = BD.CreateCommand
+            cmd_r2.CommandText = sqlr2
+            cmd_r2.Parameters.AddWithValue("?", READ_R1.Item("C_CUPS_PO").ToString)
+            read_r2 = cmd_r2.ExecuteReader()
+            While read_r2.Read()
                 Dim sqli2 As String
-                Dim linies_afectades2 As Long
                 Dim cmd_i2 As OleDb.OleDbCommand
                 ' Reading rows copy the supply point's identifying fields so they sort next to its
                 ' 'N' row. A null reading value makes CDbl throw.
                 sqli2 = "INSERT INTO BRIGADES_TEMP (CODI_RU, DESCRIPCIO_RU, AMBIT_INST, TIPUS_INST, CODI_INST, NOM_INST, ID_COMPTADOR, NOM," & _
                     " DATA_LECTURA, ACTIVA_P1, ACTIVA_P2, ACTIVA_P3, ACTIVA_P4, ACTIVA_P5, ACTIVA_P6," & _
                     " REACTIVA_P1, REACTIVA_P2, REACTIVA_P3, REACTIVA_P4, REACTIVA_P5, REACTIVA_P6, OBSR, TIPUS_ROW)" & _
-                            " VALUES ('" & Replace(RUTA, "'", "''") & "','" & Replace(RUTA_DESC, "'", "''") & "','" & Replace(REAd_R1.Item("AMBIT_INST").ToString, "'", "''") & "','" & _
-                                  Replace(REAd_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
-                                  Replace(REAd_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
-                                  Replace(REAd_R1.Item("C_CUPS_PO").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_PO").ToString, "'", "''") & "'," & _
-                                  M_Comuns.DataSQL(read_r20.Item("DATA_LECTURA_LL")) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P1_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P2_LL"))) & "," & _
-                                    Str(CDbl(read_r20.Item("LECT_ACTIVA_P3_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P4_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P5_LL"))) & "," & _
-                                    Str(CDbl(read_r20.Item("LECT_ACTIVA_P6_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P1_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P2_LL"))) & "," & _
-                                    Str(CDbl(read_r20.Item("LECT_REACTIVA_P3_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P4_LL"))) & "," & _
-                                    Str(CDbl(read_r20.Item("LECT_REACTIVA_P5_LL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P6_LL"))) & ",'" & _
-                                    Replace(read_r20.Item("OBSR_LL").ToString, "'", "''") & "','L')"
+                            " VALUES ('" & Replace(RUTA, "'", "''") & "','" & Replace(RUTA_DESC, "'", "''") & "','" & Replace(READ_R1.Item("AMBIT_INST").ToString, "'", "''") & "','" & _
+                                  Replace(READ_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
+                                  Replace(READ_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(READ_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
+                                  Replace(READ_R1.Item("C_CUPS_PO").ToString, "'", "''") & "','" & Replace(READ_R1.Item("NOM_PO").ToString, "'", "''") & "'," & _
+                                  M_Comuns.DataSQL(read_r2.Item("DATA_LECTURA_LL")) & "," & Str(CDbl(read_r2.Item("LECT_ACTIVA_P1_LL"))) & "," & Str(CDbl(read_r2.Item("LECT_ACTIVA_P2_LL"))) & "," & _
+                                    Str(CDbl(read_r2.Item("LECT_ACTIVA_P3_LL"))) & "," & Str(CDbl(read_r2.Item("LECT_ACTIVA_P4_LL"))) & "," & Str(CDbl(read_r2.Item("LECT_ACTIVA_P5_LL"))) & "," & _
+                                    Str(CDbl(read_r2.Item("LECT_ACTIVA_P6_LL"))) & "," & Str(CDbl(read_r2.Item("LECT_REACTIVA_P1_LL"))) & "," & Str(CDbl(read_r2.Item("LECT_REACTIVA_P2_LL"))) & "," & _
+                                    Str(CDbl(read_r2.Item("LECT_REACTIVA_P3_LL"))) & "," & Str(CDbl(read_r2.Item("LECT_REACTIVA_P4_LL"))) & "," & _
+                                    Str(CDbl(read_r2.Item("LECT_REACTIVA_P5_LL"))) & "," & Str(CDbl(read_r2.Item("LECT_REACTIVA_P6_LL"))) & ",'" & _
+                                    Replace(read_r2.Item("OBSR_LL").ToString, "'", "''") & "','L')"
                 cmd_i2 = DL.CreateCommand
                 cmd_i2.CommandText = sqli2
-                linies_afectades2 = cmd_i2.ExecuteNonQuery()
+                cmd_i2.ExecuteNonQuery()
                 'desallotjar objetes
                 cmd_i2.Dispose()
                 cmd_i2 = Nothing
 
             End While
-            read_r20.Close()
-            read_r20 = Nothing
-            cmd_r20.Dispose()
-            cmd_r20 = Nothing
+            read_r2.Close()
+            read_r2 = Nothing
+            cmd_r2.Dispose()
+            cmd_r2 = Nothing
 
         End While
 
-        REAd_R1.Close()
-        REAd_R1 = Nothing
+        READ_R1.Close()
+        READ_R1 = Nothing
         CMD_R1.Dispose()
         CMD_R1 = Nothing
     End Sub
@@ -168,11 +166,11 @@ Module M_Rutes
     Private Sub Omplir_Brigades_Temp_Comptadors(RUTA As String, RUTA_DESC As String)
         Dim SQL As String
         Dim CMD_R1 As OleDb.OleDbCommand
-        Dim REAd_R1 As OleDb.OleDbDataReader
+        Dim READ_R1 As OleDb.OleDbDataReader
 
-        Dim sqlr20 As String
-        Dim cmd_r20 As OleDb.OleDbCommand
-        Dim read_r20 As OleDb.OleDbDataReader
+        Dim sqlr2 As String
+        Dim cmd_r2 As OleDb.OleDbCommand
+        Dim read_r2 As OleDb.OleDbDataReader
 
         'selectiona cada ruta
         SQL = "SELECT DISTINCT AMBIT_INST, TIPUS_INST, CODI_INST, NOM_INST, C_COMPTAEL_COMP, NOM_COMP," & _
@@ -185,26 +183,25 @@ Module M_Rutes
         CMD_R1 = BD.CreateCommand
         CMD_R1.CommandText = SQL
         CMD_R1.Parameters.AddWithValue("?", If(RUTA, ""))
-        REAd_R1 = CMD_R1.ExecuteReader()
+        READ_R1 = CMD_R1.ExecuteReader()
 
-        While REAd_R1.Read()
+        While READ_R1.Read()
             Dim sqli As String
-            Dim linies_afectades As Long
             Dim cmd_i1 As OleDb.OleDbCommand
             sqli = "INSERT INTO BRIGADES_TEMP (CODI_RU, DESCRIPCIO_RU, AMBIT_INST, TIPUS_INST, CODI_INST, NOM_INST, ID_COMPTADOR, NOM," & _
                 " ACTIVA_P1, ACTIVA_P2, ACTIVA_P3, ACTIVA_P4, ACTIVA_P5, ACTIVA_P6," & _
                 " REACTIVA_P1, REACTIVA_P2, REACTIVA_P3, REACTIVA_P4, REACTIVA_P5, REACTIVA_P6, TIPUS_ROW)" & _
-                        " VALUES ('" & Replace(RUTA, "'", "''") & "','" & Replace(RUTA_DESC, "'", "''") & "','" & Replace(REAd_R1.Item("AMBIT_INST").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
-                              Replace(REAd_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
-                              Replace(REAd_R1.Item("C_COMPTAEL_COMP").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_COMP").ToString, "'", "''") & "'," & _
-                              CBool(REAd_R1.Item("LECT_P1_A_COMP")) & "," & CBool(REAd_R1.Item("LECT_P2_A_COMP")) & "," & CBool(REAd_R1.Item("LECT_P3_A_COMP")) & "," & _
-                              CBool(REAd_R1.Item("LECT_P4_A_COMP")) & "," & CBool(REAd_R1.Item("LECT_P5_A_COMP")) & "," & CBool(REAd_R1.Item("LECT_P6_A_COMP")) & "," & _
-                              CBool(REAd_R1.Item("LECT_P1_R_COMP")) & "," & CBool(REAd_R1.Item("LECT_P2_R_COMP")) & "," & CBool(REAd_R1.Item("LECT_P3_R_COMP")) & "," & _
-                              CBool(REAd_R1.Item("LECT_P4_R_COMP")) & "," & CBool(REAd_R1.Item("LECT_P5_R_COMP")) & "," & CBool(REAd_R1.Item("LECT_P6_R_COMP")) & _
+                        " VALUES ('" & Replace(RUTA, "'", "''") & "','" & Replace(RUTA_DESC, "'", "''") & "','" & Replace(READ_R1.Item("AMBIT_INST").ToString, "'", "''") & "','" & Replace(READ_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
+                              Replace(READ_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(READ_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
+                              Replace(READ_R1.Item("C_COMPTAEL_COMP").ToString, "'", "''") & "','" & Replace(READ_R1.Item("NOM_COMP").ToString, "'", "''") & "'," & _
+                              CBool(READ_R1.Item("LECT_P1_A_COMP")) & "," & CBool(READ_R1.Item("LECT_P2_A_COMP")) & "," & CBool(READ_R1.Item("LECT_P3_A_COMP")) & "," & _
+                              CBool(READ_R1.Item("LECT_P4_A_COMP")) & "," & CBool(READ_R1.Item("LECT_P5_A_COMP")) & "," & CBool(READ_R1.Item("LECT_P6_A_COMP")) & "," & _
+                              CBool(READ_R1.Item("LECT_P1_R_COMP")) & "," & CBool(READ_R1.Item("LECT_P2_R_COMP")) & "," & CBool(READ_R1.Item("LECT_P3_R_COMP")) & "," & _
+                              CBool(READ_R1.Item("LECT_P4_R_COMP")) & "," & CBool(READ_R1.Item("LECT_P5_R_COMP")) & "," & CBool(READ_R1.Item("LECT_P6_R_COMP")) & _
                               ",'N')"
             cmd_i1 = DL.CreateCommand
             cmd_i1.CommandText = sqli
-            linies_afectades = cmd_i1.ExecuteNonQuery()
+            cmd_i1.ExecuteNonQuery()
             'desallotjar objetes
             cmd_i1.Dispose()
             cmd_i1 = Nothing
@@ -212,49 +209,48 @@ Module M_Rutes
             'agafa les dues darrers lectures de cada comptador--------------------------------------------------------
 
             'selectiona les 2 darreres lectures de cada comptador
-            sqlr20 = "SELECT TOP 2 C_COMPTAEL_LEL, DATA_LECTURA_LEL, LECT_ACTIVA_P1_LEL, LECT_ACTIVA_P2_LEL, LECT_ACTIVA_P3_LEL, LECT_ACTIVA_P4_LEL, LECT_ACTIVA_P5_LEL, LECT_ACTIVA_P6_LEL," & _
+            sqlr2 = "SELECT TOP 2 C_COMPTAEL_LEL, DATA_LECTURA_LEL, LECT_ACTIVA_P1_LEL, LECT_ACTIVA_P2_LEL, LECT_ACTIVA_P3_LEL, LECT_ACTIVA_P4_LEL, LECT_ACTIVA_P5_LEL, LECT_ACTIVA_P6_LEL," & _
                             " LECT_REACTIVA_P1_LEL, LECT_REACTIVA_P2_LEL, LECT_REACTIVA_P3_LEL, LECT_REACTIVA_P4_LEL, LECT_REACTIVA_P5_LEL, LECT_REACTIVA_P6_LEL," & _
                             " OBSR_LEL FROM LECTURACOMPTAELLIN" & _
                             " WHERE C_COMPTAEL_LEL = ?" & _
                             " ORDER BY DATA_LECTURA_LEL DESC"
-            cmd_r20 = BD.CreateCommand
-            cmd_r20.CommandText = sqlr20
-            cmd_r20.Parameters.AddWithValue("?", REAd_R1.Item("C_COMPTAEL_COMP").ToString)
-            read_r20 = cmd_r20.ExecuteReader()
-            While read_r20.Read()
+            cmd_r2 = BD.CreateCommand
+            cmd_r2.CommandText = sqlr2
+            cmd_r2.Parameters.AddWithValue("?", READ_R1.Item("C_COMPTAEL_COMP").ToString)
+            read_r2 = cmd_r2.ExecuteReader()
+            While read_r2.Read()
                 Dim sqli2 As String
-                Dim linies_afectades2 As Long
                 Dim cmd_i2 As OleDb.OleDbCommand
                 sqli2 = "INSERT INTO BRIGADES_TEMP (CODI_RU, DESCRIPCIO_RU, AMBIT_INST, TIPUS_INST, CODI_INST, NOM_INST, ID_COMPTADOR, NOM," & _
                     " DATA_LECTURA, ACTIVA_P1, ACTIVA_P2, ACTIVA_P3, ACTIVA_P4, ACTIVA_P5, ACTIVA_P6," & _
                     " REACTIVA_P1, REACTIVA_P2, REACTIVA_P3, REACTIVA_P4, REACTIVA_P5, REACTIVA_P6, OBSR, TIPUS_ROW)" & _
-                            " VALUES ('" & Replace(RUTA, "'", "''") & "','" & Replace(RUTA_DESC, "'", "''") & "','" & Replace(REAd_R1.Item("AMBIT_INST").ToString, "'", "''") & "','" & _
-                                  Replace(REAd_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
-                                  Replace(REAd_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
-                                  Replace(REAd_R1.Item("C_COMPTAEL_COMP").ToString, "'", "''") & "','" & Replace(REAd_R1.Item("NOM_COMP").ToString, "'", "''") & "'," & _
-                                  M_Comuns.DataSQL(read_r20.Item("DATA_LECTURA_LEL")) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P1_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P2_LEL"))) & "," & _
-                                    Str(CDbl(read_r20.Item("LECT_ACTIVA_P3_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P4_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_ACTIVA_P5_LEL"))) & "," & _
-                                    Str(CDbl(read_r20.Item("LECT_ACTIVA_P6_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P1_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P2_LEL"))) & "," & _
-                                    Str(CDbl(read_r20.Item("LECT_REACTIVA_P3_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P4_LEL"))) & "," & _
-                                    Str(CDbl(read_r20.Item("LECT_REACTIVA_P5_LEL"))) & "," & Str(CDbl(read_r20.Item("LECT_REACTIVA_P6_LEL"))) & ",'" & _
-                                    Replace(read_r20.Item("OBSR_LEL").ToString, "'", "''") & "','L')"
+                            " VALUES ('" & Replace(RUTA, "'", "''") & "','" & Replace(RUTA_DESC, "'", "''") & "','" & Replace(READ_R1.Item("AMBIT_INST").ToString, "'", "''") & "','" & _
+                                  Replace(READ_R1.Item("TIPUS_INST").ToString, "'", "''") & "','" & _
+                                  Replace(READ_R1.Item("CODI_INST").ToString, "'", "''") & "','" & Replace(READ_R1.Item("NOM_INST").ToString, "'", "''") & "','" & _
+                                  Replace(READ_R1.Item("C_COMPTAEL_COMP").ToString, "'", "''") & "','" & Replace(READ_R1.Item("NOM_COMP").ToString, "'", "''") & "'," & _
+                                  M_Comuns.DataSQL(read_r2.Item("DATA_LECTURA_LEL")) & "," & Str(CDbl(read_r2.Item("LECT_ACTIVA_P1_LEL"))) & "," & Str(CDbl(read_r2.Item("LECT_ACTIVA_P2_LEL"))) & "," & _
+                                    Str(CDbl(read_r2.Item("LECT_ACTIVA_P3_LEL"))) & "," & Str(CDbl(read_r2.Item("LECT_ACTIVA_P4_LEL"))) & "," & Str(CDbl(read_r2.Item("LECT_ACTIVA_P5_LEL"))) & "," & _
+                                    Str(CDbl(read_r2.Item("LECT_ACTIVA_P6_LEL"))) & "," & Str(CDbl(read_r2.Item("LECT_REACTIVA_P1_LEL"))) & "," & Str(CDbl(read_r2.Item("LECT_REACTIVA_P2_LEL"))) & "," & _
+                                    Str(CDbl(read_r2.Item("LECT_REACTIVA_P3_LEL"))) & "," & Str(CDbl(read_r2.Item("LECT_REACTIVA_P4_LEL"))) & "," & _
+                                    Str(CDbl(read_r2.Item("LECT_REACTIVA_P5_LEL"))) & "," & Str(CDbl(read_r2.Item("LECT_REACTIVA_P6_LEL"))) & ",'" & _
+                                    Replace(read_r2.Item("OBSR_LEL").ToString, "'", "''") & "','L')"
                 cmd_i2 = DL.CreateCommand
                 cmd_i2.CommandText = sqli2
-                linies_afectades2 = cmd_i2.ExecuteNonQuery()
+                cmd_i2.ExecuteNonQuery()
                 'desallotjar objetes
                 cmd_i2.Dispose()
                 cmd_i2 = Nothing
 
             End While
-            read_r20.Close()
-            read_r20 = Nothing
-            cmd_r20.Dispose()
-            cmd_r20 = Nothing
+            read_r2.Close()
+            read_r2 = Nothing
+            cmd_r2.Dispose()
+            cmd_r2 = Nothing
 
         End While
 
-        REAd_R1.Close()
-        REAd_R1 = Nothing
+        READ_R1.Close()
+        READ_R1 = Nothing
         CMD_R1.Dispose()
         CMD_R1 = Nothing
     End Sub
@@ -327,9 +323,7 @@ Module M_Rutes
         Dim r As Microsoft.Office.Interop.Excel.Range
 
         Dim Col As Long
-        Dim ColNum As Integer
         Dim rw As Integer
-        Dim RowNum As Integer
 
 
         Dim cel_columna As Integer
@@ -361,8 +355,6 @@ Module M_Rutes
             DS = New DataSet
             AD.Fill(DS)
 
-            ColNum = DS.Tables(0).Columns.Count
-            RowNum = DS.Tables(0).Rows.Count
 
             ''Definició de columnes
             'Nom de la ruta
