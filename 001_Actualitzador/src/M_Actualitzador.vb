@@ -4,7 +4,6 @@ Imports System.Windows.Forms
 Module	M_Actualitzador
 
     Dim Ruta_Origen, Ruta_Desti, Ruta_PostExe, Equip, SQL As String, VersioUltima As Double, HiHaNovaVersio As Boolean
-    Dim Text_Status As String
     Friend Arxiu_INI As String = "updater.ini"
     Friend RutaLocal, Ruta_BBDD As String
     Dim Instruccio_Installer As String = ""
@@ -18,8 +17,7 @@ Module	M_Actualitzador
 
 		Try
 			F_Status_I.show
-			Text_Status = "Comprovant si hi ha nova versió..."
-			Linia(Text_Status)
+			Linia("Comprovant si hi ha nova versió...")
 			Llegir_Fitxer_INI
 			Equip = My.computer.name
 			Conectar()
@@ -46,25 +44,23 @@ Module	M_Actualitzador
 				DBR = DBC.ExecuteReader
 				If DBR.Read = True Then
 					If CDbl(DBR.Item("VERSIO")) < VersioUltima Then
-						Text_Status = "Actualitzant arxius..."
-						Linia(Text_Status)
+						Linia("Actualitzant arxius...")
 						ActualitzarVersio()
 						HiHaNovaVersio = True
 					End If
-					Dim DBC_Insert As OleDb.OleDbCommand
-					DBC_Insert = BD.CreateCommand
+					Dim DBC_Update As OleDb.OleDbCommand
+					DBC_Update = BD.CreateCommand
 					' Replace turns a comma decimal into a dot for SQL, e.g. 2,5 into 2.5.
 					SQL = "UPDATE GALRIVIO_USERS SET VERSIO = " & Replace(VersioUltima, ",", ".") & " WHERE EQUIP = ?"
-					DBC_Insert.CommandText = SQL
-					DBC_Insert.Parameters.AddWithValue("@EQUIP", Equip)
-					DBC_Insert.ExecuteNonQuery
-					DBC_Insert.Dispose
-                    DBC_Insert = Nothing
+					DBC_Update.CommandText = SQL
+					DBC_Update.Parameters.AddWithValue("@EQUIP", Equip)
+					DBC_Update.ExecuteNonQuery
+					DBC_Update.Dispose
+                    DBC_Update = Nothing
 
                 Else
 					' An unlisted computer always gets the files and a new row.
-					Text_Status = "Actualitzant arxius..."
-					Linia(Text_Status)
+					Linia("Actualitzant arxius...")
 					ActualitzarVersio()
 					HiHaNovaVersio = True
 
@@ -85,8 +81,7 @@ Module	M_Actualitzador
 			End If
 			Desconectar()
             If Instruccio_Installer <> "" And HiHaNovaVersio = True Then
-                Text_Status = "Instal·lant nova versió..."
-                Linia(Text_Status)
+                Linia("Instal·lant nova versió...")
                 ' The installer (msiexec.exe or another) ends at the first ".exe", found in any letter case; a line
                 ' with none is the installer alone. E.g. "C:\W\msiexec.exe /i a.msi": insp 17, FileName
                 ' "C:\W\msiexec.exe", Args "/i a.msi".
@@ -106,15 +101,14 @@ Module	M_Actualitzador
             End If
 
             If Ruta_PostExe <> "" Then
-                Text_Status = "Iniciant el programa..."
-                Linia(Text_Status)
+                Linia("Iniciant el programa...")
                 Dim MyProcAPP As New ProcessStartInfo
                 MyProcAPP.FileName = Ruta_PostExe
                 MyProcAPP.UseShellExecute = True
                 Process.Start(MyProcAPP)
             End If
             ' The following End stops the process at once.
-            F_status_i.Close
+            F_Status_I.Close
             End
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Updater", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -164,8 +158,7 @@ Module	M_Actualitzador
     End Sub
 
     Friend Sub ActualitzarVersio()
-        Text_Status = "Actualitzant arxius a la versió " & VersioUltima
-        Linia(Text_Status)
+        Linia("Actualitzant arxius a la versió " & VersioUltima)
         DirectoryCopy(Ruta_Origen, Ruta_Desti, True)
 
     End Sub
@@ -175,8 +168,8 @@ Module	M_Actualitzador
     ''' </summary>
     Sub Linia(ByVal texte As String)
 
-        F_Status_i.L_STATUS.Text = texte
-        F_Status_i.Refresh
+        F_Status_I.L_STATUS.Text = texte
+        F_Status_I.Refresh
         Application.DoEvents
     End Sub
 
