@@ -293,19 +293,19 @@ Partial Public Class F_Principal
     ''' </summary>
     Private Sub M_Catala_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles M_Catala.Click
 
-        M_Menus.CanviIdiomaUsuari(0)
+        M_Menus.CanviIdiomaUsuari(MelviTor.M_Comuns.Eidiomes.CATALA)
 
     End Sub
 
     Private Sub M_Castella_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles M_Castella.Click
 
-        M_Menus.CanviIdiomaUsuari(1)
+        M_Menus.CanviIdiomaUsuari(MelviTor.M_Comuns.Eidiomes.CASTELLA)
 
     End Sub
 
     Private Sub M_Angles_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles M_Angles.Click
 
-        M_Menus.CanviIdiomaUsuari(2)
+        M_Menus.CanviIdiomaUsuari(MelviTor.M_Comuns.Eidiomes.ANGLES)
 
     End Sub
 

@@ -56,7 +56,7 @@ Partial Public Module M_Importar
                         Processar_Full = True
                     End If
                 End If
-                Dim Fitxer_Idioma As String
+                Dim Districte As String
                 ' And evaluates both sides, so FullExists is queried even for sheets that are not
                 ' configured, and the ElseIf below then reports them as not configured. A sheet
                 ' already recorded under this file number is skipped, so importing the same
@@ -69,18 +69,18 @@ Partial Public Module M_Importar
                     ' number from 1 to 10 with no space; anything else becomes "". For example,
                     ' "XX07" gives "07" and "XX12" gives "". A name shorter than three characters
                     ' yields "", which IsNumeric rejects.
-                    Fitxer_Idioma = Mid(FULL, 3, 2)
-                    If Fitxer_Idioma.Contains(" ") Then
-                        Fitxer_Idioma = ""
-                    ElseIf IsNumeric(Fitxer_Idioma) Then
+                    Districte = Mid(FULL, 3, 2)
+                    If Districte.Contains(" ") Then
+                        Districte = ""
+                    ElseIf IsNumeric(Districte) Then
                         ' The empty branch keeps the text exactly as read, leading zero included.
-                        If CInt(Fitxer_Idioma) >= 1 And CInt(Fitxer_Idioma) <= 10 Then
+                        If CInt(Districte) >= 1 And CInt(Districte) <= 10 Then
 
                         Else
-                            Fitxer_Idioma = ""
+                            Districte = ""
                         End If
                     Else
-                        Fitxer_Idioma = ""
+                        Districte = ""
                     End If
                     Dim A As New OleDb.OleDbDataAdapter
                     Dim Zonas As New System.Data.DataTable
@@ -395,7 +395,7 @@ Partial Public Module M_Importar
                     ' there.
                     While Not CStr(CType(XLSheet.Cells(Fila, 1), Excel.Range).Value) = ""
                         CType(FRM.MdiParent, Dependencies.I_Principal).Text_SS("Fila " & Fila & " " & ARXIU & " / " & FULL)
-                        Dim VISOR_P5, VISOR_P6, VISOR_P7 As Double
+                        Dim FEST_POT_CONTRACTADA3, FEST_POT_CONTRACTADA1, FEST_POT_CONTRACTADA2 As Double
                         Dim FEST_VALOR_CONTRACTUAL, FEST_MAXIMETRE As Double
                         Dim FEST_POT_MAX1, FEST_POT_MAX2, FEST_POT_MAX3, FEST_POT_MAX4, FEST_POT_MAX5, FEST_POT_MAX6 As Double
                         Dim FEST_POT_FACTURADA1, FEST_POT_FACTURADA2, FEST_POT_FACTURADA3 As Double
@@ -405,7 +405,7 @@ Partial Public Module M_Importar
                         Dim FEST_ACTIVA1, FEST_ACTIVA2, FEST_ACTIVA3, FEST_ACTIVA4, FEST_ACTIVA5, FEST_ACTIVA6 As Double
                         Dim FEST_TOTAL_ENERGIA_DESDE, FEST_TOTAL_ENERGIA_HASTA, FEST_TOTAL_ENERGIA As Double
                         Dim FEST_REACTIVA_TOTAL_DES, FEST_REACTIVA_TOTAL, P_TOTAL_ENERGIA_REACTIVA As Double
-                        Dim FEST_REACTIVA_FACTURAR1, FEST_REACTIVA_FACTURAR2, FEST_REACTIVA_FACTURAR3, P_TOTAL_ENERGIA_REACTIVA_ACTIVA As Double
+                        Dim FEST_REACTIVA_FACTURAR1, FEST_REACTIVA_FACTURAR2, FEST_REACTIVA_FACTURAR3, FEST_REACTIVA_FACTURADA_TOTAL As Double
                         Dim FEST_IMPORT_POTENCIA, FEST_IMPORT_ENERGIA, FEST_COSTE_REACTIVA_TOTAL, FEST_IMPORT_AEM, _
                             FEST_IMPORT_IEE, FEST_TOTAL_IMPUESTOS As Double
                         Dim FEST_TOTAL_FACTURA, FEST_COSTE_MENSUAL_UNITARIO As Double
@@ -426,9 +426,9 @@ Partial Public Module M_Importar
                         CUPS = ""
                         DIRECCIO = ""
                         FEST_VALOR_CONTRACTUAL = 0
-                        VISOR_P6 = 0
-                        VISOR_P7 = 0
-                        VISOR_P5 = 0
+                        FEST_POT_CONTRACTADA1 = 0
+                        FEST_POT_CONTRACTADA2 = 0
+                        FEST_POT_CONTRACTADA3 = 0
                         FEST_POT_MAX1 = 0
                         FEST_POT_MAX2 = 0
                         FEST_POT_MAX3 = 0
@@ -466,7 +466,7 @@ Partial Public Module M_Importar
                         FEST_REACTIVA_FACTURAR1 = 0
                         FEST_REACTIVA_FACTURAR2 = 0
                         FEST_REACTIVA_FACTURAR3 = 0
-                        P_TOTAL_ENERGIA_REACTIVA_ACTIVA = 0
+                        FEST_REACTIVA_FACTURADA_TOTAL = 0
                         FEST_IMPORT_POTENCIA = 0
                         FEST_IMPORT_ENERGIA = 0
                         FEST_COSTE_REACTIVA_TOTAL = 0
@@ -513,11 +513,11 @@ Partial Public Module M_Importar
                         Columna_Avui = DictCols("DIREC")
                         DIRECCIO = Trim(CStr(CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value))
                         Columna_Avui = DictCols("POT.CON1")
-                        VISOR_P6 = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
+                        FEST_POT_CONTRACTADA1 = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
                         Columna_Avui = DictCols("POT.CON2")
-                        VISOR_P7 = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
+                        FEST_POT_CONTRACTADA2 = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
                         Columna_Avui = DictCols("POT.CON3")
-                        VISOR_P5 = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
+                        FEST_POT_CONTRACTADA3 = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
                         Columna_Avui = DictCols("L. HAS. MAX. 1/ PUNTA")
                         FEST_POT_MAX1 = CType(XLSheet.Cells(Fila, Columna_Avui), Excel.Range).Value
                         Columna_Avui = DictCols("L. HAS. MAX. 2/ LLANO")
@@ -644,7 +644,7 @@ Partial Public Module M_Importar
                         ' Contracted power is the largest of POT.CON1, POT.CON2 and POT.CON3, e.g.
                         ' 10, 15 and 12 give 15. Starting from Double.MinValue makes the result
                         ' the true maximum even when every value is negative.
-                        VALORS = New Double() {VISOR_P6, VISOR_P7, VISOR_P5}
+                        VALORS = New Double() {FEST_POT_CONTRACTADA1, FEST_POT_CONTRACTADA2, FEST_POT_CONTRACTADA3}
                         MAXIM = Double.MinValue
                         For Each VALOR As Double In VALORS
                             MAXIM = Math.Max(MAXIM, VALOR)
@@ -672,7 +672,7 @@ Partial Public Module M_Importar
                         ' reactive on the next line is the sum of RE.FAC1..3 and is not derived
                         ' from these readings.
                         P_TOTAL_ENERGIA_REACTIVA = FEST_REACTIVA_TOTAL - FEST_REACTIVA_TOTAL_DES
-                        P_TOTAL_ENERGIA_REACTIVA_ACTIVA = FEST_REACTIVA_FACTURAR1 + FEST_REACTIVA_FACTURAR2 + _
+                        FEST_REACTIVA_FACTURADA_TOTAL = FEST_REACTIVA_FACTURAR1 + FEST_REACTIVA_FACTURAR2 + _
                                                         FEST_REACTIVA_FACTURAR3
                         ' Unit monthly cost is the invoice total divided by the total active
                         ' energy, e.g. 150 / 1000 = 0.15. A Double division by zero does not
@@ -685,10 +685,10 @@ Partial Public Module M_Importar
 
                         ' This divides by POT.CON1 alone, not by the largest of the three
                         ' contracted powers, e.g. 1000 / 10 = 100. A zero POT.CON1 stores 0.
-                        If VISOR_P6 = 0 Then
+                        If FEST_POT_CONTRACTADA1 = 0 Then
                             FEST_CONSUMO_POR_KW = 0
                         Else
-                            FEST_CONSUMO_POR_KW = (FEST_TOTAL_ENERGIA / VISOR_P6)
+                            FEST_CONSUMO_POR_KW = (FEST_TOTAL_ENERGIA / FEST_POT_CONTRACTADA1)
                         End If
                         If FEST_TOTAL_ENERGIA = 0 And P_TOTAL_ENERGIA_REACTIVA = 0 Then
                             FEST_COSPHI = 0
@@ -705,7 +705,7 @@ Partial Public Module M_Importar
                         ' receives the period start, the largest contracted power, the code taken
                         ' from the sheet name, the row and "BT".
                         Comprovar_Inserir_POLISSA(CUPS, CONTRACTE, DIRECCIO, TARIFA, FEST_FDES, FEST_VALOR_CONTRACTUAL, _
-                                                 Fitxer_Idioma, Fila, "BT", Arxiu_Log)
+                                                 Districte, Fila, "BT", Arxiu_Log)
                         Dim n As DataRow
                         n = Zonas.NewRow()
                         n.Item("ID_FACTURA_FL") = NUM_ARXIU
@@ -715,9 +715,9 @@ Partial Public Module M_Importar
                         ' row in the sheet.
                         n.Item("LINIA_FL") = Fila
                         n.Item("POT_CONTRACTADA_FL") = FEST_VALOR_CONTRACTUAL
-                        n.Item("POT_CONTRACTADA1_FL") = VISOR_P6
-                        n.Item("POT_CONTRACTADA2_FL") = VISOR_P7
-                        n.Item("POT_CONTRACTADA3_FL") = VISOR_P5
+                        n.Item("POT_CONTRACTADA1_FL") = FEST_POT_CONTRACTADA1
+                        n.Item("POT_CONTRACTADA2_FL") = FEST_POT_CONTRACTADA2
+                        n.Item("POT_CONTRACTADA3_FL") = FEST_POT_CONTRACTADA3
                         n.Item("LECTURA_MAX_P1_P6_FL") = FEST_MAXIMETRE
                         n.Item("POT_FACTURADA1_FL") = FEST_POT_FACTURADA1
                         n.Item("POT_FACTURADA2_FL") = FEST_POT_FACTURADA2
@@ -730,7 +730,7 @@ Partial Public Module M_Importar
                         n.Item("ACTIVA6_FL") = FEST_ACTIVA6
                         n.Item("TOTAL_CONSUM_ACTIVA_FL") = FEST_TOTAL_ENERGIA
                         n.Item("TOTAL_ENERGIA_REACTIVA_FL") = P_TOTAL_ENERGIA_REACTIVA
-                        n.Item("TOTAL_ENERGIA_REACTIVA_FACT_FL") = P_TOTAL_ENERGIA_REACTIVA_ACTIVA
+                        n.Item("TOTAL_ENERGIA_REACTIVA_FACT_FL") = FEST_REACTIVA_FACTURADA_TOTAL
                         n.Item("COST_POTENCIA_FL") = FEST_IMPORT_POTENCIA
                         n.Item("COST_ENERGIA_ACTIVA_FL") = FEST_IMPORT_ENERGIA
                         n.Item("COST_ENERGIA_REACTIVA_FL") = FEST_COSTE_REACTIVA_TOTAL

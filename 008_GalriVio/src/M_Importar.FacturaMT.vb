@@ -2,7 +2,7 @@ Imports OleDb
 Imports System.Runtime.InteropServices
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports Microsoft.VisualBasic.FileIO.FileSystem
-Imports System.nEt.MaIl
+Imports System.Net.Mail
 
 Imports MelviTor.M_BD
 Imports CospiGestDll.I_CospiGestDll
@@ -23,10 +23,10 @@ Partial Public Module M_Importar
         Dim Sheet As Excel.Worksheet = Nothing
         Dim Workbook As Excel.Workbook = Nothing
         Dim R As Excel.Range = Nothing
-        Dim Col_Opcionals As String = ""
+        Dim Col_Falten As String = ""
         Dim K As Integer, I As Integer
         Dim SQL As String
-        Dim Connexio As OleDb.OleDbCommand = Nothing
+        Dim Comanda As OleDb.OleDbCommand = Nothing
         Dim Error_Detectat As Boolean = False
         Try
             Log("IMPORTANT LLIBRE : " & ARXIU, Arxiu_Log) : DirectCast(FRM.MdiParent, I_Principal).Text_SS("IMPORTANT LLIBRE : " & ARXIU)
@@ -65,7 +65,6 @@ Partial Public Module M_Importar
 
                     Log("IMPORTANT FULL : " & FULL, Arxiu_Log) : DirectCast(FRM.MdiParent, I_Principal).Text_SS("IMPORTANT FULL : " & FULL)
 
-                    Dim CMD_Cols As String = ""
                     Dim Adaptador As New OleDb.OleDbDataAdapter
                     Dim Taula As New DataTable
 
@@ -79,19 +78,19 @@ Partial Public Module M_Importar
 
                     Dim Fila As DataRow
 
-                    Connexio = MelviTor.M_Connexio.BD.CreateCommand()
+                    Comanda = MelviTor.M_Connexio.BD.CreateCommand()
 
                     ' NUM_ARXIU and NUM_FULL are numbers concatenated into the filter. The result
                     ' limits the table to this file and this sheet.
                     SQL = "SELECT * FROM FACTURALIN WHERE ID_FACTURA_FL = " & NUM_ARXIU & " AND ID_FULL_FL = " & NUM_FULL
 
-                    Connexio.CommandText = SQL
+                    Comanda.CommandText = SQL
                     ' With OleDb, a command on a connection that has a pending transaction must
                     ' carry that transaction, or executing it throws.
                     If Not MelviTor.M_Connexio.TR Is Nothing Then
-                        Connexio.Transaction = MelviTor.M_Connexio.TR
+                        Comanda.Transaction = MelviTor.M_Connexio.TR
                     End If
-                    Adaptador.SelectCommand = Connexio
+                    Adaptador.SelectCommand = Comanda
                     ' The builder derives the INSERT from the single-table SELECT above. That is
                     ' why SelectCommand has to be assigned before GetInsertCommand is called.
                     Dim Builder As New OleDb.OleDbCommandBuilder(Adaptador)
@@ -107,7 +106,7 @@ Partial Public Module M_Importar
                     ' present leaves "[IVA]", which goes into the error message. Any text in
                     ' COLUMNES_MT outside the brackets is never removed, so the check would fail
                     ' on every sheet.
-                    Col_Opcionals = COLUMNES_MT
+                    Col_Falten = COLUMNES_MT
 
                     ' The header scan stops at the first empty cell in row 1, so columns after a
                     ' gap are never mapped. Matching ignores case through UCase but does not trim,
@@ -116,244 +115,244 @@ Partial Public Module M_Importar
                         S_Columna = UCase(CStr(CType(Sheet.Cells(1, I), Excel.Range).Value))
                         If S_Columna = "CUPSREE" Then
                             DictCols.Add("CUPSREE", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CUPSREE]", "")
+                            Col_Falten = Replace(Col_Falten, "[CUPSREE]", "")
                         ElseIf S_Columna = "TARIFA" Then
                             DictCols.Add("TARIFA", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TARIFA]", "")
+                            Col_Falten = Replace(Col_Falten, "[TARIFA]", "")
                         ElseIf S_Columna = "POTENCIA_CONTRATADA1" Then
                             DictCols.Add("POTENCIA_CONTRATADA1", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_CONTRATADA1]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_CONTRATADA1]", "")
                         ElseIf S_Columna = "POTENCIA_CONTRATADA2" Then
                             DictCols.Add("POTENCIA_CONTRATADA2", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_CONTRATADA2]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_CONTRATADA2]", "")
                         ElseIf S_Columna = "POTENCIA_CONTRATADA3" Then
                             DictCols.Add("POTENCIA_CONTRATADA3", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_CONTRATADA3]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_CONTRATADA3]", "")
                         ElseIf S_Columna = "POTENCIA_CONTRATADA4" Then
                             DictCols.Add("POTENCIA_CONTRATADA4", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_CONTRATADA4]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_CONTRATADA4]", "")
                         ElseIf S_Columna = "POTENCIA_CONTRATADA5" Then
                             DictCols.Add("POTENCIA_CONTRATADA5", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_CONTRATADA5]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_CONTRATADA5]", "")
                         ElseIf S_Columna = "POTENCIA_CONTRATADA6" Then
                             DictCols.Add("POTENCIA_CONTRATADA6", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_CONTRATADA6]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_CONTRATADA6]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA1" Then
                             DictCols.Add("POTENCIA_MAXIMA1", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA1]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA1]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA2" Then
                             DictCols.Add("POTENCIA_MAXIMA2", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA2]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA2]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA3" Then
                             DictCols.Add("POTENCIA_MAXIMA3", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA3]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA3]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA4" Then
                             DictCols.Add("POTENCIA_MAXIMA4", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA4]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA4]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA5" Then
                             DictCols.Add("POTENCIA_MAXIMA5", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA5]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA5]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA6" Then
                             DictCols.Add("POTENCIA_MAXIMA6", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA6]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA6]", "")
                         ElseIf S_Columna = "CONSUMO_ACTIVA1" Then
                             DictCols.Add("CONSUMO_ACTIVA1", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CONSUMO_ACTIVA1]", "")
+                            Col_Falten = Replace(Col_Falten, "[CONSUMO_ACTIVA1]", "")
                         ElseIf S_Columna = "CONSUMO_ACTIVA2" Then
                             DictCols.Add("CONSUMO_ACTIVA2", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CONSUMO_ACTIVA2]", "")
+                            Col_Falten = Replace(Col_Falten, "[CONSUMO_ACTIVA2]", "")
                         ElseIf S_Columna = "CONSUMO_ACTIVA3" Then
                             DictCols.Add("CONSUMO_ACTIVA3", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CONSUMO_ACTIVA3]", "")
+                            Col_Falten = Replace(Col_Falten, "[CONSUMO_ACTIVA3]", "")
                         ElseIf S_Columna = "CONSUMO_ACTIVA4" Then
                             DictCols.Add("CONSUMO_ACTIVA4", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CONSUMO_ACTIVA4]", "")
+                            Col_Falten = Replace(Col_Falten, "[CONSUMO_ACTIVA4]", "")
                         ElseIf S_Columna = "CONSUMO_ACTIVA5" Then
                             DictCols.Add("CONSUMO_ACTIVA5", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CONSUMO_ACTIVA5]", "")
+                            Col_Falten = Replace(Col_Falten, "[CONSUMO_ACTIVA5]", "")
                         ElseIf S_Columna = "CONSUMO_ACTIVA6" Then
                             DictCols.Add("CONSUMO_ACTIVA6", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CONSUMO_ACTIVA6]", "")
+                            Col_Falten = Replace(Col_Falten, "[CONSUMO_ACTIVA6]", "")
                         ElseIf S_Columna = "CONSUMO_ACTIVA_TOT" Then
                             DictCols.Add("CONSUMO_ACTIVA_TOT", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CONSUMO_ACTIVA_TOT]", "")
+                            Col_Falten = Replace(Col_Falten, "[CONSUMO_ACTIVA_TOT]", "")
                         ElseIf S_Columna = "CONSUMO_REACTIVA_TOT" Then
                             DictCols.Add("CONSUMO_REACTIVA_TOT", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[CONSUMO_REACTIVA_TOT]", "")
+                            Col_Falten = Replace(Col_Falten, "[CONSUMO_REACTIVA_TOT]", "")
                         ElseIf S_Columna = "ISE" Then
                             DictCols.Add("ISE", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ISE]", "")
+                            Col_Falten = Replace(Col_Falten, "[ISE]", "")
                         ElseIf S_Columna = "IVA" Then
                             DictCols.Add("IVA", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[IVA]", "")
+                            Col_Falten = Replace(Col_Falten, "[IVA]", "")
                         ElseIf S_Columna = "IFACTURA" Then
                             DictCols.Add("IFACTURA", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[IFACTURA]", "")
+                            Col_Falten = Replace(Col_Falten, "[IFACTURA]", "")
                         ElseIf S_Columna = "FFACTURA" Then
                             DictCols.Add("FFACTURA", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[FFACTURA]", "")
+                            Col_Falten = Replace(Col_Falten, "[FFACTURA]", "")
                         ElseIf S_Columna = "FFACTDES" Then
                             DictCols.Add("FFACTDES", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[FFACTDES]", "")
+                            Col_Falten = Replace(Col_Falten, "[FFACTDES]", "")
                         ElseIf S_Columna = "FFACTHAS" Then
                             DictCols.Add("FFACTHAS", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[FFACTHAS]", "")
+                            Col_Falten = Replace(Col_Falten, "[FFACTHAS]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA1" Then
                             DictCols.Add("POTENCIA_MAXIMA1", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA1]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA1]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA2" Then
                             DictCols.Add("POTENCIA_MAXIMA2", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA2]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA2]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA3" Then
                             DictCols.Add("POTENCIA_MAXIMA3", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA3]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA3]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA4" Then
                             DictCols.Add("POTENCIA_MAXIMA4", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA4]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA4]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA5" Then
                             DictCols.Add("POTENCIA_MAXIMA5", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA5]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA5]", "")
                         ElseIf S_Columna = "POTENCIA_MAXIMA6" Then
                             DictCols.Add("POTENCIA_MAXIMA6", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[POTENCIA_MAXIMA6]", "")
+                            Col_Falten = Replace(Col_Falten, "[POTENCIA_MAXIMA6]", "")
                         ElseIf S_Columna = "EXCESO_REACTIVA1" Then
                             DictCols.Add("EXCESO_REACTIVA1", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[EXCESO_REACTIVA1]", "")
+                            Col_Falten = Replace(Col_Falten, "[EXCESO_REACTIVA1]", "")
                         ElseIf S_Columna = "EXCESO_REACTIVA2" Then
                             DictCols.Add("EXCESO_REACTIVA2", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[EXCESO_REACTIVA2]", "")
+                            Col_Falten = Replace(Col_Falten, "[EXCESO_REACTIVA2]", "")
                         ElseIf S_Columna = "EXCESO_REACTIVA3" Then
                             DictCols.Add("EXCESO_REACTIVA3", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[EXCESO_REACTIVA3]", "")
+                            Col_Falten = Replace(Col_Falten, "[EXCESO_REACTIVA3]", "")
                         ElseIf S_Columna = "EXCESO_REACTIVA4" Then
                             DictCols.Add("EXCESO_REACTIVA4", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[EXCESO_REACTIVA4]", "")
+                            Col_Falten = Replace(Col_Falten, "[EXCESO_REACTIVA4]", "")
                         ElseIf S_Columna = "EXCESO_REACTIVA5" Then
                             DictCols.Add("EXCESO_REACTIVA5", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[EXCESO_REACTIVA5]", "")
+                            Col_Falten = Replace(Col_Falten, "[EXCESO_REACTIVA5]", "")
                         ElseIf S_Columna = "EXCESO_REACTIVA6" Then
                             DictCols.Add("EXCESO_REACTIVA6", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[EXCESO_REACTIVA6]", "")
+                            Col_Falten = Replace(Col_Falten, "[EXCESO_REACTIVA6]", "")
                         ElseIf S_Columna = "TCONFAC1" Then
                             DictCols.Add("TCONFAC1", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC1]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC1]", "")
                         ElseIf S_Columna = "ICONFAC1" Then
                             DictCols.Add("ICONFAC1", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC1]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC1]", "")
                         ElseIf S_Columna = "TCONFAC2" Then
                             DictCols.Add("TCONFAC2", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC2]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC2]", "")
                         ElseIf S_Columna = "ICONFAC2" Then
                             DictCols.Add("ICONFAC2", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC2]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC2]", "")
                         ElseIf S_Columna = "TCONFAC3" Then
                             DictCols.Add("TCONFAC3", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC3]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC3]", "")
                         ElseIf S_Columna = "ICONFAC3" Then
                             DictCols.Add("ICONFAC3", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC3]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC3]", "")
                         ElseIf S_Columna = "TCONFAC4" Then
                             DictCols.Add("TCONFAC4", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC4]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC4]", "")
                         ElseIf S_Columna = "ICONFAC4" Then
                             DictCols.Add("ICONFAC4", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC4]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC4]", "")
                         ElseIf S_Columna = "TCONFAC5" Then
                             DictCols.Add("TCONFAC5", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC5]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC5]", "")
                         ElseIf S_Columna = "ICONFAC5" Then
                             DictCols.Add("ICONFAC5", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC5]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC5]", "")
                         ElseIf S_Columna = "TCONFAC6" Then
                             DictCols.Add("TCONFAC6", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC6]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC6]", "")
                         ElseIf S_Columna = "ICONFAC6" Then
                             DictCols.Add("ICONFAC6", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC6]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC6]", "")
                         ElseIf S_Columna = "TCONFAC7" Then
                             DictCols.Add("TCONFAC7", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC7]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC7]", "")
                         ElseIf S_Columna = "ICONFAC7" Then
                             DictCols.Add("ICONFAC7", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC7]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC7]", "")
                         ElseIf S_Columna = "TCONFAC8" Then
                             DictCols.Add("TCONFAC8", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC8]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC8]", "")
                         ElseIf S_Columna = "ICONFAC8" Then
                             DictCols.Add("ICONFAC8", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC8]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC8]", "")
                         ElseIf S_Columna = "TCONFAC9" Then
                             DictCols.Add("TCONFAC9", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC9]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC9]", "")
                         ElseIf S_Columna = "ICONFAC9" Then
                             DictCols.Add("ICONFAC9", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC9]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC9]", "")
                         ElseIf S_Columna = "TCONFAC10" Then
                             DictCols.Add("TCONFAC10", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC10]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC10]", "")
                         ElseIf S_Columna = "ICONFAC10" Then
                             DictCols.Add("ICONFAC10", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC10]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC10]", "")
                         ElseIf S_Columna = "TCONFAC11" Then
                             DictCols.Add("TCONFAC11", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC11]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC11]", "")
                         ElseIf S_Columna = "ICONFAC11" Then
                             DictCols.Add("ICONFAC11", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC11]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC11]", "")
                         ElseIf S_Columna = "TCONFAC12" Then
                             DictCols.Add("TCONFAC12", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC12]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC12]", "")
                         ElseIf S_Columna = "ICONFAC12" Then
                             DictCols.Add("ICONFAC12", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC12]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC12]", "")
                         ElseIf S_Columna = "TCONFAC13" Then
                             DictCols.Add("TCONFAC13", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC13]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC13]", "")
                         ElseIf S_Columna = "ICONFAC13" Then
                             DictCols.Add("ICONFAC13", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC13]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC13]", "")
                         ElseIf S_Columna = "TCONFAC14" Then
                             DictCols.Add("TCONFAC14", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC14]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC14]", "")
                         ElseIf S_Columna = "ICONFAC14" Then
                             DictCols.Add("ICONFAC14", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC14]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC14]", "")
                         ElseIf S_Columna = "TCONFAC15" Then
                             DictCols.Add("TCONFAC15", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC15]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC15]", "")
                         ElseIf S_Columna = "ICONFAC15" Then
                             DictCols.Add("ICONFAC15", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC15]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC15]", "")
                         ElseIf S_Columna = "TCONFAC16" Then
                             DictCols.Add("TCONFAC16", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC16]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC16]", "")
                         ElseIf S_Columna = "ICONFAC16" Then
                             DictCols.Add("ICONFAC16", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC16]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC16]", "")
                         ElseIf S_Columna = "TCONFAC17" Then
                             DictCols.Add("TCONFAC17", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC17]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC17]", "")
                         ElseIf S_Columna = "ICONFAC17" Then
                             DictCols.Add("ICONFAC17", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC17]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC17]", "")
                         ElseIf S_Columna = "TCONFAC18" Then
                             DictCols.Add("TCONFAC18", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC18]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC18]", "")
                         ElseIf S_Columna = "ICONFAC18" Then
                             DictCols.Add("ICONFAC18", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC18]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC18]", "")
                         ElseIf S_Columna = "TCONFAC19" Then
                             DictCols.Add("TCONFAC19", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC19]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC19]", "")
                         ElseIf S_Columna = "ICONFAC19" Then
                             DictCols.Add("ICONFAC19", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC19]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC19]", "")
                         ElseIf S_Columna = "TCONFAC20" Then
                             DictCols.Add("TCONFAC20", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[TCONFAC20]", "")
+                            Col_Falten = Replace(Col_Falten, "[TCONFAC20]", "")
                         ElseIf S_Columna = "ICONFAC20" Then
                             DictCols.Add("ICONFAC20", I)
-                            Col_Opcionals = Replace(Col_Opcionals, "[ICONFAC20]", "")
+                            Col_Falten = Replace(Col_Falten, "[ICONFAC20]", "")
                         End If
                         I += 1
                     Loop
@@ -361,8 +360,8 @@ Partial Public Module M_Importar
 
                     ' Stops the sheet before any data row is read, so no partial set of columns is
                     ' ever imported.
-                    If Len(Col_Opcionals) > 0 Then
-                        Throw New Exception("No han estat informats tots els camps! Falten " & Col_Opcionals)
+                    If Len(Col_Falten) > 0 Then
+                        Throw New Exception("No han estat informats tots els camps! Falten " & Col_Falten)
                     End If
 
                     ' Data starts on row 2 and ends at the first row whose column A is empty.
@@ -373,7 +372,7 @@ Partial Public Module M_Importar
 
                         DirectCast(FRM.MdiParent, I_Principal).Text_SS("Fila " & K & " " & ARXIU & " / " & FULL)
 
-                        Dim Tarifa_Acces As String = ""
+                        Dim CUPS As String = ""
                         Dim Tarifa As String = ""
                         Dim Potencia_Contractada As Double = 0
                         Dim Potencia_Contractada1 As Double = 0
@@ -429,7 +428,7 @@ Partial Public Module M_Importar
                         COSTE_ENERGIA_REACTIVA = 0
                         COSTE_ALQUILER_EQUIPOS = 0
 
-                        I = DictCols.Item("CUPSREE") : Tarifa_Acces = CType(Sheet.Cells(K, I), Excel.Range).Value 'CUPSREE
+                        I = DictCols.Item("CUPSREE") : CUPS = CType(Sheet.Cells(K, I), Excel.Range).Value 'CUPSREE
                         I = DictCols.Item("TARIFA") : Tarifa = CType(Sheet.Cells(K, I), Excel.Range).Value 'TARIFA
                         I = DictCols.Item("POTENCIA_CONTRATADA1") : Potencia_Contractada1 = CType(Sheet.Cells(K, I), Excel.Range).Value 'POTENCIA_CONTRATADA1
                         I = DictCols.Item("POTENCIA_CONTRATADA2") : Potencia_Contractada2 = CType(Sheet.Cells(K, I), Excel.Range).Value 'POTENCIA_CONTRATADA2
@@ -557,14 +556,14 @@ Partial Public Module M_Importar
 
                         ' The policy check runs for every row before the line is built, using the
                         ' maximum contracted power and the consumption start date.
-                        Call Comprovar_Inserir_POLISSA(Tarifa_Acces, "", "", Tarifa, Consum_Desde, Potencia_Contractada, CMD_Cols, K, "MT", Arxiu_Log)
+                        Call Comprovar_Inserir_POLISSA(CUPS, "", "", Tarifa, Consum_Desde, Potencia_Contractada, "", K, "MT", Arxiu_Log)
 
                         ' One FACTURALIN row is written per sheet row, and LINIA_FL keeps the
                         ' Excel row number, starting at 2.
                         Fila = Taula.NewRow()
                         Fila.Item("ID_FACTURA_FL") = NUM_ARXIU
                         Fila.Item("ID_FULL_FL") = NUM_FULL
-                        Fila.Item("C_CUPS_FL") = Tarifa_Acces
+                        Fila.Item("C_CUPS_FL") = CUPS
                         Fila.Item("LINIA_FL") = K
                         Fila.Item("POT_CONTRACTADA_FL") = Potencia_Contractada
                         Fila.Item("POT_CONTRACTADA1_FL") = Potencia_Contractada1
@@ -654,8 +653,8 @@ Partial Public Module M_Importar
                     If Not Adaptador Is Nothing Then
                         Adaptador.Dispose() : Adaptador = Nothing
                     End If
-                    If Not Connexio Is Nothing Then
-                        Connexio.Dispose() : Connexio = Nothing
+                    If Not Comanda Is Nothing Then
+                        Comanda.Dispose() : Comanda = Nothing
                     End If
                 ElseIf Processar_Full = False Then
                     Log("FULL NO CONFIGURAT : " & FULL, Arxiu_Log) : DirectCast(FRM.MdiParent, I_Principal).Text_SS("FULL NO CONFIGURAT : " & FULL)
@@ -717,8 +716,8 @@ Partial Public Module M_Importar
             Sheet = Nothing
             Workbook = Nothing
             Xl = Nothing
-            If Not Connexio Is Nothing Then
-                Connexio.Dispose() : Connexio = Nothing
+            If Not Comanda Is Nothing Then
+                Comanda.Dispose() : Comanda = Nothing
             End If
 
             ' Every Sheet.Cells call creates a Range COM wrapper that is never released

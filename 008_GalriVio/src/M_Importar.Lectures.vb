@@ -14,7 +14,7 @@ Partial Public Module M_Importar
         Dim sColumnes As String
         Dim cmd_COMPTAEL As OleDbCommand
         Dim cmd_CUPS As OleDbCommand
-        Dim i_Col_ID_COMPTADOR As Integer
+        Dim i_Columna As Integer
         Dim ES As Boolean
         Dim i_fila As Integer
         Dim xlRng As Interop.Excel.Range
@@ -52,18 +52,18 @@ Partial Public Module M_Importar
         Dim D_LecturaR_P4 As Double
         Dim D_LecturaR_P5 As Double
         Dim D_LecturaR_P6 As Double
-        Dim LecturaP1_Anterior_SHORT As Double
-        Dim LecturaP2_Anterior_SHORT As Double
-        Dim LecturaP3_Anterior_SHORT As Double
-        Dim LecturaP4_Anterior_SHORT As Double
-        Dim LecturaP5_Anterior_SHORT As Double
-        Dim LecturaP6_Anterior_SHORT As Double
-        Dim LecturaP1_Anterior As Double
-        Dim LecturaP2_Anterior As Double
-        Dim LecturaP3_Anterior As Double
-        Dim LecturaP4_Anterior As Double
-        Dim LecturaP5_Anterior As Double
-        Dim LecturaP6_Anterior As Double
+        Dim LecturaActivaP1_Anterior As Double
+        Dim LecturaActivaP2_Anterior As Double
+        Dim LecturaActivaP3_Anterior As Double
+        Dim LecturaActivaP4_Anterior As Double
+        Dim LecturaActivaP5_Anterior As Double
+        Dim LecturaActivaP6_Anterior As Double
+        Dim LecturaReactivaP1_Anterior As Double
+        Dim LecturaReactivaP2_Anterior As Double
+        Dim LecturaReactivaP3_Anterior As Double
+        Dim LecturaReactivaP4_Anterior As Double
+        Dim LecturaReactivaP5_Anterior As Double
+        Dim LecturaReactivaP6_Anterior As Double
         Dim LecturesAnteriors() As Double
         Dim ConsumP1 As Double
         Dim ConsumP2 As Double
@@ -151,7 +151,7 @@ Partial Public Module M_Importar
                     ' Cleared per sheet because each sheet may place its columns in a different
                     ' order.
                     DictCols_LECTURACOMPTAEL.Clear()
-                    i_Col_ID_COMPTADOR = 1
+                    i_Columna = 1
                     ' sColumnes starts as the list of required bracketed column names. Each header
                     ' found removes its token, so whatever remains after the scan names the
                     ' missing columns.
@@ -159,58 +159,58 @@ Partial Public Module M_Importar
                     ' Headers are read from row 3 and the scan stops at the first empty cell. A
                     ' header to the right of a blank column is ignored, and unknown headers are
                     ' skipped.
-                    Do While CStr(CType(xlWorksheet.Cells(3, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value) <> ""
+                    Do While CStr(CType(xlWorksheet.Cells(3, i_Columna), Interop.Excel.Range).Value) <> ""
                         ' Matching is case-insensitive. A recognised header appearing twice makes
                         ' Add throw on the duplicate key, which aborts the file.
-                        sTemp = UCase(CStr(CType(xlWorksheet.Cells(3, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value))
+                        sTemp = UCase(CStr(CType(xlWorksheet.Cells(3, i_Columna), Interop.Excel.Range).Value))
                         Select Case sTemp
                             Case "ID_COMPTADOR"
-                                DictCols_LECTURACOMPTAEL.Add("ID_COMPTADOR", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("ID_COMPTADOR", i_Columna)
                                 sColumnes = Replace(sColumnes, "[ID_COMPTADOR]", "")
                             Case "DATA_LECTURA"
-                                DictCols_LECTURACOMPTAEL.Add("DATA_LECTURA", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("DATA_LECTURA", i_Columna)
                                 sColumnes = Replace(sColumnes, "[DATA_LECTURA]", "")
                             Case "ACTIVA_P1"
-                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P1", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P1", i_Columna)
                                 sColumnes = Replace(sColumnes, "[ACTIVA_P1]", "")
                             Case "ACTIVA_P2"
-                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P2", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P2", i_Columna)
                                 sColumnes = Replace(sColumnes, "[ACTIVA_P2]", "")
                             Case "ACTIVA_P3"
-                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P3", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P3", i_Columna)
                                 sColumnes = Replace(sColumnes, "[ACTIVA_P3]", "")
                             Case "ACTIVA_P4"
-                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P4", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P4", i_Columna)
                                 sColumnes = Replace(sColumnes, "[ACTIVA_P4]", "")
                             Case "ACTIVA_P5"
-                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P5", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P5", i_Columna)
                                 sColumnes = Replace(sColumnes, "[ACTIVA_P5]", "")
                             Case "ACTIVA_P6"
-                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P6", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("ACTIVA_P6", i_Columna)
                                 sColumnes = Replace(sColumnes, "[ACTIVA_P6]", "")
                             Case "REACTIVA_P1"
-                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P1", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P1", i_Columna)
                                 sColumnes = Replace(sColumnes, "[REACTIVA_P1]", "")
                             Case "REACTIVA_P2"
-                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P2", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P2", i_Columna)
                                 sColumnes = Replace(sColumnes, "[REACTIVA_P2]", "")
                             Case "REACTIVA_P3"
-                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P3", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P3", i_Columna)
                                 sColumnes = Replace(sColumnes, "[REACTIVA_P3]", "")
                             Case "REACTIVA_P4"
-                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P4", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P4", i_Columna)
                                 sColumnes = Replace(sColumnes, "[REACTIVA_P4]", "")
                             Case "REACTIVA_P5"
-                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P5", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P5", i_Columna)
                                 sColumnes = Replace(sColumnes, "[REACTIVA_P5]", "")
                             Case "REACTIVA_P6"
-                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P6", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("REACTIVA_P6", i_Columna)
                                 sColumnes = Replace(sColumnes, "[REACTIVA_P6]", "")
                             Case "OBSR"
-                                DictCols_LECTURACOMPTAEL.Add("OBSR", i_Col_ID_COMPTADOR)
+                                DictCols_LECTURACOMPTAEL.Add("OBSR", i_Columna)
                                 sColumnes = Replace(sColumnes, "[OBSR]", "")
                         End Select
-                        i_Col_ID_COMPTADOR += 1
+                        i_Columna += 1
                     Loop
                     ' Any leftover text fails the sheet. For example, a sheet missing only the
                     ' OBSR header ends up listing "[OBSR]" in the message.
@@ -242,63 +242,63 @@ Partial Public Module M_Importar
 
                         ' These lookups rely on the missing-column check above. A key absent from
                         ' the header row throws here.
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("ID_COMPTADOR")
-                        C_Comptador = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("DATA_LECTURA")
+                        i_Columna = DictCols_LECTURACOMPTAEL("ID_COMPTADOR")
+                        C_Comptador = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("DATA_LECTURA")
                         ' An empty cell converts to the default Date, which the next test rejects.
                         ' Text that is not a date fails the conversion itself. Either way the
                         ' initial value set above never survives.
-                        DT_Data_Lectura = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
+                        DT_Data_Lectura = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
                         If DT_Data_Lectura = Nothing Then
                             Throw New Exception("Data en blanc. Comptador " & C_Comptador)
                         End If
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("ACTIVA_P1")
+                        i_Columna = DictCols_LECTURACOMPTAEL("ACTIVA_P1")
                         ' An empty cell converts to 0. Text in a numeric column throws a cast
                         ' error and aborts the file.
-                        D_Lectura_P1 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("ACTIVA_P2")
-                        D_Lectura_P2 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("ACTIVA_P3")
-                        D_Lectura_P3 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("ACTIVA_P4")
-                        D_Lectura_P4 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("ACTIVA_P5")
-                        D_Lectura_P5 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("ACTIVA_P6")
-                        D_Lectura_P6 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("REACTIVA_P1")
-                        D_LecturaR_P1 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("REACTIVA_P2")
-                        D_LecturaR_P2 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("REACTIVA_P3")
-                        D_LecturaR_P3 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("REACTIVA_P4")
-                        D_LecturaR_P4 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("REACTIVA_P5")
-                        D_LecturaR_P5 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("REACTIVA_P6")
-                        D_LecturaR_P6 = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
-                        i_Col_ID_COMPTADOR = DictCols_LECTURACOMPTAEL("OBSR")
+                        D_Lectura_P1 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("ACTIVA_P2")
+                        D_Lectura_P2 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("ACTIVA_P3")
+                        D_Lectura_P3 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("ACTIVA_P4")
+                        D_Lectura_P4 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("ACTIVA_P5")
+                        D_Lectura_P5 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("ACTIVA_P6")
+                        D_Lectura_P6 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("REACTIVA_P1")
+                        D_LecturaR_P1 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("REACTIVA_P2")
+                        D_LecturaR_P2 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("REACTIVA_P3")
+                        D_LecturaR_P3 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("REACTIVA_P4")
+                        D_LecturaR_P4 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("REACTIVA_P5")
+                        D_LecturaR_P5 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("REACTIVA_P6")
+                        D_LecturaR_P6 = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
+                        i_Columna = DictCols_LECTURACOMPTAEL("OBSR")
                         ' An empty observation cell leaves OBSR as Nothing. The appends below
                         ' still work on it.
-                        OBSR = CType(xlWorksheet.Cells(i_fila, i_Col_ID_COMPTADOR), Interop.Excel.Range).Value
+                        OBSR = CType(xlWorksheet.Cells(i_fila, i_Columna), Interop.Excel.Range).Value
 
                         ' A reading that already exists for this meter and date is skipped
                         ' silently. It is not treated as an error and is not checked against later
                         ' readings.
                         If ExisteixLectura(C_Comptador, DT_Data_Lectura) = False Then
-                            LecturaP1_Anterior_SHORT = 0
-                            LecturaP2_Anterior_SHORT = 0
-                            LecturaP3_Anterior_SHORT = 0
-                            LecturaP4_Anterior_SHORT = 0
-                            LecturaP5_Anterior_SHORT = 0
-                            LecturaP6_Anterior_SHORT = 0
-                            LecturaP1_Anterior = 0
-                            LecturaP2_Anterior = 0
-                            LecturaP3_Anterior = 0
-                            LecturaP4_Anterior = 0
-                            LecturaP5_Anterior = 0
-                            LecturaP6_Anterior = 0
+                            LecturaActivaP1_Anterior = 0
+                            LecturaActivaP2_Anterior = 0
+                            LecturaActivaP3_Anterior = 0
+                            LecturaActivaP4_Anterior = 0
+                            LecturaActivaP5_Anterior = 0
+                            LecturaActivaP6_Anterior = 0
+                            LecturaReactivaP1_Anterior = 0
+                            LecturaReactivaP2_Anterior = 0
+                            LecturaReactivaP3_Anterior = 0
+                            LecturaReactivaP4_Anterior = 0
+                            LecturaReactivaP5_Anterior = 0
+                            LecturaReactivaP6_Anterior = 0
                             ' VALIDAT is reset to "S" for each new reading before the lookups and
                             ' consumption calls. Nothing in this method sets it to "P", so the "P"
                             ' blocks below only run if one of those calls changes it.
@@ -317,30 +317,30 @@ Partial Public Module M_Importar
                             ' consumptions and 6–11 the reactive ones. A shorter array throws,
                             ' which rolls back the current sheet and sends the file to the error
                             ' folder.
-                            LecturaP1_Anterior_SHORT = LecturesAnteriors(0)
-                            LecturaP2_Anterior_SHORT = LecturesAnteriors(1)
-                            LecturaP3_Anterior_SHORT = LecturesAnteriors(2)
-                            LecturaP4_Anterior_SHORT = LecturesAnteriors(3)
-                            LecturaP5_Anterior_SHORT = LecturesAnteriors(4)
-                            LecturaP6_Anterior_SHORT = LecturesAnteriors(5)
-                            LecturaP1_Anterior = LecturesAnteriors(6)
-                            LecturaP2_Anterior = LecturesAnteriors(7)
-                            LecturaP3_Anterior = LecturesAnteriors(8)
-                            LecturaP4_Anterior = LecturesAnteriors(9)
-                            LecturaP5_Anterior = LecturesAnteriors(10)
-                            LecturaP6_Anterior = LecturesAnteriors(11)
-                            ConsumP1 = ConsumCalculat(C_Comptador, LecturaP1_Anterior_SHORT, D_Lectura_P1)
-                            ConsumP2 = ConsumCalculat(C_Comptador, LecturaP2_Anterior_SHORT, D_Lectura_P2)
-                            ConsumP3 = ConsumCalculat(C_Comptador, LecturaP3_Anterior_SHORT, D_Lectura_P3)
-                            ConsumP4 = ConsumCalculat(C_Comptador, LecturaP4_Anterior_SHORT, D_Lectura_P4)
-                            ConsumP5 = ConsumCalculat(C_Comptador, LecturaP5_Anterior_SHORT, D_Lectura_P5)
-                            ConsumP6 = ConsumCalculat(C_Comptador, LecturaP6_Anterior_SHORT, D_Lectura_P6)
-                            ConsumRP1 = ConsumCalculat(C_Comptador, LecturaP1_Anterior, D_LecturaR_P1)
-                            ConsumRP2 = ConsumCalculat(C_Comptador, LecturaP2_Anterior, D_LecturaR_P2)
-                            ConsumRP3 = ConsumCalculat(C_Comptador, LecturaP3_Anterior, D_LecturaR_P3)
-                            ConsumRP4 = ConsumCalculat(C_Comptador, LecturaP4_Anterior, D_LecturaR_P4)
-                            ConsumRP5 = ConsumCalculat(C_Comptador, LecturaP5_Anterior, D_LecturaR_P5)
-                            ConsumRP6 = ConsumCalculat(C_Comptador, LecturaP6_Anterior, D_LecturaR_P6)
+                            LecturaActivaP1_Anterior = LecturesAnteriors(0)
+                            LecturaActivaP2_Anterior = LecturesAnteriors(1)
+                            LecturaActivaP3_Anterior = LecturesAnteriors(2)
+                            LecturaActivaP4_Anterior = LecturesAnteriors(3)
+                            LecturaActivaP5_Anterior = LecturesAnteriors(4)
+                            LecturaActivaP6_Anterior = LecturesAnteriors(5)
+                            LecturaReactivaP1_Anterior = LecturesAnteriors(6)
+                            LecturaReactivaP2_Anterior = LecturesAnteriors(7)
+                            LecturaReactivaP3_Anterior = LecturesAnteriors(8)
+                            LecturaReactivaP4_Anterior = LecturesAnteriors(9)
+                            LecturaReactivaP5_Anterior = LecturesAnteriors(10)
+                            LecturaReactivaP6_Anterior = LecturesAnteriors(11)
+                            ConsumP1 = ConsumCalculat(C_Comptador, LecturaActivaP1_Anterior, D_Lectura_P1)
+                            ConsumP2 = ConsumCalculat(C_Comptador, LecturaActivaP2_Anterior, D_Lectura_P2)
+                            ConsumP3 = ConsumCalculat(C_Comptador, LecturaActivaP3_Anterior, D_Lectura_P3)
+                            ConsumP4 = ConsumCalculat(C_Comptador, LecturaActivaP4_Anterior, D_Lectura_P4)
+                            ConsumP5 = ConsumCalculat(C_Comptador, LecturaActivaP5_Anterior, D_Lectura_P5)
+                            ConsumP6 = ConsumCalculat(C_Comptador, LecturaActivaP6_Anterior, D_Lectura_P6)
+                            ConsumRP1 = ConsumCalculat(C_Comptador, LecturaReactivaP1_Anterior, D_LecturaR_P1)
+                            ConsumRP2 = ConsumCalculat(C_Comptador, LecturaReactivaP2_Anterior, D_LecturaR_P2)
+                            ConsumRP3 = ConsumCalculat(C_Comptador, LecturaReactivaP3_Anterior, D_LecturaR_P3)
+                            ConsumRP4 = ConsumCalculat(C_Comptador, LecturaReactivaP4_Anterior, D_LecturaR_P4)
+                            ConsumRP5 = ConsumCalculat(C_Comptador, LecturaReactivaP5_Anterior, D_LecturaR_P5)
+                            ConsumRP6 = ConsumCalculat(C_Comptador, LecturaReactivaP6_Anterior, D_LecturaR_P6)
                             T_Consumit_Com = ConsumP1 + ConsumP2 + ConsumP3 + ConsumP4 + ConsumP5 + ConsumP6
                             T_Consumit_Reac = ConsumRP1 + ConsumRP2 + ConsumRP3 + ConsumRP4 + ConsumRP5 + ConsumRP6
                             ' Power factor is active over apparent energy, both taken from the
@@ -420,41 +420,41 @@ Partial Public Module M_Importar
                                     ' For example, a previous active P1 of 1200 adds the line
                                     ' "Activa1 Ant: 1200".
                                     If VALIDAT = "P" Then
-                                        If LecturaP1_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa1 Ant: " & LecturaP1_Anterior_SHORT
+                                        If LecturaActivaP1_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa1 Ant: " & LecturaActivaP1_Anterior
                                         End If
-                                        If LecturaP2_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa2 Ant: " & LecturaP2_Anterior_SHORT
+                                        If LecturaActivaP2_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa2 Ant: " & LecturaActivaP2_Anterior
                                         End If
-                                        If LecturaP3_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa3 Ant: " & LecturaP3_Anterior_SHORT
+                                        If LecturaActivaP3_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa3 Ant: " & LecturaActivaP3_Anterior
                                         End If
-                                        If LecturaP4_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa4 Ant: " & LecturaP4_Anterior_SHORT
+                                        If LecturaActivaP4_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa4 Ant: " & LecturaActivaP4_Anterior
                                         End If
-                                        If LecturaP5_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa5 Ant: " & LecturaP5_Anterior_SHORT
+                                        If LecturaActivaP5_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa5 Ant: " & LecturaActivaP5_Anterior
                                         End If
-                                        If LecturaP6_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa6 Ant: " & LecturaP6_Anterior_SHORT
+                                        If LecturaActivaP6_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa6 Ant: " & LecturaActivaP6_Anterior
                                         End If
-                                        If LecturaP1_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva1 Ant: " & LecturaP1_Anterior
+                                        If LecturaReactivaP1_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva1 Ant: " & LecturaReactivaP1_Anterior
                                         End If
-                                        If LecturaP2_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva2 Ant: " & LecturaP2_Anterior
+                                        If LecturaReactivaP2_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva2 Ant: " & LecturaReactivaP2_Anterior
                                         End If
-                                        If LecturaP3_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva3 Ant: " & LecturaP3_Anterior
+                                        If LecturaReactivaP3_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva3 Ant: " & LecturaReactivaP3_Anterior
                                         End If
-                                        If LecturaP4_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva4 Ant: " & LecturaP4_Anterior
+                                        If LecturaReactivaP4_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva4 Ant: " & LecturaReactivaP4_Anterior
                                         End If
-                                        If LecturaP5_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva5 Ant: " & LecturaP5_Anterior
+                                        If LecturaReactivaP5_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva5 Ant: " & LecturaReactivaP5_Anterior
                                         End If
-                                        If LecturaP6_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva6 Ant: " & LecturaP6_Anterior
+                                        If LecturaReactivaP6_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva6 Ant: " & LecturaReactivaP6_Anterior
                                         End If
                                     End If
                                     DataLecturaR("OBSR_LL") = OBSR
@@ -501,41 +501,41 @@ Partial Public Module M_Importar
                                     DataLecturaE("LECTURA_REAL_LEL") = -1
                                     DataLecturaE("VALIDAT_LEL") = VALIDAT
                                     If VALIDAT = "P" Then
-                                        If LecturaP1_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa1 Ant: " & LecturaP1_Anterior_SHORT
+                                        If LecturaActivaP1_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa1 Ant: " & LecturaActivaP1_Anterior
                                         End If
-                                        If LecturaP2_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa2 Ant: " & LecturaP2_Anterior_SHORT
+                                        If LecturaActivaP2_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa2 Ant: " & LecturaActivaP2_Anterior
                                         End If
-                                        If LecturaP3_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa3 Ant: " & LecturaP3_Anterior_SHORT
+                                        If LecturaActivaP3_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa3 Ant: " & LecturaActivaP3_Anterior
                                         End If
-                                        If LecturaP4_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa4 Ant: " & LecturaP4_Anterior_SHORT
+                                        If LecturaActivaP4_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa4 Ant: " & LecturaActivaP4_Anterior
                                         End If
-                                        If LecturaP5_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa5 Ant: " & LecturaP5_Anterior_SHORT
+                                        If LecturaActivaP5_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa5 Ant: " & LecturaActivaP5_Anterior
                                         End If
-                                        If LecturaP6_Anterior_SHORT <> 0 Then
-                                            OBSR &= vbNewLine & "Activa6 Ant: " & LecturaP6_Anterior_SHORT
+                                        If LecturaActivaP6_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Activa6 Ant: " & LecturaActivaP6_Anterior
                                         End If
-                                        If LecturaP1_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva1 Ant: " & LecturaP1_Anterior
+                                        If LecturaReactivaP1_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva1 Ant: " & LecturaReactivaP1_Anterior
                                         End If
-                                        If LecturaP2_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva2 Ant: " & LecturaP2_Anterior
+                                        If LecturaReactivaP2_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva2 Ant: " & LecturaReactivaP2_Anterior
                                         End If
-                                        If LecturaP3_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva3 Ant: " & LecturaP3_Anterior
+                                        If LecturaReactivaP3_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva3 Ant: " & LecturaReactivaP3_Anterior
                                         End If
-                                        If LecturaP4_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva4 Ant: " & LecturaP4_Anterior
+                                        If LecturaReactivaP4_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva4 Ant: " & LecturaReactivaP4_Anterior
                                         End If
-                                        If LecturaP5_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva5 Ant: " & LecturaP5_Anterior
+                                        If LecturaReactivaP5_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva5 Ant: " & LecturaReactivaP5_Anterior
                                         End If
-                                        If LecturaP6_Anterior <> 0 Then
-                                            OBSR &= vbNewLine & "Reactiva6 Ant: " & LecturaP6_Anterior
+                                        If LecturaReactivaP6_Anterior <> 0 Then
+                                            OBSR &= vbNewLine & "Reactiva6 Ant: " & LecturaReactivaP6_Anterior
                                         End If
                                     End If
                                     DataLecturaE("OBSR_LEL") = OBSR
@@ -596,11 +596,11 @@ Partial Public Module M_Importar
                 TR.Dispose()
                 TR = Nothing
             End If
-            ' i_Col_ID_COMPTADOR holds the last column looked up, so the message points at the
+            ' i_Columna holds the last column looked up, so the message points at the
             ' cell being read when the error happened. During the header scan it is the header
             ' column reached instead.
-            Log("Error " & ARXIU & "/" & FULL & " Fila " & i_fila & " Columna " & i_Col_ID_COMPTADOR & ":" & ex.Message, Arxiu_Log)
-            CType(FRM.MdiParent, I_Principal).Text_SS("Error " & ARXIU & "/" & FULL & " Fila " & i_fila & " Columna " & i_Col_ID_COMPTADOR & ":" & ex.Message)
+            Log("Error " & ARXIU & "/" & FULL & " Fila " & i_fila & " Columna " & i_Columna & ":" & ex.Message, Arxiu_Log)
+            CType(FRM.MdiParent, I_Principal).Text_SS("Error " & ARXIU & "/" & FULL & " Fila " & i_fila & " Columna " & i_Columna & ":" & ex.Message)
             ' The file's two headers share one id (Registre_LECTURACOMPTAELCAP), so this deletes
             ' both groups.
             Esborrar_Grup_Lectures(NUM_ARXIU_CC)

@@ -156,8 +156,7 @@ Partial Public Module M_Importar
     ''' </summary>
     Friend Sub Log(ByVal MISSATGE As String, ByVal ARXIU_LOG As String)
         Dim objWriter As New System.IO.StreamWriter(ARXIU_LOG, True)
-        Dim DATA As DateTime = Now()
-        objWriter.WriteLine(DATA & " : " & MISSATGE)
+        objWriter.WriteLine(Now() & " : " & MISSATGE)
         objWriter.Close()
         objWriter.Dispose()
         objWriter = Nothing
@@ -418,15 +417,12 @@ Partial Public Module M_Importar
     ''' month 3 is written as 03-05-… with the time in 24-hour form.
     ''' </summary>
     Friend Function DataHoraSQL(ByVal DATA As DateTime) As String
-        Dim DATASQL As String
-        DATASQL = "#" & Format(DATA, "MM-dd-yyyy HH:mm:ss") & "#"
-        Return DATASQL
+        Return "#" & Format(DATA, "MM-dd-yyyy HH:mm:ss") & "#"
     End Function
     Friend Function PrimerDiaMes(ByVal data As Date) As Date
 
         ' The day becomes 1 and the time part is dropped.
-        Dim CALCUL As Date = DateSerial(data.Year, data.Month, 1)
-        Return CALCUL
+        Return DateSerial(data.Year, data.Month, 1)
     End Function
 
     ''' <summary>

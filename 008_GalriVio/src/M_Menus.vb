@@ -13,20 +13,17 @@ Module M_Menus
     Friend Sub CanviIdiomaUsuari(ByVal LANGUAGE As Short)
 
         Dim comm As OleDb.OleDbCommand = BD.CreateCommand()
-        Dim ss As String
-        Dim xx As Long
+        Dim Actualitzats As Long
         Dim F As Form
-        Dim Ref_tip As ToolTip
 
         ' A null user code is sent as "", which updates no row, so nothing else changes.
-        ss = "UPDATE USUARIS SET IDIOMA_USU = " & LANGUAGE & " WHERE CODI_USU = ?"
-        comm.CommandText = ss
+        comm.CommandText = "UPDATE USUARIS SET IDIOMA_USU = " & LANGUAGE & " WHERE CODI_USU = ?"
         comm.Parameters.Add("CODI_USU", OleDb.OleDbType.VarChar)
         comm.Parameters("CODI_USU").Value = If(U_CODI, "")
         ' Offline the main database is closed and nobody has logged in: no row is updated either.
-        If Not OFFLINE Then xx = comm.ExecuteNonQuery()
+        If Not OFFLINE Then Actualitzats = comm.ExecuteNonQuery()
 
-        If xx = 1 Then
+        If Actualitzats = 1 Then
 
             V_Language = LANGUAGE
 
@@ -34,8 +31,7 @@ Module M_Menus
 
             For Each F In My.Application.OpenForms
 
-                Ref_tip = Ref_Tooltip(F)
-                Carregar_Form(F, Ref_tip)
+                Carregar_Form(F, Ref_Tooltip(F))
 
             Next
 
@@ -43,13 +39,13 @@ Module M_Menus
             F_Principal.M_Castella.Checked = False
             F_Principal.M_Angles.Checked = False
 
-            ' A value other than 0, 1 or 2 leaves no language ticked.
+            ' A value outside Eidiomes leaves no language ticked.
             Select Case V_Language
-                Case 0 'Catala
+                Case MelviTor.M_Comuns.Eidiomes.CATALA
                     F_Principal.M_Catala.Checked = True
-                Case 1 'Castella
+                Case MelviTor.M_Comuns.Eidiomes.CASTELLA
                     F_Principal.M_Castella.Checked = True
-                Case 2 'Angles
+                Case MelviTor.M_Comuns.Eidiomes.ANGLES
                     F_Principal.M_Angles.Checked = True
             End Select
 
